@@ -7,7 +7,7 @@ Partial Module General
     ''' otherwise it writes one ARR pair and moves it by two. Whatever reads Valors must expect the
     ''' same layout.
     ''' </summary>
-    Public Sub emplenaValorsTB_TMR(ByVal ucT As uCTRL, ByVal detRepNotArr As Boolean)
+    Public Sub emplenaValorsTB_TMR(ByVal ucT As uCTRL, Optional ByVal detRepNotArr As Boolean = True)
 
         Dim det_rep_TMR As String
 

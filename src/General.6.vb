@@ -320,11 +320,11 @@ Partial Module General
             ' Any Idioma value other than these three opens nothing and shows no message.
             Select Case Idioma
                 Case "ESPAÑOL"
-                    System.Diagnostics.Process.Start("IExplore.exe", ruta & "ajuda\ayuda.html")
+                    System.Diagnostics.Process.Start("IExplore.exe", """" & ruta & "ajuda\ayuda.html""")
                 Case "ENGLISH"
-                    System.Diagnostics.Process.Start("IExplore.exe", ruta & "ajuda\help.html")
+                    System.Diagnostics.Process.Start("IExplore.exe", """" & ruta & "ajuda\help.html""")
                 Case "CATALA"
-                    System.Diagnostics.Process.Start("IExplore.exe", ruta & "ajuda\ajuda.html")
+                    System.Diagnostics.Process.Start("IExplore.exe", """" & ruta & "ajuda\ajuda.html""")
             End Select
         Catch
             ' Process.Start throws if IExplore.exe cannot be started, and that failure reaches

@@ -1,5 +1,14 @@
 Module General
 
+    'Estats d'un feix (fPresent), amb els valors de NO_PRESENT ... EN_LINEA_UNPLUGGED
+    Public Enum enumEstatD
+        foraRang = 1
+        fitxerOberta = 2
+        fitxerNouDispositiu = 3
+        aparellNouSenseNSerie = 4
+        fitxerCanviDispositiu = 6
+    End Enum
+
 
     Public pParam As Object
 
@@ -187,11 +196,11 @@ Module General
             If Inici.fPrincipal.ArbreDevices.Nodes(i).Text.Substring(0, 2) - 1 = nAct Then
 
                 If str <> "" Then
-                    ' Takes the file name after the last backslash and drops its last four
+                    ' Takes the file name after the last folder separator and drops its last four
                     ' characters. For example, "dir\abc.txt" gives "abc", and the label "05:abc"
                     ' for nAct 4. A name shorter than four characters makes Mid throw.
-                    longitud = Len(Mid(str, InStrRev(str, "\") + 1)) 'Len(Mid...) que fem li retorna el llarg del nom +.txt
-                    str = Mid(str, InStrRev(str, "\") + 1, longitud - 4)
+                    longitud = Len(Mid(str, InStrRev(str, IO.Path.DirectorySeparatorChar) + 1)) 'Len(Mid...) que fem li retorna el llarg del nom +.txt
+                    str = Mid(str, InStrRev(str, IO.Path.DirectorySeparatorChar) + 1, longitud - 4)
                     If (nAct + 1) < 10 Then
                         str = "0" & (nAct + 1).ToString & ":" & str
                     Else

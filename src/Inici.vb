@@ -76,10 +76,10 @@ Module Inici
         ' Strips the executable name, then its folder, so config and log sit beside the program's
         ' folder: "C:\App\bin\fenviRio.exe" gives "C:\App\bin", then "C:\App\", then
         ' "C:\App\config\".
-        j = InStrRev(ruta, "\")
+        j = InStrRev(ruta, IO.Path.DirectorySeparatorChar)
         ruta = Left(ruta, j - 1)
 
-        j = InStrRev(ruta, "\")
+        j = InStrRev(ruta, IO.Path.DirectorySeparatorChar)
         ruta = Left(ruta, j)
         pathConfig = ruta + "config\"
         pathLog = ruta + "log\"

@@ -2,6 +2,10 @@ Public Class SAC
 
 #Region "Variables"
     ' VARS COMUNICA AMB CEC
+    'Ordre dels controls de UCInfoGral.controlValParametre
+    Private Const CanviUnitats As Integer = 1
+    Private Const nValParamFE As Integer = 2
+    Private Const nValParamOffset As Integer = 3
     Private vMagVar As Byte
     Public cteIng As Integer
     Public nDecCI As Integer
@@ -205,8 +209,8 @@ Public Class SAC
             If Trim(sFileName) = "" Then
                 Me.Text = originalName & " - " & nomFitx & msg(16)
             Else
-                Dim myFileName As String = Mid(sFileName, InStrRev(sFileName, "\") + 1)
-                myFileName = Mid(sFileName, InStrRev(sFileName, "\") + 1, Len(myFileName) - 4)
+                Dim myFileName As String = Mid(sFileName, InStrRev(sFileName, IO.Path.DirectorySeparatorChar) + 1)
+                myFileName = Mid(sFileName, InStrRev(sFileName, IO.Path.DirectorySeparatorChar) + 1, Len(myFileName) - 4)
 
                 Me.Text = originalName & " - " & nomFitx & myFileName
             End If

@@ -190,10 +190,10 @@ Module modConstants
     ''' </summary>
     Friend Const SAJ_MASC_CAPACITAT As Integer = 1
     Friend Const SAJ_MASC_VOLUM As Integer = 4
-    Friend Const SAJ_MASC_TEMPERATURA = 8
-    Friend Const SAJ_MASC_RESISTENCIA = 32
-    Friend Const SAJ_MASC_TENSIO = 64
-    Friend Const SAJ_MASC_INTENSITAT = 128
+    Friend Const SAJ_MASC_TEMPERATURA As Integer = 8
+    Friend Const SAJ_MASC_RESISTENCIA As Integer = 32
+    Friend Const SAJ_MASC_TENSIO As Integer = 64
+    Friend Const SAJ_MASC_INTENSITAT As Integer = 128
     Friend Const SAJ_MASC_SGNOFFSET As Integer = 1
     Friend Const SAJ_MASC_FREQUENCIA As Integer = 2
     Friend Const SAJ_MASC_PROPORCIO As Integer = 4
@@ -1382,3 +1382,12 @@ Module modConstants
     Friend userLogPath(14) As String
 
 End Module
+
+'Estats d'un feix (fPresent), amb els valors de NO_PRESENT ... EN_LINEA_UNPLUGGED
+Public Enum estats
+    smOnLine = 1
+    smOffLineLoad = 2
+    smOffLine = 3
+    smDevNotSup = 4
+    smTmoutLog = 6
+End Enum

@@ -850,7 +850,7 @@ Public Class uCInfoGral
 
         Select Case TipusDevice(NodeActiu)
             Case "SAA"
-                aux = General.DesferValorsVisualitzacio(Me.TBInf1.Text)
+                aux = General.DesferValorsVisualitzacio(Me.TBInf1.Text, 1, 1, 0)
                 Call General.NumTo2Bytes(aux, vFE1_aux, vFE2_aux)
                 ' Nothing is rescaled and no message is shown when the typed full scale splits
                 ' into the same two bytes already stored. Leaving the box without an edit, or with
@@ -1009,7 +1009,7 @@ Public Class uCInfoGral
 
 
             Case "SAC"
-                aux = General.DesferValorsVisualitzacio(Me.TBInf1.Text)
+                aux = General.DesferValorsVisualitzacio(Me.TBInf1.Text, 1, 1, 0)
                 Call General.NumTo2Bytes(aux, vFE1_aux, vFE2_aux)
                 If Not (vFE1_aux = fSAC(NodeActiu).vFE1 And vFE2_aux = fSAC(NodeActiu).vFE2) Then
 
@@ -1135,7 +1135,7 @@ Public Class uCInfoGral
                 End If
 
             Case "SAD"
-                aux = General.DesferValorsVisualitzacio(TBInf1.Text)
+                aux = General.DesferValorsVisualitzacio(TBInf1.Text, 1, 1, 0)
                 Call General.NumTo2Bytes(aux, vFE1_aux, vFE2_aux)
                 If Not (vFE1_aux = fSAD(NodeActiu).vFE1 And vFE2_aux = fSAD(NodeActiu).vFE2) Then
 
@@ -1259,7 +1259,7 @@ Public Class uCInfoGral
 
             Case "SAJ"
                 aux_str = TBInf1.Text
-                aux_str = General.DesferValorsVisualitzacio(aux_str)
+                aux_str = General.DesferValorsVisualitzacio(aux_str, 1, 1, 0)
 
                 Call General.NumTo2Bytes(aux_str, vFE12_aux, vFE22_aux)
                 If Not (vFE12_aux = fSAJ(NodeActiu).vFE1 And vFE22_aux = fSAJ(NodeActiu).vFE2) Then

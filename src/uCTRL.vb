@@ -131,7 +131,7 @@ Public Class uCTRL
     '           TRUE: tot correcte
     '           FALSE: hi ha algun error
 
-    Public Function controlValParametre(ByVal ord As Integer) As Boolean
+    Public Function controlValParametre(Optional ByVal ord As Integer = 0) As Boolean
         'FUNCIO: True: Tot correcte
         'FUNCIO: False: Hi ha algun error
         Dim resposta, valida As Boolean

@@ -1,0 +1,3 @@
+Public Class provaCtrlSize
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,76 @@
+Imports System.Threading
+Imports System.Reflection
+
+''' <summary>
+''' Starts the program once for the whole run, as its Main does, on a thread of its own, and lets
+''' the tests act on its windows and answer its dialogs.
+''' </summary>
+Public Module Programa
+    Private fil As Thread
+    ' What the start showed: the options tab it opened on and the messages it gave.
+    Public PestanyaInicial As Integer = -1
+    Public MissatgesInici As New List(Of String)
+
+    Public Sub Arrenca()
+        If fil IsNot Nothing Then Exit Sub
+        fil = New Thread(New ThreadStart(AddressOf Inici.Main))
+        fil.SetApartmentState(ApartmentState.STA)
+        fil.IsBackground = True
+        fil.Start()
+        ' Main builds the main window on its own thread before the tests may reach it.
+        Do
+            Thread.Sleep(200)
+        Loop Until fPrincipal.IsHandleCreated
+        ' The first start has no config\config.dgt: the options dialog opens on its mode tab,
+        ' then the program says it falls to offline mode.
+        Dim opc As FormOpcions = Dialeg(Of FormOpcions)(120)
+        PestanyaInicial = Fes(Function() opc.TabControl.SelectedIndex)
+        Comença(Sub() opc.Close())
+        MissatgesInici.Add(Missatge())
+        Espera(Function() modConstants.procesInici >= 2)
+    End Sub
+
+    Public Function Fes(Of T)(ByVal f As Func(Of T)) As T
+        Return CType(fPrincipal.Invoke(f), T)
+    End Function
+
+    Public Sub Fes(ByVal a As Action)
+        fPrincipal.Invoke(a)
+    End Sub
+
+    ' For a step that opens a modal dialog: it runs on the program's thread without waiting.
+    Public Sub Comença(ByVal a As Action)
+        fPrincipal.BeginInvoke(a)
+    End Sub
+
+    Public Sub Espera(ByVal condicio As Func(Of Boolean), Optional ByVal segons As Integer = 30)
+        Dim limit As Date = Now.AddSeconds(segons)
+        Do Until Fes(condicio)
+            If Now > limit Then Throw New TimeoutException("the program did not reach the state awaited")
+            Thread.Sleep(50)
+        Loop
+    End Sub
+
+    ' Waits for an open window of type T and gives it.
+    Public Function Dialeg(Of T As Form)(Optional ByVal segons As Integer = 30) As T
+        Dim trobat As T = Nothing
+        Espera(Function()
+                   trobat = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) f.Visible)
+                   Return trobat IsNot Nothing
+               End Function, segons)
+        Return trobat
+    End Function
+
+    ' Waits for a message box, answers it and gives its text.
+    Public Function Missatge(Optional ByVal resposta As DialogResult = DialogResult.OK, Optional ByVal segons As Integer = 30) As String
+        Dim caixa As Form = Nothing
+        Espera(Function()
+                   caixa = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm")
+                   Return caixa IsNot Nothing
+               End Function, segons)
+        Dim text As String = CStr(caixa.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(caixa))
+        Fes(Sub() caixa.DialogResult = resposta)
+        Espera(Function() Not caixa.Visible)
+        Return text
+    End Function
+End Module
