@@ -1,5 +1,8 @@
 Imports System.Threading
 Imports System.Reflection
+Imports System.IO
+Imports System.Net
+Imports System.Net.Sockets
 
 ''' <summary>
 ''' Starts the program once for the whole run, as its Main does, on a thread of its own, and lets
@@ -9,7 +12,7 @@ Public Module Programa
     Private fil As Thread
     ' What the start showed: the options tab it opened on and the messages it gave.
     Public PestanyaInicial As Integer = -1
-    Public MissatgesInici As New List(Of String)
+    Public MissatgeInici As String
 
     Public Sub Arrenca()
         If fil IsNot Nothing Then Exit Sub
@@ -26,7 +29,7 @@ Public Module Programa
         Dim opc As FormOpcions = Dialeg(Of FormOpcions)(120)
         PestanyaInicial = Fes(Function() opc.TabControl.SelectedIndex)
         Comença(Sub() opc.Close())
-        MissatgesInici.Add(Missatge())
+        MissatgeInici = Missatge()
         Espera(Function() modConstants.procesInici >= 2)
     End Sub
 
@@ -72,5 +75,32 @@ Public Module Programa
         Fes(Sub() caixa.DialogResult = resposta)
         Espera(Function() Not caixa.Visible)
         Return text
+    End Function
+
+    ' Moves the line's ports to a base where nothing listens.
+    Public Sub BaseLliure()
+        Dim lliure As New TcpListener(IPAddress.Loopback, 0)
+        lliure.Start()
+        Environment.SetEnvironmentVariable("COMM_TCP_BASE", (CType(lliure.LocalEndpoint, IPEndPoint).Port - 1).ToString)
+        lliure.Stop()
+    End Sub
+
+    ' Starts the stand-in line as port 1 of a free base port, with the relays given on its command line.
+    Public Function Linia(ByVal args As String) As Process
+        BaseLliure()
+        Dim inici As New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "DeviceBus.exe") & """ " & args)
+        inici.UseShellExecute = False
+        inici.RedirectStandardOutput = True
+        Dim p As Process = Process.Start(inici)
+        Do Until p.StandardOutput.ReadLine().Contains("listening")
+        Loop
+        Assert.Equal(0, Fes(Function() CInt(testComm("1", False))))
+        Return p
+    End Function
+
+    ' One relay at the node given, from a New template in config\, with the length of its log block.
+    Public Function Rele(ByVal node As Integer, ByVal plantilla As String, ByVal longLog As Integer) As String
+        Dim dgt As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "config", plantilla)
+        Return node & " """ & Path.GetFullPath(dgt) & """ " & longLog
     End Function
 End Module

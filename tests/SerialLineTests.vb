@@ -1,0 +1,76 @@
+Public Class SerialLineTests
+    Private Const MODEL_RELE As String = "SVA93A000230"
+
+    <Fact>
+    Public Sub SearchFindsTheRelay()
+        Arrenca()
+        Dim bus As Process = Linia(Rele(0, "SVA93A0vv230_Prg0.dgt", 8))
+        Try
+            Comença(Sub() fPrincipal.cercarAparells())
+            Dim f As SVA = Dialeg(Of SVA)()
+            Espera(Function() Not fPrincipal.PanelBusquedaAparells.Visible)
+            Assert.Equal(MODEL_RELE, Fes(Function() f.LblModel.Text))
+            Assert.Equal("01:" & MODEL_RELE, Fes(Function() fPrincipal.ArbreDevices.Nodes(0).Text))
+            Comença(Sub() closeMdiWindows(3))
+            Missatge(DialogResult.No)
+            Espera(Function() fPrincipal.MdiChildren.Length = 0)
+        Finally
+            bus.Kill()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub SearchFindsNoRelay()
+        Arrenca()
+        ' Port 1 found, then the stand-in stops: the port stays, with nothing answering on it.
+        Dim bus As Process = Linia("")
+        bus.Kill()
+        bus.WaitForExit()
+        Comença(Sub() fPrincipal.cercarAparells())
+        Assert.Equal(msg(101), Missatge())
+        Assert.Equal(0, Fes(Function() fPrincipal.MdiChildren.Length))
+    End Sub
+
+    <Fact>
+    Public Sub SentSettingsComeBack()
+        Arrenca()
+        Dim bus As Process = Linia(Rele(30, "SVA93A0vv230_Prg0.dgt", 8))
+        Try
+            Fes(Sub()
+                    NodeActiu = 30
+                    Model(30) = MODEL_RELE
+                End Sub)
+            Assert.Equal(COMM_SUCCESS, Fes(Function() RecuperaDades(False)))
+            Dim enviats() As Integer = Fes(Function()
+                                               Valors(80) = (Valors(80) + 7) Mod 256
+                                               Return Valors.Skip(1).Take(89).ToArray()
+                                           End Function)
+            Assert.Equal(COMM_SUCCESS, Fes(Function() CInt(EnviaDades(3000, 91))))
+            Fes(Sub() ReDim Valors(0))
+            Assert.Equal(COMM_SUCCESS, Fes(Function() RecuperaDades(False)))
+            Assert.Equal(enviats, Fes(Function() Valors.Skip(1).Take(89).ToArray()))
+        Finally
+            bus.Kill()
+            Fes(Sub() NodeActiu = 0)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub BadChecksumFromTheRelay()
+        Arrenca()
+        Dim bus As Process = Linia("-badchecksum " & Rele(30, "SVA93A0vv230_Prg0.dgt", 8))
+        Try
+            Fes(Sub()
+                    NodeActiu = 30
+                    Model(30) = MODEL_RELE
+                End Sub)
+            Assert.Equal(COMM_CHECKSUM, Fes(Function() RecuperaDades(False)))
+        Finally
+            bus.Kill()
+            Fes(Sub()
+                    NodeActiu = 0
+                    intents = 0
+                End Sub)
+        End Try
+    End Sub
+End Class
