@@ -102,7 +102,7 @@ Public Class FormNewOpen
                 CBGama.Items.Add("125")
                 CBGama.Text = CBGama.Items(2)
             Case "SVH", "SVI"       ' Pt100 (80..500  graus C)
-                CBGama.Items.Add("80..500")
+                CBGama.Items.Add("500")
                 CBGama.Text = CBGama.Items(0)
                 Call gamaSeleccionada()
                 Return

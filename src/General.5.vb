@@ -253,11 +253,11 @@ Partial Module General
 
         If origen = 4 Then
             'extreure el nom del dispositiu si s'ha carregat de un fitxer
-            ModelTbitFixos = Len(Mid(filestr, InStrRev(filestr, IO.Path.DirectorySeparatorChar) + 1))
+            ModelTbitFixos = Len(Mid(filestr, InStrRev(Replace(filestr, "\", IO.Path.DirectorySeparatorChar), IO.Path.DirectorySeparatorChar) + 1))
             ' Keeps only the file name and drops its last four characters, the extension. For
             ' example, "C:\cfg\SAA93A8vvSAA_Prg0.dgt" gives "SAA93A8vvSAA_Prg0". With no
             ' folder separator, InStrRev returns 0 and the whole string is used.
-            filestr = Mid(filestr, InStrRev(filestr, IO.Path.DirectorySeparatorChar) + 1, ModelTbitFixos - 4)
+            filestr = Mid(filestr, InStrRev(Replace(filestr, "\", IO.Path.DirectorySeparatorChar), IO.Path.DirectorySeparatorChar) + 1, ModelTbitFixos - 4)
             addTreeViewNode(filestr, NodeActiu)
 
         ElseIf origen = 2 Or origen = 5 Then

@@ -259,7 +259,7 @@ Partial Module General
                 ' steps is the position of the last folder separator, so the folder keeps its trailing
                 ' "\". For example, "C:\Cfg\a.dgt" gives "C:\Cfg\". Remembered folders are
                 ' compared case-insensitively in that form.
-                Dim steps As Integer = InStrRev(r, IO.Path.DirectorySeparatorChar)
+                Dim steps As Integer = InStrRev(Replace(r, "\", IO.Path.DirectorySeparatorChar), IO.Path.DirectorySeparatorChar)
                 If r.ToUpper.Substring(0, steps) <> userConfigPath(deviceIdx).ToUpper Then
                     Dim s As MsgBoxResult = MsgBox(r.Substring(0, steps) & vbCrLf & vbCrLf & Idiomes.msg(148) & vbCrLf & vbCrLf & deviceStr, MsgBoxStyle.YesNo)
                     If s = MsgBoxResult.Yes Then
@@ -332,7 +332,7 @@ Partial Module General
             b = savefile(fPrincipal.FileName)
             If b <> Nothing Then
                 Dim r As String = fPrincipal.FileName
-                Dim steps As Integer = InStrRev(r, IO.Path.DirectorySeparatorChar)
+                Dim steps As Integer = InStrRev(Replace(r, "\", IO.Path.DirectorySeparatorChar), IO.Path.DirectorySeparatorChar)
                 If r.ToUpper.Substring(0, steps) <> userConfigPath(deviceIdx).ToUpper Then
                     Dim s As MsgBoxResult = MsgBox(r.Substring(0, steps) & vbCrLf & vbCrLf & Idiomes.msg(148) & vbCrLf & vbCrLf & TipusDevice(NodeActiu), MsgBoxStyle.YesNo)
                     If s = MsgBoxResult.Yes Then

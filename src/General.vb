@@ -199,8 +199,8 @@ Module General
                     ' Takes the file name after the last folder separator and drops its last four
                     ' characters. For example, "dir\abc.txt" gives "abc", and the label "05:abc"
                     ' for nAct 4. A name shorter than four characters makes Mid throw.
-                    longitud = Len(Mid(str, InStrRev(str, IO.Path.DirectorySeparatorChar) + 1)) 'Len(Mid...) que fem li retorna el llarg del nom +.txt
-                    str = Mid(str, InStrRev(str, IO.Path.DirectorySeparatorChar) + 1, longitud - 4)
+                    longitud = Len(Mid(str, InStrRev(Replace(str, "\", IO.Path.DirectorySeparatorChar), IO.Path.DirectorySeparatorChar) + 1)) 'Len(Mid...) que fem li retorna el llarg del nom +.txt
+                    str = Mid(str, InStrRev(Replace(str, "\", IO.Path.DirectorySeparatorChar), IO.Path.DirectorySeparatorChar) + 1, longitud - 4)
                     If (nAct + 1) < 10 Then
                         str = "0" & (nAct + 1).ToString & ":" & str
                     Else

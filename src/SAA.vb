@@ -259,8 +259,8 @@ Partial Public Class SAA
             If Trim(sFileName) = "" Then
                 Me.Text = originalName & " - " & strIdent & msg(16)
             Else
-                strFunc = Mid$(sFileName, InStrRev(sFileName, IO.Path.DirectorySeparatorChar) + 1)
-                strFileName = Mid$(sFileName, InStrRev(sFileName, IO.Path.DirectorySeparatorChar) + 1, Len(strFunc) - 4)
+                strFunc = Mid$(sFileName, InStrRev(Replace(sFileName, "\", IO.Path.DirectorySeparatorChar), IO.Path.DirectorySeparatorChar) + 1)
+                strFileName = Mid$(sFileName, InStrRev(Replace(sFileName, "\", IO.Path.DirectorySeparatorChar), IO.Path.DirectorySeparatorChar) + 1, Len(strFunc) - 4)
                 Me.Text = originalName & " - " & strIdent & strFileName
             End If
         End Set

@@ -137,8 +137,8 @@ Public Class SAB
                 Me.Text = originalName & " - " & strAux & Idiomes.msg(16)
             Else
                 Dim strAux1 As String
-                strAux1 = Mid(sFileName, InStrRev(sFileName, IO.Path.DirectorySeparatorChar) + 1)
-                strAux1 = Mid(sFileName, (InStrRev(sFileName, IO.Path.DirectorySeparatorChar) + 1), Len(strAux1) - 4)
+                strAux1 = Mid(sFileName, InStrRev(Replace(sFileName, "\", IO.Path.DirectorySeparatorChar), IO.Path.DirectorySeparatorChar) + 1)
+                strAux1 = Mid(sFileName, (InStrRev(Replace(sFileName, "\", IO.Path.DirectorySeparatorChar), IO.Path.DirectorySeparatorChar) + 1), Len(strAux1) - 4)
                 Me.Text = originalName & " - " & strAux & strAux1
             End If
         End Set

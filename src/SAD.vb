@@ -125,8 +125,8 @@ Public Class SAD
                 ' Keeps the part after the last backslash, then drops its last four characters,
                 ' which assumes a dot plus a three-letter extension. Example: "C:\cfg\sad1.sad"
                 ' becomes "sad1".
-                tmStr = Mid(sFileName, InStrRev(sFileName, IO.Path.DirectorySeparatorChar) + 1)
-                tmStr = Mid(sFileName, InStrRev(sFileName, IO.Path.DirectorySeparatorChar) + 1, Len(tmStr) - 4)
+                tmStr = Mid(sFileName, InStrRev(Replace(sFileName, "\", IO.Path.DirectorySeparatorChar), IO.Path.DirectorySeparatorChar) + 1)
+                tmStr = Mid(sFileName, InStrRev(Replace(sFileName, "\", IO.Path.DirectorySeparatorChar), IO.Path.DirectorySeparatorChar) + 1, Len(tmStr) - 4)
                 Me.Text = originalName & " - " & nxstr & tmStr
             End If
 

@@ -140,8 +140,8 @@ Partial Public Class SAJ
             If Trim(sFileName) = "" Then
                 Me.Text = originalName & " - " & Aux & msg(16)
             Else
-                sFile = Mid(sFileName, InStrRev(sFileName, IO.Path.DirectorySeparatorChar) + 1)
-                sFile = Mid(sFileName, InStrRev(sFileName, IO.Path.DirectorySeparatorChar) + 1, Len(sFile) - 4)
+                sFile = Mid(sFileName, InStrRev(Replace(sFileName, "\", IO.Path.DirectorySeparatorChar), IO.Path.DirectorySeparatorChar) + 1)
+                sFile = Mid(sFileName, InStrRev(Replace(sFileName, "\", IO.Path.DirectorySeparatorChar), IO.Path.DirectorySeparatorChar) + 1, Len(sFile) - 4)
                 Me.Text = originalName & " - " & Aux & sFile
 
             End If

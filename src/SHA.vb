@@ -206,9 +206,9 @@ Public Class SHA
                 Me.Text = originalName & " - " & IndexForm & msg(16)
             Else
                 '--extreiem el Nom del fitxer--
-                contentNom = Mid(sFileName, InStrRev(sFileName, IO.Path.DirectorySeparatorChar) + 1)
+                contentNom = Mid(sFileName, InStrRev(Replace(sFileName, "\", IO.Path.DirectorySeparatorChar), IO.Path.DirectorySeparatorChar) + 1)
                 'extreiem l extensio del nom del formulari--
-                contentNom = Mid(sFileName, InStrRev(sFileName, IO.Path.DirectorySeparatorChar) + 1, Len(contentNom) - 4)
+                contentNom = Mid(sFileName, InStrRev(Replace(sFileName, "\", IO.Path.DirectorySeparatorChar), IO.Path.DirectorySeparatorChar) + 1, Len(contentNom) - 4)
                 ' contentNom has lost its last four characters, so "C:\cfg\probe.sha" shows as
                 ' "probe". This assumes a dot and a three-letter extension.
                 Me.Text = originalName & " - " & IndexForm & contentNom

@@ -137,8 +137,8 @@ Public Class SHG
             If Trim(sFileName) = "" Then
                 Me.Text = originalName & " - " & strNumNode & msg(16)
             Else
-                auxStr = Mid(sFileName, InStrRev(sFileName, IO.Path.DirectorySeparatorChar) + 1)
-                strTitol = Mid(sFileName, InStrRev(sFileName, IO.Path.DirectorySeparatorChar) + 1, Len(auxStr) - 4)
+                auxStr = Mid(sFileName, InStrRev(Replace(sFileName, "\", IO.Path.DirectorySeparatorChar), IO.Path.DirectorySeparatorChar) + 1)
+                strTitol = Mid(sFileName, InStrRev(Replace(sFileName, "\", IO.Path.DirectorySeparatorChar), IO.Path.DirectorySeparatorChar) + 1, Len(auxStr) - 4)
                 Me.Text = originalName & " - " & strNumNode & strTitol
             End If
         End Set

@@ -135,9 +135,9 @@ Public Class SNI
                 Me.Text = originalName & " - " & num_nodes & msg(16)
             Else
                 ' Captura tot el nom
-                nom_entrant = Mid(sFileName, InStrRev(sFileName, IO.Path.DirectorySeparatorChar) + 1)
+                nom_entrant = Mid(sFileName, InStrRev(Replace(sFileName, "\", IO.Path.DirectorySeparatorChar), IO.Path.DirectorySeparatorChar) + 1)
                 ' captura a partir de la primera "\" buscada en ordre invers el text que interessa
-                nom_entrant = Mid(sFileName, InStrRev(sFileName, IO.Path.DirectorySeparatorChar) + 1, Len(nom_entrant) - 4)
+                nom_entrant = Mid(sFileName, InStrRev(Replace(sFileName, "\", IO.Path.DirectorySeparatorChar), IO.Path.DirectorySeparatorChar) + 1, Len(nom_entrant) - 4)
                 Me.Text = originalName & " - " & num_nodes & nom_entrant
             End If
 

@@ -199,8 +199,8 @@ Public Class SVA
             If Trim(sFileName) = "" Then
                 Me.Text = originalName & " - " & myIntNode & msg(16)
             Else
-                myAuxString = Mid(sFileName, InStrRev(sFileName, IO.Path.DirectorySeparatorChar) + 1)
-                myAuxString = Mid(sFileName, InStrRev(sFileName, IO.Path.DirectorySeparatorChar) + 1, Len(myAuxString) - 4)
+                myAuxString = Mid(sFileName, InStrRev(Replace(sFileName, "\", IO.Path.DirectorySeparatorChar), IO.Path.DirectorySeparatorChar) + 1)
+                myAuxString = Mid(sFileName, InStrRev(Replace(sFileName, "\", IO.Path.DirectorySeparatorChar), IO.Path.DirectorySeparatorChar) + 1, Len(myAuxString) - 4)
                 Me.Text = originalName & " - " & myIntNode & myAuxString
             End If
         End Set

@@ -96,9 +96,9 @@ Public Class SVC
             If Trim(sFileName) = "" Then
                 Me.Text = originalName & " - " & nodeAct & msg(16)
             Else
-                res = Mid(sFileName, InStrRev(sFileName, IO.Path.DirectorySeparatorChar) + 1)
+                res = Mid(sFileName, InStrRev(Replace(sFileName, "\", IO.Path.DirectorySeparatorChar), IO.Path.DirectorySeparatorChar) + 1)
                 ' Mid with length Len(res) - 4 drops the last four characters of the bare name.
-                res = Mid(sFileName, InStrRev(sFileName, IO.Path.DirectorySeparatorChar) + 1, Len(res) - 4)
+                res = Mid(sFileName, InStrRev(Replace(sFileName, "\", IO.Path.DirectorySeparatorChar), IO.Path.DirectorySeparatorChar) + 1, Len(res) - 4)
                 Me.Text = originalName & " - " & nodeAct & res
             End If
         End Set

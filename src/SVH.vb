@@ -229,8 +229,8 @@ Public Class SVH
                 ' and drops its last four characters, so "dir\relay.svh" shows "relay". The name
                 ' needs at least four characters after the backslash, or the length given to Mid
                 ' becomes negative.
-                sRestaTextMostrat = Mid(sFileName, InStrRev(sFileName, "\", -1, CompareMethod.Binary) + 1)
-                sRestaTextMostrat = Mid(sFileName, InStrRev(sFileName, "\", -1, CompareMethod.Binary) + 1, Len(sRestaTextMostrat) - 4)
+                sRestaTextMostrat = Mid(sFileName, InStrRev(Replace(sFileName, "\", IO.Path.DirectorySeparatorChar), IO.Path.DirectorySeparatorChar, -1, CompareMethod.Binary) + 1)
+                sRestaTextMostrat = Mid(sFileName, InStrRev(Replace(sFileName, "\", IO.Path.DirectorySeparatorChar), IO.Path.DirectorySeparatorChar, -1, CompareMethod.Binary) + 1, Len(sRestaTextMostrat) - 4)
                 Me.Text = originalName & " - " & indexNode & sRestaTextMostrat
             End If
         End Set

@@ -106,8 +106,8 @@ Public Class SVI
                 ' The caption is the file name with its path and last four characters removed. For
                 ' example, "C:\cfg\relay.svi" gives "relay.svi" (9 characters), then Mid(..., 9 -
                 ' 4) gives "relay".
-                Dim strCaption As String = Mid(sFileName, InStrRev(sFileName, IO.Path.DirectorySeparatorChar) + 1)
-                strCaption = Mid(sFileName, InStrRev(sFileName, IO.Path.DirectorySeparatorChar) + 1, Len(strCaption) - 4)
+                Dim strCaption As String = Mid(sFileName, InStrRev(Replace(sFileName, "\", IO.Path.DirectorySeparatorChar), IO.Path.DirectorySeparatorChar) + 1)
+                strCaption = Mid(sFileName, InStrRev(Replace(sFileName, "\", IO.Path.DirectorySeparatorChar), IO.Path.DirectorySeparatorChar) + 1, Len(strCaption) - 4)
                 Me.Text = originalName + " - " + auxStrNode + strCaption
             End If
         End Set

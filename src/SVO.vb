@@ -246,8 +246,8 @@ Public Class SVO
                 ' Keeps only the part after the last backslash and drops its last four characters,
                 ' so the name is expected to end in a four-character extension. For example
                 ' "C:\a\set1.abc" gives "set1".
-                tmpString = Mid$(sFileName, InStrRev(sFileName, IO.Path.DirectorySeparatorChar) + 1)
-                tmpString = Mid$(sFileName, InStrRev(sFileName, IO.Path.DirectorySeparatorChar) + 1, Len(tmpString) - 4)
+                tmpString = Mid$(sFileName, InStrRev(Replace(sFileName, "\", IO.Path.DirectorySeparatorChar), IO.Path.DirectorySeparatorChar) + 1)
+                tmpString = Mid$(sFileName, InStrRev(Replace(sFileName, "\", IO.Path.DirectorySeparatorChar), IO.Path.DirectorySeparatorChar) + 1, Len(tmpString) - 4)
                 Me.Text = originalName & " - " + nodeString + tmpString
             End If
 

@@ -314,10 +314,10 @@ Public Class SVP
 			If Trim(sFileName) = "" Then
 				Me.Text = originalName & " - " & idMText & Idiomes.msg(16)
 			Else
-				FileTitle = Mid(sFileName, InStrRev(sFileName, IO.Path.DirectorySeparatorChar) + 1)
+				FileTitle = Mid(sFileName, InStrRev(Replace(sFileName, "\", IO.Path.DirectorySeparatorChar), IO.Path.DirectorySeparatorChar) + 1)
 				' Drops the last four characters, so the name is expected to end in a dot and a
 				' three-letter extension.
-				FileTitle = Mid(sFileName, InStrRev(sFileName, IO.Path.DirectorySeparatorChar) + 1, Len(FileTitle) - 4)
+				FileTitle = Mid(sFileName, InStrRev(Replace(sFileName, "\", IO.Path.DirectorySeparatorChar), IO.Path.DirectorySeparatorChar) + 1, Len(FileTitle) - 4)
 				Me.Text = originalName & " - " & idMText & FileTitle
 			End If
 		End Set

@@ -209,8 +209,8 @@ Public Class SAC
             If Trim(sFileName) = "" Then
                 Me.Text = originalName & " - " & nomFitx & msg(16)
             Else
-                Dim myFileName As String = Mid(sFileName, InStrRev(sFileName, IO.Path.DirectorySeparatorChar) + 1)
-                myFileName = Mid(sFileName, InStrRev(sFileName, IO.Path.DirectorySeparatorChar) + 1, Len(myFileName) - 4)
+                Dim myFileName As String = Mid(sFileName, InStrRev(Replace(sFileName, "\", IO.Path.DirectorySeparatorChar), IO.Path.DirectorySeparatorChar) + 1)
+                myFileName = Mid(sFileName, InStrRev(Replace(sFileName, "\", IO.Path.DirectorySeparatorChar), IO.Path.DirectorySeparatorChar) + 1, Len(myFileName) - 4)
 
                 Me.Text = originalName & " - " & nomFitx & myFileName
             End If

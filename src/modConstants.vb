@@ -44,7 +44,7 @@ Module modConstants
     Friend Const N_MODIF_TROM_SAJ As Integer = 3 'darrer valor validat
     Friend Const N_MODIF_FW_SAJ As Integer = 0   'darrer valor validat
     Friend Const N_MODIF_FW_SVI As Integer = -1 'substituit pel SRI por a RS485
-    Friend Const N_MODIF_FW_SVH As Integer = -1 'substituit pel SRH por a RS485
+    Friend Const N_MODIF_FW_SVH As Integer = 0 'substituit pel SRH por a RS485
     Friend Const N_MODIF_FW_SVC As Integer = -1 'substituit pel SRC por a RS485
     Friend Const N_MODIF_FW_SHA As Integer = -1 'substituit pel SRA por a RS485
     Friend Const N_MODIF_FW_SHG As Integer = -1 'substituit pel SRG por a RS485
@@ -342,7 +342,7 @@ Module modConstants
     Friend vLimitFW_SAB(N_TIPO_DEVICE, M_NUM_GAMES_SAB, N_MODIF_FW_SAB) As String
     ''' <summary>
     ''' N_MODIF_FW_SAC is -1, which gives the last dimension zero length. This table and the SVC,
-    ''' SVI, SVH, SHA and SHG tables below hold no elements, so any read or write into them throws
+    ''' SVI, SHA and SHG tables below hold no elements, so any read or write into them throws
     ''' IndexOutOfRangeException.
     ''' </summary>
     Friend vLimitFW_SAC(N_TIPO_DEVICE, M_NUM_GAMES_SAC, N_MODIF_FW_SAC) As String 'no hi ha cap modificació

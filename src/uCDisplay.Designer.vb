@@ -120,9 +120,9 @@ Partial Class uCDisplay
         '
         Me.LblMag01.Font = New System.Drawing.Font("Verdana", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.LblMag01.ForeColor = System.Drawing.Color.White
-        Me.LblMag01.Location = New System.Drawing.Point(4, 6)
+        Me.LblMag01.Location = New System.Drawing.Point(18, 6)
         Me.LblMag01.Name = "LblMag01"
-        Me.LblMag01.Size = New System.Drawing.Size(200, 28)
+        Me.LblMag01.Size = New System.Drawing.Size(190, 28)
         Me.LblMag01.TabIndex = 0
         Me.LblMag01.Text = "Magnitud"
         Me.LblMag01.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -131,7 +131,7 @@ Partial Class uCDisplay
         '
         Me.TBRL3V12.BackColor = System.Drawing.Color.White
         Me.TBRL3V12.Font = New System.Drawing.Font("Verdana", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.TBRL3V12.Location = New System.Drawing.Point(116, 6)
+        Me.TBRL3V12.Location = New System.Drawing.Point(130, 0)
         Me.TBRL3V12.Name = "TBRL3V12"
         Me.TBRL3V12.ReadOnly = True
         Me.TBRL3V12.Size = New System.Drawing.Size(56, 21)
@@ -145,7 +145,7 @@ Partial Class uCDisplay
         '
         Me.TBRL3V23.BackColor = System.Drawing.Color.White
         Me.TBRL3V23.Font = New System.Drawing.Font("Verdana", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.TBRL3V23.Location = New System.Drawing.Point(174, 6)
+        Me.TBRL3V23.Location = New System.Drawing.Point(186, 0)
         Me.TBRL3V23.Name = "TBRL3V23"
         Me.TBRL3V23.ReadOnly = True
         Me.TBRL3V23.Size = New System.Drawing.Size(56, 21)
@@ -159,7 +159,7 @@ Partial Class uCDisplay
         '
         Me.TBRL3V13.BackColor = System.Drawing.Color.White
         Me.TBRL3V13.Font = New System.Drawing.Font("Verdana", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.TBRL3V13.Location = New System.Drawing.Point(232, 6)
+        Me.TBRL3V13.Location = New System.Drawing.Point(242, 0)
         Me.TBRL3V13.Name = "TBRL3V13"
         Me.TBRL3V13.ReadOnly = True
         Me.TBRL3V13.Size = New System.Drawing.Size(56, 21)
@@ -188,14 +188,14 @@ Partial Class uCDisplay
         Me.LblUnit01.ForeColor = System.Drawing.Color.White
         Me.LblUnit01.Location = New System.Drawing.Point(294, 6)
         Me.LblUnit01.Name = "LblUnit01"
-        Me.LblUnit01.Size = New System.Drawing.Size(76, 28)
+        Me.LblUnit01.Size = New System.Drawing.Size(100, 28)
         Me.LblUnit01.TabIndex = 5
         Me.LblUnit01.Text = ""
         Me.LblUnit01.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'CBAdd2LogVal01
         '
-        Me.CBAdd2LogVal01.Location = New System.Drawing.Point(376, 12)
+        Me.CBAdd2LogVal01.Location = New System.Drawing.Point(2, 12)
         Me.CBAdd2LogVal01.Name = "CBAdd2LogVal01"
         Me.CBAdd2LogVal01.Size = New System.Drawing.Size(16, 16)
         Me.CBAdd2LogVal01.TabIndex = 6
@@ -213,9 +213,9 @@ Partial Class uCDisplay
         '
         Me.LblMag02.Font = New System.Drawing.Font("Verdana", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.LblMag02.ForeColor = System.Drawing.Color.White
-        Me.LblMag02.Location = New System.Drawing.Point(4, 6)
+        Me.LblMag02.Location = New System.Drawing.Point(18, 6)
         Me.LblMag02.Name = "LblMag02"
-        Me.LblMag02.Size = New System.Drawing.Size(200, 28)
+        Me.LblMag02.Size = New System.Drawing.Size(190, 28)
         Me.LblMag02.TabIndex = 0
         Me.LblMag02.Text = "Magnitud"
         Me.LblMag02.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -224,7 +224,7 @@ Partial Class uCDisplay
         '
         Me.TBRL2V12.BackColor = System.Drawing.Color.White
         Me.TBRL2V12.Font = New System.Drawing.Font("Verdana", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.TBRL2V12.Location = New System.Drawing.Point(116, 6)
+        Me.TBRL2V12.Location = New System.Drawing.Point(130, 0)
         Me.TBRL2V12.Name = "TBRL2V12"
         Me.TBRL2V12.ReadOnly = True
         Me.TBRL2V12.Size = New System.Drawing.Size(56, 21)
@@ -238,7 +238,7 @@ Partial Class uCDisplay
         '
         Me.TBRL2V23.BackColor = System.Drawing.Color.White
         Me.TBRL2V23.Font = New System.Drawing.Font("Verdana", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.TBRL2V23.Location = New System.Drawing.Point(174, 6)
+        Me.TBRL2V23.Location = New System.Drawing.Point(186, 0)
         Me.TBRL2V23.Name = "TBRL2V23"
         Me.TBRL2V23.ReadOnly = True
         Me.TBRL2V23.Size = New System.Drawing.Size(56, 21)
@@ -252,7 +252,7 @@ Partial Class uCDisplay
         '
         Me.TBRL2V13.BackColor = System.Drawing.Color.White
         Me.TBRL2V13.Font = New System.Drawing.Font("Verdana", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.TBRL2V13.Location = New System.Drawing.Point(232, 6)
+        Me.TBRL2V13.Location = New System.Drawing.Point(242, 0)
         Me.TBRL2V13.Name = "TBRL2V13"
         Me.TBRL2V13.ReadOnly = True
         Me.TBRL2V13.Size = New System.Drawing.Size(56, 21)
@@ -281,14 +281,14 @@ Partial Class uCDisplay
         Me.LblUnit02.ForeColor = System.Drawing.Color.White
         Me.LblUnit02.Location = New System.Drawing.Point(294, 6)
         Me.LblUnit02.Name = "LblUnit02"
-        Me.LblUnit02.Size = New System.Drawing.Size(76, 28)
+        Me.LblUnit02.Size = New System.Drawing.Size(100, 28)
         Me.LblUnit02.TabIndex = 5
         Me.LblUnit02.Text = ""
         Me.LblUnit02.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'CBAdd2LogVal02
         '
-        Me.CBAdd2LogVal02.Location = New System.Drawing.Point(376, 12)
+        Me.CBAdd2LogVal02.Location = New System.Drawing.Point(2, 12)
         Me.CBAdd2LogVal02.Name = "CBAdd2LogVal02"
         Me.CBAdd2LogVal02.Size = New System.Drawing.Size(16, 16)
         Me.CBAdd2LogVal02.TabIndex = 6
@@ -306,9 +306,9 @@ Partial Class uCDisplay
         '
         Me.LblMag03.Font = New System.Drawing.Font("Verdana", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.LblMag03.ForeColor = System.Drawing.Color.White
-        Me.LblMag03.Location = New System.Drawing.Point(4, 6)
+        Me.LblMag03.Location = New System.Drawing.Point(18, 6)
         Me.LblMag03.Name = "LblMag03"
-        Me.LblMag03.Size = New System.Drawing.Size(200, 28)
+        Me.LblMag03.Size = New System.Drawing.Size(190, 28)
         Me.LblMag03.TabIndex = 0
         Me.LblMag03.Text = "Magnitud"
         Me.LblMag03.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -317,7 +317,7 @@ Partial Class uCDisplay
         '
         Me.TBRL1V12.BackColor = System.Drawing.Color.White
         Me.TBRL1V12.Font = New System.Drawing.Font("Verdana", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.TBRL1V12.Location = New System.Drawing.Point(116, 6)
+        Me.TBRL1V12.Location = New System.Drawing.Point(130, 0)
         Me.TBRL1V12.Name = "TBRL1V12"
         Me.TBRL1V12.ReadOnly = True
         Me.TBRL1V12.Size = New System.Drawing.Size(56, 21)
@@ -331,7 +331,7 @@ Partial Class uCDisplay
         '
         Me.TBRL1V23.BackColor = System.Drawing.Color.White
         Me.TBRL1V23.Font = New System.Drawing.Font("Verdana", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.TBRL1V23.Location = New System.Drawing.Point(174, 6)
+        Me.TBRL1V23.Location = New System.Drawing.Point(186, 0)
         Me.TBRL1V23.Name = "TBRL1V23"
         Me.TBRL1V23.ReadOnly = True
         Me.TBRL1V23.Size = New System.Drawing.Size(56, 21)
@@ -345,7 +345,7 @@ Partial Class uCDisplay
         '
         Me.TBRL1V13.BackColor = System.Drawing.Color.White
         Me.TBRL1V13.Font = New System.Drawing.Font("Verdana", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.TBRL1V13.Location = New System.Drawing.Point(232, 6)
+        Me.TBRL1V13.Location = New System.Drawing.Point(242, 0)
         Me.TBRL1V13.Name = "TBRL1V13"
         Me.TBRL1V13.ReadOnly = True
         Me.TBRL1V13.Size = New System.Drawing.Size(56, 21)
@@ -374,14 +374,14 @@ Partial Class uCDisplay
         Me.LblUnit03.ForeColor = System.Drawing.Color.White
         Me.LblUnit03.Location = New System.Drawing.Point(294, 6)
         Me.LblUnit03.Name = "LblUnit03"
-        Me.LblUnit03.Size = New System.Drawing.Size(76, 28)
+        Me.LblUnit03.Size = New System.Drawing.Size(100, 28)
         Me.LblUnit03.TabIndex = 5
         Me.LblUnit03.Text = ""
         Me.LblUnit03.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'CBAdd2LogVal03
         '
-        Me.CBAdd2LogVal03.Location = New System.Drawing.Point(376, 12)
+        Me.CBAdd2LogVal03.Location = New System.Drawing.Point(2, 12)
         Me.CBAdd2LogVal03.Name = "CBAdd2LogVal03"
         Me.CBAdd2LogVal03.Size = New System.Drawing.Size(16, 16)
         Me.CBAdd2LogVal03.TabIndex = 6
@@ -399,9 +399,9 @@ Partial Class uCDisplay
         '
         Me.LblMag04.Font = New System.Drawing.Font("Verdana", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.LblMag04.ForeColor = System.Drawing.Color.White
-        Me.LblMag04.Location = New System.Drawing.Point(4, 6)
+        Me.LblMag04.Location = New System.Drawing.Point(18, 6)
         Me.LblMag04.Name = "LblMag04"
-        Me.LblMag04.Size = New System.Drawing.Size(200, 28)
+        Me.LblMag04.Size = New System.Drawing.Size(190, 28)
         Me.LblMag04.TabIndex = 0
         Me.LblMag04.Text = "Magnitud"
         Me.LblMag04.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -410,7 +410,7 @@ Partial Class uCDisplay
         '
         Me.TBRL3V1N.BackColor = System.Drawing.Color.White
         Me.TBRL3V1N.Font = New System.Drawing.Font("Verdana", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.TBRL3V1N.Location = New System.Drawing.Point(116, 6)
+        Me.TBRL3V1N.Location = New System.Drawing.Point(130, 0)
         Me.TBRL3V1N.Name = "TBRL3V1N"
         Me.TBRL3V1N.ReadOnly = True
         Me.TBRL3V1N.Size = New System.Drawing.Size(56, 21)
@@ -424,7 +424,7 @@ Partial Class uCDisplay
         '
         Me.TBRL3V2N.BackColor = System.Drawing.Color.White
         Me.TBRL3V2N.Font = New System.Drawing.Font("Verdana", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.TBRL3V2N.Location = New System.Drawing.Point(174, 6)
+        Me.TBRL3V2N.Location = New System.Drawing.Point(186, 0)
         Me.TBRL3V2N.Name = "TBRL3V2N"
         Me.TBRL3V2N.ReadOnly = True
         Me.TBRL3V2N.Size = New System.Drawing.Size(56, 21)
@@ -438,7 +438,7 @@ Partial Class uCDisplay
         '
         Me.TBRL3V3N.BackColor = System.Drawing.Color.White
         Me.TBRL3V3N.Font = New System.Drawing.Font("Verdana", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.TBRL3V3N.Location = New System.Drawing.Point(232, 6)
+        Me.TBRL3V3N.Location = New System.Drawing.Point(242, 0)
         Me.TBRL3V3N.Name = "TBRL3V3N"
         Me.TBRL3V3N.ReadOnly = True
         Me.TBRL3V3N.Size = New System.Drawing.Size(56, 21)
@@ -467,14 +467,14 @@ Partial Class uCDisplay
         Me.LblUnit04.ForeColor = System.Drawing.Color.White
         Me.LblUnit04.Location = New System.Drawing.Point(294, 6)
         Me.LblUnit04.Name = "LblUnit04"
-        Me.LblUnit04.Size = New System.Drawing.Size(76, 28)
+        Me.LblUnit04.Size = New System.Drawing.Size(100, 28)
         Me.LblUnit04.TabIndex = 5
         Me.LblUnit04.Text = ""
         Me.LblUnit04.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'CBAdd2LogVal04
         '
-        Me.CBAdd2LogVal04.Location = New System.Drawing.Point(376, 12)
+        Me.CBAdd2LogVal04.Location = New System.Drawing.Point(2, 12)
         Me.CBAdd2LogVal04.Name = "CBAdd2LogVal04"
         Me.CBAdd2LogVal04.Size = New System.Drawing.Size(16, 16)
         Me.CBAdd2LogVal04.TabIndex = 6
@@ -492,9 +492,9 @@ Partial Class uCDisplay
         '
         Me.LblMag05.Font = New System.Drawing.Font("Verdana", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.LblMag05.ForeColor = System.Drawing.Color.White
-        Me.LblMag05.Location = New System.Drawing.Point(4, 6)
+        Me.LblMag05.Location = New System.Drawing.Point(18, 6)
         Me.LblMag05.Name = "LblMag05"
-        Me.LblMag05.Size = New System.Drawing.Size(200, 28)
+        Me.LblMag05.Size = New System.Drawing.Size(190, 28)
         Me.LblMag05.TabIndex = 0
         Me.LblMag05.Text = "Magnitud"
         Me.LblMag05.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -503,7 +503,7 @@ Partial Class uCDisplay
         '
         Me.TBRL2V1N.BackColor = System.Drawing.Color.White
         Me.TBRL2V1N.Font = New System.Drawing.Font("Verdana", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.TBRL2V1N.Location = New System.Drawing.Point(116, 6)
+        Me.TBRL2V1N.Location = New System.Drawing.Point(130, 0)
         Me.TBRL2V1N.Name = "TBRL2V1N"
         Me.TBRL2V1N.ReadOnly = True
         Me.TBRL2V1N.Size = New System.Drawing.Size(56, 21)
@@ -517,7 +517,7 @@ Partial Class uCDisplay
         '
         Me.TBRL2V2N.BackColor = System.Drawing.Color.White
         Me.TBRL2V2N.Font = New System.Drawing.Font("Verdana", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.TBRL2V2N.Location = New System.Drawing.Point(174, 6)
+        Me.TBRL2V2N.Location = New System.Drawing.Point(186, 0)
         Me.TBRL2V2N.Name = "TBRL2V2N"
         Me.TBRL2V2N.ReadOnly = True
         Me.TBRL2V2N.Size = New System.Drawing.Size(56, 21)
@@ -531,7 +531,7 @@ Partial Class uCDisplay
         '
         Me.TBRL2V3N.BackColor = System.Drawing.Color.White
         Me.TBRL2V3N.Font = New System.Drawing.Font("Verdana", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.TBRL2V3N.Location = New System.Drawing.Point(232, 6)
+        Me.TBRL2V3N.Location = New System.Drawing.Point(242, 0)
         Me.TBRL2V3N.Name = "TBRL2V3N"
         Me.TBRL2V3N.ReadOnly = True
         Me.TBRL2V3N.Size = New System.Drawing.Size(56, 21)
@@ -560,14 +560,14 @@ Partial Class uCDisplay
         Me.LblUnit05.ForeColor = System.Drawing.Color.White
         Me.LblUnit05.Location = New System.Drawing.Point(294, 6)
         Me.LblUnit05.Name = "LblUnit05"
-        Me.LblUnit05.Size = New System.Drawing.Size(76, 28)
+        Me.LblUnit05.Size = New System.Drawing.Size(100, 28)
         Me.LblUnit05.TabIndex = 5
         Me.LblUnit05.Text = ""
         Me.LblUnit05.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'CBAdd2LogVal05
         '
-        Me.CBAdd2LogVal05.Location = New System.Drawing.Point(376, 12)
+        Me.CBAdd2LogVal05.Location = New System.Drawing.Point(2, 12)
         Me.CBAdd2LogVal05.Name = "CBAdd2LogVal05"
         Me.CBAdd2LogVal05.Size = New System.Drawing.Size(16, 16)
         Me.CBAdd2LogVal05.TabIndex = 6
@@ -585,9 +585,9 @@ Partial Class uCDisplay
         '
         Me.LblMag06.Font = New System.Drawing.Font("Verdana", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.LblMag06.ForeColor = System.Drawing.Color.White
-        Me.LblMag06.Location = New System.Drawing.Point(4, 6)
+        Me.LblMag06.Location = New System.Drawing.Point(18, 6)
         Me.LblMag06.Name = "LblMag06"
-        Me.LblMag06.Size = New System.Drawing.Size(200, 28)
+        Me.LblMag06.Size = New System.Drawing.Size(190, 28)
         Me.LblMag06.TabIndex = 0
         Me.LblMag06.Text = "Magnitud"
         Me.LblMag06.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -596,7 +596,7 @@ Partial Class uCDisplay
         '
         Me.TBRL1V1N.BackColor = System.Drawing.Color.White
         Me.TBRL1V1N.Font = New System.Drawing.Font("Verdana", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.TBRL1V1N.Location = New System.Drawing.Point(116, 6)
+        Me.TBRL1V1N.Location = New System.Drawing.Point(130, 0)
         Me.TBRL1V1N.Name = "TBRL1V1N"
         Me.TBRL1V1N.ReadOnly = True
         Me.TBRL1V1N.Size = New System.Drawing.Size(56, 21)
@@ -610,7 +610,7 @@ Partial Class uCDisplay
         '
         Me.TBRL1V2N.BackColor = System.Drawing.Color.White
         Me.TBRL1V2N.Font = New System.Drawing.Font("Verdana", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.TBRL1V2N.Location = New System.Drawing.Point(174, 6)
+        Me.TBRL1V2N.Location = New System.Drawing.Point(186, 0)
         Me.TBRL1V2N.Name = "TBRL1V2N"
         Me.TBRL1V2N.ReadOnly = True
         Me.TBRL1V2N.Size = New System.Drawing.Size(56, 21)
@@ -624,7 +624,7 @@ Partial Class uCDisplay
         '
         Me.TBRL1V3N.BackColor = System.Drawing.Color.White
         Me.TBRL1V3N.Font = New System.Drawing.Font("Verdana", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.TBRL1V3N.Location = New System.Drawing.Point(232, 6)
+        Me.TBRL1V3N.Location = New System.Drawing.Point(242, 0)
         Me.TBRL1V3N.Name = "TBRL1V3N"
         Me.TBRL1V3N.ReadOnly = True
         Me.TBRL1V3N.Size = New System.Drawing.Size(56, 21)
@@ -653,14 +653,14 @@ Partial Class uCDisplay
         Me.LblUnit06.ForeColor = System.Drawing.Color.White
         Me.LblUnit06.Location = New System.Drawing.Point(294, 6)
         Me.LblUnit06.Name = "LblUnit06"
-        Me.LblUnit06.Size = New System.Drawing.Size(76, 28)
+        Me.LblUnit06.Size = New System.Drawing.Size(100, 28)
         Me.LblUnit06.TabIndex = 5
         Me.LblUnit06.Text = ""
         Me.LblUnit06.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'CBAdd2LogVal06
         '
-        Me.CBAdd2LogVal06.Location = New System.Drawing.Point(376, 12)
+        Me.CBAdd2LogVal06.Location = New System.Drawing.Point(2, 12)
         Me.CBAdd2LogVal06.Name = "CBAdd2LogVal06"
         Me.CBAdd2LogVal06.Size = New System.Drawing.Size(16, 16)
         Me.CBAdd2LogVal06.TabIndex = 6
@@ -678,9 +678,9 @@ Partial Class uCDisplay
         '
         Me.LblMag07.Font = New System.Drawing.Font("Verdana", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.LblMag07.ForeColor = System.Drawing.Color.White
-        Me.LblMag07.Location = New System.Drawing.Point(4, 6)
+        Me.LblMag07.Location = New System.Drawing.Point(18, 6)
         Me.LblMag07.Name = "LblMag07"
-        Me.LblMag07.Size = New System.Drawing.Size(200, 28)
+        Me.LblMag07.Size = New System.Drawing.Size(190, 28)
         Me.LblMag07.TabIndex = 0
         Me.LblMag07.Text = "Magnitud"
         Me.LblMag07.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -704,14 +704,14 @@ Partial Class uCDisplay
         Me.LblUnit07.ForeColor = System.Drawing.Color.White
         Me.LblUnit07.Location = New System.Drawing.Point(294, 6)
         Me.LblUnit07.Name = "LblUnit07"
-        Me.LblUnit07.Size = New System.Drawing.Size(76, 28)
+        Me.LblUnit07.Size = New System.Drawing.Size(100, 28)
         Me.LblUnit07.TabIndex = 5
         Me.LblUnit07.Text = ""
         Me.LblUnit07.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'CBAdd2LogVal07
         '
-        Me.CBAdd2LogVal07.Location = New System.Drawing.Point(376, 12)
+        Me.CBAdd2LogVal07.Location = New System.Drawing.Point(2, 12)
         Me.CBAdd2LogVal07.Name = "CBAdd2LogVal07"
         Me.CBAdd2LogVal07.Size = New System.Drawing.Size(16, 16)
         Me.CBAdd2LogVal07.TabIndex = 6
@@ -729,9 +729,9 @@ Partial Class uCDisplay
         '
         Me.LblMag08.Font = New System.Drawing.Font("Verdana", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.LblMag08.ForeColor = System.Drawing.Color.White
-        Me.LblMag08.Location = New System.Drawing.Point(4, 6)
+        Me.LblMag08.Location = New System.Drawing.Point(18, 6)
         Me.LblMag08.Name = "LblMag08"
-        Me.LblMag08.Size = New System.Drawing.Size(200, 28)
+        Me.LblMag08.Size = New System.Drawing.Size(190, 28)
         Me.LblMag08.TabIndex = 0
         Me.LblMag08.Text = "Magnitud"
         Me.LblMag08.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -755,14 +755,14 @@ Partial Class uCDisplay
         Me.LblUnit08.ForeColor = System.Drawing.Color.White
         Me.LblUnit08.Location = New System.Drawing.Point(294, 6)
         Me.LblUnit08.Name = "LblUnit08"
-        Me.LblUnit08.Size = New System.Drawing.Size(76, 28)
+        Me.LblUnit08.Size = New System.Drawing.Size(100, 28)
         Me.LblUnit08.TabIndex = 5
         Me.LblUnit08.Text = ""
         Me.LblUnit08.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'CBAdd2LogVal08
         '
-        Me.CBAdd2LogVal08.Location = New System.Drawing.Point(376, 12)
+        Me.CBAdd2LogVal08.Location = New System.Drawing.Point(2, 12)
         Me.CBAdd2LogVal08.Name = "CBAdd2LogVal08"
         Me.CBAdd2LogVal08.Size = New System.Drawing.Size(16, 16)
         Me.CBAdd2LogVal08.TabIndex = 6
@@ -780,9 +780,9 @@ Partial Class uCDisplay
         '
         Me.LblMag09.Font = New System.Drawing.Font("Verdana", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.LblMag09.ForeColor = System.Drawing.Color.White
-        Me.LblMag09.Location = New System.Drawing.Point(4, 6)
+        Me.LblMag09.Location = New System.Drawing.Point(18, 6)
         Me.LblMag09.Name = "LblMag09"
-        Me.LblMag09.Size = New System.Drawing.Size(200, 28)
+        Me.LblMag09.Size = New System.Drawing.Size(190, 28)
         Me.LblMag09.TabIndex = 0
         Me.LblMag09.Text = "Magnitud"
         Me.LblMag09.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -806,14 +806,14 @@ Partial Class uCDisplay
         Me.LblUnit09.ForeColor = System.Drawing.Color.White
         Me.LblUnit09.Location = New System.Drawing.Point(294, 6)
         Me.LblUnit09.Name = "LblUnit09"
-        Me.LblUnit09.Size = New System.Drawing.Size(76, 28)
+        Me.LblUnit09.Size = New System.Drawing.Size(100, 28)
         Me.LblUnit09.TabIndex = 5
         Me.LblUnit09.Text = ""
         Me.LblUnit09.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'CBAdd2LogVal09
         '
-        Me.CBAdd2LogVal09.Location = New System.Drawing.Point(376, 12)
+        Me.CBAdd2LogVal09.Location = New System.Drawing.Point(2, 12)
         Me.CBAdd2LogVal09.Name = "CBAdd2LogVal09"
         Me.CBAdd2LogVal09.Size = New System.Drawing.Size(16, 16)
         Me.CBAdd2LogVal09.TabIndex = 6
@@ -831,9 +831,9 @@ Partial Class uCDisplay
         '
         Me.LblMag10.Font = New System.Drawing.Font("Verdana", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.LblMag10.ForeColor = System.Drawing.Color.White
-        Me.LblMag10.Location = New System.Drawing.Point(4, 6)
+        Me.LblMag10.Location = New System.Drawing.Point(18, 6)
         Me.LblMag10.Name = "LblMag10"
-        Me.LblMag10.Size = New System.Drawing.Size(200, 28)
+        Me.LblMag10.Size = New System.Drawing.Size(190, 28)
         Me.LblMag10.TabIndex = 0
         Me.LblMag10.Text = "Magnitud"
         Me.LblMag10.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -857,14 +857,14 @@ Partial Class uCDisplay
         Me.LblUnit10.ForeColor = System.Drawing.Color.White
         Me.LblUnit10.Location = New System.Drawing.Point(294, 6)
         Me.LblUnit10.Name = "LblUnit10"
-        Me.LblUnit10.Size = New System.Drawing.Size(76, 28)
+        Me.LblUnit10.Size = New System.Drawing.Size(100, 28)
         Me.LblUnit10.TabIndex = 5
         Me.LblUnit10.Text = ""
         Me.LblUnit10.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'CBAdd2LogVal10
         '
-        Me.CBAdd2LogVal10.Location = New System.Drawing.Point(376, 12)
+        Me.CBAdd2LogVal10.Location = New System.Drawing.Point(2, 12)
         Me.CBAdd2LogVal10.Name = "CBAdd2LogVal10"
         Me.CBAdd2LogVal10.Size = New System.Drawing.Size(16, 16)
         Me.CBAdd2LogVal10.TabIndex = 6
@@ -878,7 +878,7 @@ Partial Class uCDisplay
         Me.BtnPooling.ImageList = Me.iListuCDisplay
         Me.BtnPooling.Location = New System.Drawing.Point(4, 428)
         Me.BtnPooling.Name = "BtnPooling"
-        Me.BtnPooling.Size = New System.Drawing.Size(120, 40)
+        Me.BtnPooling.Size = New System.Drawing.Size(110, 40)
         Me.BtnPooling.TabIndex = 10
         Me.BtnPooling.Text = "Continuo"
         Me.BtnPooling.UseVisualStyleBackColor = True
@@ -894,9 +894,9 @@ Partial Class uCDisplay
         Me.LblRL1.BackColor = System.Drawing.Color.Silver
         Me.LblRL1.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.LblRL1.Font = New System.Drawing.Font("Verdana", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.LblRL1.Location = New System.Drawing.Point(140, 436)
+        Me.LblRL1.Location = New System.Drawing.Point(126, 436)
         Me.LblRL1.Name = "LblRL1"
-        Me.LblRL1.Size = New System.Drawing.Size(80, 24)
+        Me.LblRL1.Size = New System.Drawing.Size(64, 24)
         Me.LblRL1.TabIndex = 11
         Me.LblRL1.Text = "RELÉ1"
         Me.LblRL1.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
@@ -906,9 +906,9 @@ Partial Class uCDisplay
         Me.LblRL2.BackColor = System.Drawing.Color.Silver
         Me.LblRL2.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.LblRL2.Font = New System.Drawing.Font("Verdana", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.LblRL2.Location = New System.Drawing.Point(226, 436)
+        Me.LblRL2.Location = New System.Drawing.Point(196, 436)
         Me.LblRL2.Name = "LblRL2"
-        Me.LblRL2.Size = New System.Drawing.Size(80, 24)
+        Me.LblRL2.Size = New System.Drawing.Size(64, 24)
         Me.LblRL2.TabIndex = 12
         Me.LblRL2.Text = "RELÉ2"
         Me.LblRL2.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
@@ -918,9 +918,9 @@ Partial Class uCDisplay
         Me.LblRL3.BackColor = System.Drawing.Color.Silver
         Me.LblRL3.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.LblRL3.Font = New System.Drawing.Font("Verdana", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.LblRL3.Location = New System.Drawing.Point(312, 436)
+        Me.LblRL3.Location = New System.Drawing.Point(266, 436)
         Me.LblRL3.Name = "LblRL3"
-        Me.LblRL3.Size = New System.Drawing.Size(80, 24)
+        Me.LblRL3.Size = New System.Drawing.Size(64, 24)
         Me.LblRL3.TabIndex = 13
         Me.LblRL3.Text = "RELÉ3"
         Me.LblRL3.TextAlign = System.Drawing.ContentAlignment.MiddleCenter

@@ -90,7 +90,6 @@ Partial Class uCLog
         Me.nUpDownTime.Name = "nUpDownTime"
         Me.nUpDownTime.Size = New System.Drawing.Size(48, 21)
         Me.nUpDownTime.TabIndex = 2
-        Me.nUpDownTime.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         Me.nUpDownTime.Value = New Decimal(New Integer() {5, 0, 0, 0})
         '
         'UpDownTimeUnit

@@ -1908,7 +1908,7 @@ Public Class uCLog
                 ' posiBarrInvertida) keeps the folder with its trailing backslash. For example,
                 ' "C:\Logs\a.txt" gives 8 and "C:\Logs\". The folder stored below therefore also
                 ' ends in a backslash.
-                posiBarrInvertida = InStrRev(logFile, IO.Path.DirectorySeparatorChar)
+                posiBarrInvertida = InStrRev(Replace(logFile, "\", IO.Path.DirectorySeparatorChar), IO.Path.DirectorySeparatorChar)
 
                 ' The folder is compared, ignoring case, with the folder remembered for this
                 ' device type. A match skips the question, so both strings must keep the same

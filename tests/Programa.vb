@@ -103,4 +103,20 @@ Public Module Programa
         Dim dgt As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "config", plantilla)
         Return node & " """ & Path.GetFullPath(dgt) & """ " & longLog
     End Function
+
+    ' Starts the stand-in line with one relay at node 0 and opens its form through Communication/Search devices.
+    Public Function BuscaRele(Of T As Form)(ByVal plantilla As String, ByVal longLog As Integer, ByRef bus As Process) As T
+        bus = Linia(Rele(0, plantilla, longLog))
+        Comença(Sub() fPrincipal.cercarAparells())
+        Dim f As T = Dialeg(Of T)()
+        Espera(Function() Not withinProgressBarProces)
+        Return f
+    End Function
+
+    ' Closes every device form without saving.
+    Public Sub TancaTot()
+        Comença(Sub() closeMdiWindows(3))
+        Missatge(DialogResult.No)
+        Espera(Function() fPrincipal.MdiChildren.Length = 0)
+    End Sub
 End Module

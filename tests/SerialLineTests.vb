@@ -4,16 +4,12 @@ Public Class SerialLineTests
     <Fact>
     Public Sub SearchFindsTheRelay()
         Arrenca()
-        Dim bus As Process = Linia(Rele(0, "SVA93A0vv230_Prg0.dgt", 8))
+        Dim bus As Process = Nothing
         Try
-            Comença(Sub() fPrincipal.cercarAparells())
-            Dim f As SVA = Dialeg(Of SVA)()
-            Espera(Function() Not fPrincipal.PanelBusquedaAparells.Visible)
+            Dim f As SVA = BuscaRele(Of SVA)("SVA93A0vv230_Prg0.dgt", 8, bus)
             Assert.Equal(MODEL_RELE, Fes(Function() f.LblModel.Text))
             Assert.Equal("01:" & MODEL_RELE, Fes(Function() fPrincipal.ArbreDevices.Nodes(0).Text))
-            Comença(Sub() closeMdiWindows(3))
-            Missatge(DialogResult.No)
-            Espera(Function() fPrincipal.MdiChildren.Length = 0)
+            TancaTot()
         Finally
             bus.Kill()
         End Try

@@ -1,0 +1,46 @@
+Public Class DeviceFormTests
+    ' Receives the relay's settings again through the form's menu and gives the relay's state after it.
+    Private Shared Function Rep(Of T As Form)(ByVal plantilla As String, ByVal longLog As Integer, ByVal menu As Func(Of T, MenuItem)) As Integer
+        Dim bus As Process = Nothing
+        Try
+            Dim f As T = BuscaRele(Of T)(plantilla, longLog, bus)
+            Fes(Sub() fSalvat(0) = True)
+            Comença(Sub() menu(f).PerformClick())
+            Espera(Function() fPresent(0) <> EN_LINEA)
+            Return Fes(Function() CInt(fPresent(0)))
+        Finally
+            TancaTot()
+            bus.Kill()
+        End Try
+    End Function
+
+    <Fact>
+    Public Sub SvhAndSvpReceiveLikeSva()
+        Arrenca()
+        Assert.Equal(EN_LINEA_COMM_RELOADED, Rep(Of SVA)("SVA93A0vv230_Prg0.dgt", 8, Function(f) f.MnuRecuperarAparell))
+        Assert.Equal(CInt(estats.smOffLine), Rep(Of SVH)("SVH93A0vv500_Prg0.dgt", 8, Function(f) f.MnuRecuperarAparell))
+        Assert.Equal(CInt(General.enumEstatD.fitxerNouDispositiu), Rep(Of SVP)("SVP93A0vv400_Prg0.dgt", 21, Function(f) f.MnuRecuperarAparell))
+    End Sub
+
+    <Fact>
+    Public Sub SacRefusesAnOffsetOutOfRange()
+        Arrenca()
+        Dim bus As Process = Nothing
+        Try
+            Dim f As SAC = BuscaRele(Of SAC)("SAC93A0vvV10_Prg0.dgt", 10, bus)
+            Fes(Sub()
+                    f.MnuModData.PerformClick()
+                    f.UCInfoGral.TBInf2.Text = "10000"
+                End Sub)
+            Comença(Sub() f.MnuAplicaCanvis.PerformClick())
+            Dim errors As ShowErrorsEdicio = Dialeg(Of ShowErrorsEdicio)()
+            Fes(Sub() errors.Close())
+            Assert.Equal(Drawing.Color.Red, Fes(Function() f.UCInfoGral.TBInf2.BackColor))
+            Assert.True(Fes(Function() f.MnuAplicaCanvis.Enabled))
+            Fes(Sub() f.MnuCancelaCanvis.PerformClick())
+        Finally
+            TancaTot()
+            bus.Kill()
+        End Try
+    End Sub
+End Class
