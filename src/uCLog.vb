@@ -2339,15 +2339,15 @@ Obrir_fitxer_log:
     Private Sub UpDownTimeUnit_SelectedItemChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles UpDownTimeUnit.SelectedItemChanged
         Select Case UpDownTimeUnit.SelectedItem
 
-            Case "s"
+            Case "S"
 
                 nUpDownTime.Maximum = 59
 
-            Case "m"
+            Case "M"
 
                 nUpDownTime.Maximum = 59
 
-            Case "h"
+            Case "H"
 
                 ' El valor de l'Updown s'inicialitza al punt mig de l'
                 ' interval possible. Si isem per al interval de les hores el
