@@ -1,0 +1,58 @@
+Public Class DisplayTests
+    ' Opens the stand-in relay's SVA form on its Log tab, once the reading the tab takes is done.
+    Private Shared Function LogSva(ByRef bus As Process) As SVA
+        Dim f As SVA = BuscaRele(Of SVA)("SVA93A0vv230_Prg0.dgt", 8, bus)
+        Fes(Sub() f.TabControl.SelectedTab = f.TPLog)
+        Espera(Function() fPrincipal.ArbreDevices.Enabled)
+        Return f
+    End Function
+
+    <Fact>
+    Public Sub PollingStartsAndStopsWithItsButton()
+        Arrenca()
+        Dim bus As Process = Nothing
+        Try
+            Dim f As SVA = LogSva(bus)
+            Dim primera As String = Fes(Function() f.UCDisplay.TBVal01.Text)
+            Assert.True(Fes(Function()
+                                f.UCDisplay.BtnPooling.PerformClick()
+                                Return modePooling AndAlso fPrincipal.TmrPool.Enabled AndAlso f.UCDisplay.BtnPooling.ImageIndex = 1
+                            End Function))
+            Espera(Function() f.UCDisplay.TBVal01.Text <> primera AndAlso f.TPLog.Text.Contains(">"))
+            Assert.True(Fes(Function()
+                                f.UCDisplay.BtnPooling.PerformClick()
+                                Return Not modePooling AndAlso f.UCDisplay.BtnPooling.ImageIndex = 0
+                            End Function))
+            Espera(Function() fPrincipal.ArbreDevices.Enabled AndAlso Not f.TPLog.Text.Contains(">"))
+            Assert.False(Fes(Function() fPrincipal.TmrPool.Enabled))
+        Finally
+            TancaTot()
+            bus.Kill()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub LogNeedsATickedReading()
+        Arrenca()
+        Dim bus As Process = Nothing
+        Try
+            Dim f As SVA = LogSva(bus)
+            Fes(Sub()
+                    f.UCDisplay.CBAdd2LogVal01.Checked = True
+                    f.UCLog.BtnStart.PerformClick()
+                    f.UCLog.BtnPause.PerformClick()
+                    f.UCDisplay.CBAdd2LogVal01.Checked = False
+                End Sub)
+            Assert.Contains("[" & Fes(Function() f.UCDisplay.LblMag01.Text) & "]:" & Fes(Function() f.UCDisplay.TBVal01.Text), Fes(Function() CStr(f.UCLog.LBLog.Items(1))))
+            Comença(Sub() f.UCLog.BtnPause.PerformClick())
+            Assert.Equal(msg(157), Missatge())
+            Fes(Sub()
+                    f.UCLog.BtnStop.PerformClick()
+                    f.UCLog.saved = True
+                End Sub)
+        Finally
+            TancaTot()
+            bus.Kill()
+        End Try
+    End Sub
+End Class
