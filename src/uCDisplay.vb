@@ -65,24 +65,20 @@ Public Class uCDisplay
     End Property
 
     Sub canviaIdioma()
-        Select Case Idioma
-            Case "CATALA", "ESPAÑOL", "ENGLISH"
-                Me.BtnPooling.Text = msg(172)
-                Me.LblRL1.Text = msg(213) & "1"
-                Me.LblRL2.Text = msg(213) & "2"
-                Me.LblRL3.Text = msg(213) & "3"
-                Me.ToolTipuCDisplay.SetToolTip(Me.CBAdd2LogVal01, msg(171))
-                Me.ToolTipuCDisplay.SetToolTip(Me.CBAdd2LogVal02, msg(171))
-                Me.ToolTipuCDisplay.SetToolTip(Me.CBAdd2LogVal03, msg(171))
-                Me.ToolTipuCDisplay.SetToolTip(Me.CBAdd2LogVal04, msg(171))
-                Me.ToolTipuCDisplay.SetToolTip(Me.CBAdd2LogVal05, msg(171))
-                Me.ToolTipuCDisplay.SetToolTip(Me.CBAdd2LogVal06, msg(171))
-                Me.ToolTipuCDisplay.SetToolTip(Me.CBAdd2LogVal07, msg(171))
-                Me.ToolTipuCDisplay.SetToolTip(Me.CBAdd2LogVal08, msg(171))
-                Me.ToolTipuCDisplay.SetToolTip(Me.CBAdd2LogVal09, msg(171))
-                Me.ToolTipuCDisplay.SetToolTip(Me.CBAdd2LogVal10, msg(171))
-        End Select
-
+        Me.BtnPooling.Text = msg(172)
+        Me.LblRL1.Text = msg(213) & "1"
+        Me.LblRL2.Text = msg(213) & "2"
+        Me.LblRL3.Text = msg(213) & "3"
+        Me.ToolTipuCDisplay.SetToolTip(Me.CBAdd2LogVal01, msg(171))
+        Me.ToolTipuCDisplay.SetToolTip(Me.CBAdd2LogVal02, msg(171))
+        Me.ToolTipuCDisplay.SetToolTip(Me.CBAdd2LogVal03, msg(171))
+        Me.ToolTipuCDisplay.SetToolTip(Me.CBAdd2LogVal04, msg(171))
+        Me.ToolTipuCDisplay.SetToolTip(Me.CBAdd2LogVal05, msg(171))
+        Me.ToolTipuCDisplay.SetToolTip(Me.CBAdd2LogVal06, msg(171))
+        Me.ToolTipuCDisplay.SetToolTip(Me.CBAdd2LogVal07, msg(171))
+        Me.ToolTipuCDisplay.SetToolTip(Me.CBAdd2LogVal08, msg(171))
+        Me.ToolTipuCDisplay.SetToolTip(Me.CBAdd2LogVal09, msg(171))
+        Me.ToolTipuCDisplay.SetToolTip(Me.CBAdd2LogVal10, msg(171))
     End Sub
 
     ''' <summary>

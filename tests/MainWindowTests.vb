@@ -1,12 +1,9 @@
-Imports System.Reflection
-
 Public Class MainWindowTests
     <Fact>
     Public Sub FamilyButtonReachesNouDispositiu()
         Arrenca()
         ' A click on a toolbar button reaches the form through the toolbar's ButtonClick.
-        Dim clic As MethodInfo = GetType(ToolBar).GetMethod("OnButtonClick", BindingFlags.NonPublic Or BindingFlags.Instance)
-        Comença(Sub() clic.Invoke(fPrincipal.ToolBarGen, New Object() {New ToolBarButtonClickEventArgs(fPrincipal.TBBSAJ)}))
+        Clica(fPrincipal.ToolBarGen, fPrincipal.TBBSAJ)
         Dim dlg As FormNewOpen = Dialeg(Of FormNewOpen)()
         Assert.Equal(19, Fes(Function() fPrincipal.ToolBarGen.Buttons.IndexOf(fPrincipal.TBBSAJ)))
         Assert.Equal("SAJ", Fes(Function() dlg.Text))

@@ -119,4 +119,33 @@ Public Module Programa
         Missatge(DialogResult.No)
         Espera(Function() fPrincipal.MdiChildren.Length = 0)
     End Sub
+
+    ' File/New/SVA: New, Standard, the range the dialog preselects and Program 0, as a user picks them.
+    Public Function NouSva() As SVA
+        Dim oberts As Integer = Fes(Function() fPrincipal.MdiChildren.Length)
+        Comença(Sub() fPrincipal.MnuNouSVA.PerformClick())
+        Dim dlg As FormNewOpen = Dialeg(Of FormNewOpen)()
+        Fes(Sub() dlg.BtnNStd.PerformClick())
+        Fes(Sub() dlg.BtnOK.PerformClick())
+        Fes(Sub() dlg.BtnPrg0.PerformClick())
+        Espera(Function() fPrincipal.MdiChildren.Length > oberts AndAlso fSVA(NodeActiu) IsNot Nothing AndAlso fSVA(NodeActiu).Visible)
+        Return Fes(Function() fSVA(NodeActiu))
+    End Function
+
+    ' Answers the program's open or save dialog with the file given, as a user types its name and presses its button.
+    Public Sub TriaFitxer(ByVal dlg As FileDialog, ByVal fitxer As String)
+        Dim camp As Func(Of String, Object) = Function(nom) GetType(FileDialog).GetField(nom, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dlg)
+        Dim boto As Button = CType(camp("openSaveButton"), Button)
+        Espera(Function() boto.Visible)
+        Fes(Sub()
+                CType(camp("fileNameComboBox"), ComboBox).Text = fitxer
+                boto.PerformClick()
+            End Sub)
+    End Sub
+
+    ' A click on a toolbar button, through the toolbar's own ButtonClick.
+    Public Sub Clica(ByVal barra As ToolBar, ByVal boto As ToolBarButton)
+        Dim clic As MethodInfo = GetType(ToolBar).GetMethod("OnButtonClick", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Comença(Sub() clic.Invoke(barra, New Object() {New ToolBarButtonClickEventArgs(boto)}))
+    End Sub
 End Module
