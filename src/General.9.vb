@@ -401,7 +401,7 @@ Partial Module General
         Dim Negatiu, Plus As Boolean
         ' A leading sign is removed so IsNumeric and the decimal count see only digits. It is put
         ' back on the text box at the end.
-        If txtB.Text.Substring(0, 1) = "-" Or txtB.Text.Substring(0, 1) = "+" Then
+        If txtB.Text.Length > 0 AndAlso (txtB.Text.Substring(0, 1) = "-" Or txtB.Text.Substring(0, 1) = "+") Then
             Plus = True
             If txtB.Text.Substring(0, 1) = "-" Then Negatiu = True
             txtB.Text = txtB.Text.Substring(1)

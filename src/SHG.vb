@@ -1313,7 +1313,7 @@ Public Class SHG
         Else
             ' A failed check keeps edit mode, leaving menus and pages as they are.
             If VerificaNewDades() = False Then
-                Exit Function
+                Return False
             End If
         End If
 

@@ -43,4 +43,48 @@ Public Class DeviceFormTests
             bus.Kill()
         End Try
     End Sub
+
+    ' Edit, a value typed in the box, OK on the device toolbar: gives the error list shown, checks
+    ' that edit mode stays, then Cancel, and gives the box.
+    Private Shared Function Refusa(ByVal caixa As TextBox, ByVal valor As String, ByRef errors As String) As String
+        Clica(fPrincipal.ToolBarDev, fPrincipal.TBEdit)
+        Espera(Function() fPrincipal.TBEd_OK.Enabled)
+        Fes(Sub() caixa.Text = valor)
+        Clica(fPrincipal.ToolBarDev, fPrincipal.TBEd_OK)
+        Dim dlg As ShowErrorsEdicio = Dialeg(Of ShowErrorsEdicio)()
+        Espera(Function() dlg.TBErrorsEdicio.Text <> "")
+        errors = Fes(Function() dlg.TBErrorsEdicio.Text)
+        Fes(Sub() dlg.Close())
+        Assert.True(Fes(Function() fPrincipal.TBEd_OK.Enabled))
+        Clica(fPrincipal.ToolBarDev, fPrincipal.TBEd_Cancel)
+        Espera(Function() Not fPrincipal.TBEd_OK.Enabled)
+        Return Fes(Function() caixa.Text)
+    End Function
+
+    <Fact>
+    Public Sub EmptiedBoxIsRefused()
+        Arrenca()
+        Dim f As SVA = NouSva()
+        Try
+            Dim abans As String = Fes(Function() f.UCMTRL1.UCParam1.TBMaxRep.Text)
+            Dim errors As String = Nothing
+            Assert.Equal(abans, Refusa(f.UCMTRL1.UCParam1.TBMaxRep, "", errors))
+            Assert.Contains(msg(113), errors)
+            Assert.True(Fes(Function() fPrincipal.Visible))
+        Finally
+            TancaTot()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ShgRefusesAValueAboveItsMaximum()
+        Arrenca()
+        Dim f As SHG = Nou(Of SHG)(Sub() Clica(fPrincipal.ToolBarGen, fPrincipal.TBBSHG), Function() fSHG)
+        Try
+            Dim abans As String = Fes(Function() f.UCMTRL1.UCParam1.TBMaxRep.Text)
+            Assert.Equal(abans, Refusa(f.UCMTRL1.UCParam1.TBMaxRep, "50,00", Nothing))
+        Finally
+            TancaTot()
+        End Try
+    End Sub
 End Class

@@ -49,7 +49,7 @@ Public Module Programa
     Public Sub Espera(ByVal condicio As Func(Of Boolean), Optional ByVal segons As Integer = 30)
         Dim limit As Date = Now.AddSeconds(segons)
         Do Until Fes(condicio)
-            If Now > limit Then Throw New TimeoutException("the program did not reach the state awaited")
+            If Now > limit Then Throw New TimeoutException("the program did not reach the state awaited; open: " & String.Join(", ", Application.OpenForms.Cast(Of Form)().Select(Function(f) f.GetType().Name & " " & f.Text)))
             Thread.Sleep(50)
         Loop
     End Sub
@@ -120,16 +120,24 @@ Public Module Programa
         Espera(Function() fPrincipal.MdiChildren.Length = 0)
     End Sub
 
-    ' File/New/SVA: New, Standard, the range the dialog preselects and Program 0, as a user picks them.
-    Public Function NouSva() As SVA
+    ' New from a family's menu item or toolbar button, which obre starts: New, Standard, the range
+    ' the dialog preselects and Program 0, as a user picks them.
+    Public Function Nou(Of T As Form)(ByVal obre As Action, ByVal finestres As Func(Of T())) As T
         Dim oberts As Integer = Fes(Function() fPrincipal.MdiChildren.Length)
-        Comença(Sub() fPrincipal.MnuNouSVA.PerformClick())
+        obre()
         Dim dlg As FormNewOpen = Dialeg(Of FormNewOpen)()
+        ' A toolbar button first asks New or Open.
+        Fes(Sub() If dlg.BtnNou.Visible Then dlg.BtnNou.PerformClick())
         Fes(Sub() dlg.BtnNStd.PerformClick())
         Fes(Sub() dlg.BtnOK.PerformClick())
         Fes(Sub() dlg.BtnPrg0.PerformClick())
-        Espera(Function() fPrincipal.MdiChildren.Length > oberts AndAlso fSVA(NodeActiu) IsNot Nothing AndAlso fSVA(NodeActiu).Visible)
-        Return Fes(Function() fSVA(NodeActiu))
+        Espera(Function() fPrincipal.MdiChildren.Length > oberts AndAlso finestres()(NodeActiu) IsNot Nothing AndAlso finestres()(NodeActiu).Visible)
+        Return Fes(Function() finestres()(NodeActiu))
+    End Function
+
+    ' File/New/SVA.
+    Public Function NouSva() As SVA
+        Return Nou(Of SVA)(Sub() Comença(Sub() fPrincipal.MnuNouSVA.PerformClick()), Function() fSVA)
     End Function
 
     ' Answers the program's open or save dialog with the file given, as a user types its name and presses its button.
