@@ -238,7 +238,7 @@ Module General
                 fPresent(nAct) = 0
                 fActiu(nAct) = False
                 nNode(nAct) = 32
-                versioDevice(NodeActiu) = Nothing
+                versioDevice(nAct) = Nothing
                 Exit For
             End If
         Next
@@ -261,46 +261,46 @@ Module General
         'Dependra del tipus de sisma:
         If tipusDev = "SNI" Then
             esSV = Actiu
-            fSNI(NodeActiu).BringToFront()
+            fSNI(NodeActiu).Activate()
         ElseIf tipusDev = "SVA" Then
             esSV = Actiu
-            fSVA(NodeActiu).BringToFront()
+            fSVA(NodeActiu).Activate()
         ElseIf tipusDev = "SVC" Then
             esSV = Actiu
-            fSVC(NodeActiu).BringToFront()
+            fSVC(NodeActiu).Activate()
         ElseIf ((tipusDev = "SVF") OrElse (tipusDev = "SVP")) Then
             esSV = Actiu
-            fSVP(NodeActiu).BringToFront()
+            fSVP(NodeActiu).Activate()
         ElseIf ((tipusDev = "SVE") OrElse (tipusDev = "SVO")) Then
             esSV = Actiu
-            fSVO(NodeActiu).BringToFront()
+            fSVO(NodeActiu).Activate()
         ElseIf tipusDev = "SVI" Then
             esSV = Actiu
-            fSVI(NodeActiu).BringToFront()
+            fSVI(NodeActiu).Activate()
         ElseIf tipusDev = "SVH" Then
             esSV = Actiu
-            fSVH(NodeActiu).BringToFront()
+            fSVH(NodeActiu).Activate()
         ElseIf tipusDev = "SAA" Then
             esSV = Actiu
-            fSAA(NodeActiu).BringToFront()
+            fSAA(NodeActiu).Activate()
         ElseIf tipusDev = "SAB" Then
             esSV = Actiu
-            fSAB(NodeActiu).BringToFront()
+            fSAB(NodeActiu).Activate()
         ElseIf tipusDev = "SAC" Then
             esSV = Actiu
-            fSAC(NodeActiu).BringToFront()
+            fSAC(NodeActiu).Activate()
         ElseIf tipusDev = "SAD" Then
             esSV = Actiu
-            fSAD(NodeActiu).BringToFront()
+            fSAD(NodeActiu).Activate()
         ElseIf tipusDev = "SAJ" Then
             esSV = Actiu
-            fSAJ(NodeActiu).BringToFront()
+            fSAJ(NodeActiu).Activate()
         ElseIf tipusDev = "SHA" Then
             esSV = Actiu
-            fSHA(NodeActiu).BringToFront()
+            fSHA(NodeActiu).Activate()
         ElseIf tipusDev = "SHG" Then
             esSV = Actiu
-            fSHG(NodeActiu).BringToFront()
+            fSHG(NodeActiu).Activate()
         End If
 
         If esSV = Actiu Then

@@ -46,28 +46,33 @@ Public Class FileTests
         End Try
     End Sub
 
-    ' With two devices open, choosing the first in the tree brings its window forward, and
-    ' ToolBarDev 4 closes it.
+    ' With a device found and a new one open, choosing each in the tree shows its window, and
+    ' ToolBarDev 4 closes the one shown, leaving the other's version.
     <Fact>
     Public Sub TreeSwitchesAndToolbarCloses()
         Arrenca()
-        Dim primer As SVA = NouSva()
+        Dim bus As Process = Nothing
+        Dim primer As SVA = BuscaRele(Of SVA)("SVA93A0vv230_Prg0.dgt", 8, bus)
+        Dim versio As String = Fes(Function() versioDevice(0))
         Dim segon As SVA = NouSva()
         Try
-            Assert.True(Fes(Function() fPrincipal.ActiveMdiChild Is segon))
             Dim clic As MethodInfo = GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance)
-            Fes(Sub()
-                    fPrincipal.ArbreDevices.SelectedNode = fPrincipal.ArbreDevices.Nodes(0)
-                    clic.Invoke(fPrincipal.ArbreDevices, New Object() {EventArgs.Empty})
-                End Sub)
-            Espera(Function() fPrincipal.ActiveMdiChild Is primer)
+            For Each f As SVA In {primer, segon}
+                Dim node As Integer = Array.IndexOf({primer, segon}, f)
+                Fes(Sub()
+                        fPrincipal.ArbreDevices.SelectedNode = fPrincipal.ArbreDevices.Nodes(node)
+                        clic.Invoke(fPrincipal.ArbreDevices, New Object() {EventArgs.Empty})
+                    End Sub)
+                Espera(Function() fPrincipal.ActiveMdiChild Is f AndAlso f.WindowState = FormWindowState.Maximized AndAlso fPrincipal.Text.EndsWith("[" & f.Text & "]"))
+            Next
             Clica(fPrincipal.ToolBarDev, fPrincipal.TBClose)
             Missatge(DialogResult.No)
-            Espera(Function() primer.IsDisposed)
+            Espera(Function() segon.IsDisposed)
             Assert.Equal(1, Fes(Function() fPrincipal.ArbreDevices.GetNodeCount(False)))
-            Assert.False(segon.IsDisposed)
+            Assert.Equal(versio, Fes(Function() versioDevice(0)))
         Finally
             TancaTot()
+            bus.Kill()
         End Try
     End Sub
 End Class
