@@ -455,7 +455,9 @@ Public Class Principal
 
         Dim nbrNodes As Integer
 
-
+        ' During a search the timer keeps running and acts once the search has ended, so a node
+        ' added by the search does not move NodeActiu.
+        If withinProgressBarProces Then Exit Sub
         TmrTreeView.Stop()
         nbrNodes = ArbreDevices.GetNodeCount(False)
 
@@ -518,6 +520,8 @@ Public Class Principal
                 ' Close goes through Principal_Closing, so the exit dialog can still cancel it.
                 Close()
             Case 2    'Cercar
+                ' Lets go of the mouse, so the stop button can be clicked during the search.
+                ToolBarGen.Capture = False
                 cercarAparells()
             Case 5 To 22 'Nou Dispositiu esquemàtic
                 ' posTool itself is passed on. The Nou and Obrir menu handlers pass the same

@@ -15,6 +15,32 @@ Public Class SerialLineTests
         End Try
     End Sub
 
+    ' RS-485 with two devices: each relay found opens in its own slot, under its own node.
+    <Fact>
+    Public Sub SearchOnRs485FillsEachSlot()
+        Arrenca()
+        Dim bus As Process = Linia(Rele(0, "SVA93A0vv230_Prg0.dgt", 8) & " " & Rele(1, "SAC93A0vvV10_Prg0.dgt", 10))
+        Dim mode As String = vMFuncionament
+        Try
+            Fes(Sub()
+                    vMFuncionament = "MF_RS485"
+                    vNDispositius = "2"
+                End Sub)
+            Comença(Sub() fPrincipal.cercarAparells())
+            Dialeg(Of SAC)()
+            Espera(Function() Not withinProgressBarProces AndAlso Not fPrincipal.TmrTreeView.Enabled)
+            Assert.Equal({"01:" & MODEL_RELE, "02:SAC93A000V10"}, Fes(Function() fPrincipal.ArbreDevices.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToArray()))
+            Assert.Equal({MODEL_RELE, "SAC93A000V10"}, Fes(Function() New String() {fSVA(0).LblModel.Text, fSAC(1).LblModel.Text}))
+        Finally
+            TancaTot()
+            bus.Kill()
+            Fes(Sub()
+                    vMFuncionament = mode
+                    vNDispositius = "1"
+                End Sub)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub SearchFindsNoRelay()
         Arrenca()
