@@ -291,9 +291,11 @@ Partial Public Class SAJ
         If intents < 4 Then
             'correcte
             ic = 1
-            UCDisplay.TBVal01.Text = AdaptaValorsVisualitzacio(AgrupaHexValues(ValorsLog(ic), ValorsLog(ic + 1)), "IDC", ndecIDC)
+            ' The first pair is the input current and the second the value in the chosen mode and unit,
+            ' which uCInfoGral titles on row 1.
+            UCDisplay.TBVal02.Text = AdaptaValorsVisualitzacio(AgrupaHexValues(ValorsLog(ic), ValorsLog(ic + 1)), "IDC", ndecIDC)
             ic = ic + 2
-            UCDisplay.TBVal02.Text = AdaptaValorsVisualitzacio(AgrupaHexValues(ValorsLog(ic), ValorsLog(ic + 1)), cteIng, 16384.0, ndecIDC)
+            UCDisplay.TBVal01.Text = AdaptaValorsVisualitzacio(AgrupaHexValues(ValorsLog(ic), ValorsLog(ic + 1)), cteIng, 16384.0, ndecIDC)
             ic = ic + 2
             Dec2Bin(ValorsLog(ic))
             UCDisplay.stRL1 = bit8

@@ -79,6 +79,88 @@ Public Class uCDisplay
         Me.ToolTipuCDisplay.SetToolTip(Me.CBAdd2LogVal08, msg(171))
         Me.ToolTipuCDisplay.SetToolTip(Me.CBAdd2LogVal09, msg(171))
         Me.ToolTipuCDisplay.SetToolTip(Me.CBAdd2LogVal10, msg(171))
+        ' Only the rows the family's reading routine fills are shown, each titled with the name and
+        ' unit of the parameter it is read from, as UCMTRL titles it. A Nothing leaves a label that
+        ' uCInfoGral writes from its combos.
+        Select Case TipusDevice(NodeActiu)
+            Case "SAA"
+                mostraFiles(3)
+                fila(1, msg(75), Nothing)
+                fila(2, msg(76), txt(49))
+                fila(3, msg(77), txt(59))
+            Case "SAB"
+                loadinguCDisplaySAB()
+            Case "SAC"
+                mostraFiles(3)
+                fila(1, msg(75), Nothing)
+                fila(2, msg(77), txt(59))
+                fila(3, msg(76), txt(49))
+            Case "SAD"
+                mostraFiles(3)
+                fila(1, msg(75), Nothing)
+                fila(2, msg(74), txt(67))
+                fila(3, msg(79), txt(68))
+            Case "SAJ"
+                mostraFiles(2)
+                fila(2, msg(75), txt(59))
+            Case "SHA"
+                mostraFiles(1)
+                fila(1, msg(80), "rpm")
+            Case "SHG"
+                mostraFiles(1)
+                fila(1, msg(81), Nothing)
+            Case "SNI"
+                ' Below the firmware limit the relay reads the modules only.
+                If Versio(NodeActiu).Substring(0, 3) >= vLimitFW_SNI(tDevice(NodeActiu), nGama(NodeActiu), 0) Then
+                    mostraFiles(3)
+                Else
+                    mostraFiles(1)
+                End If
+                fila(1, msg(78), "")
+                fila(2, msg(82), "%")
+            Case "SVA", "SVH"
+                mostraFiles(3)
+                fila(1, msg(74), txt(60))
+                fila(2, msg(76), txt(49))
+                fila(3, msg(77), txt(67))
+            Case "SVC", "SVI"
+                mostraFiles(2)
+                fila(1, msg(74), txt(67))
+                fila(2, msg(79), txt(60))
+            Case "SVO"
+                mostraFiles(6)
+                fila(1, msg(216), txt(60))
+                fila(2, msg(216), txt(60))
+                fila(3, msg(216), txt(60))
+                fila(4, msg(217), "%")
+                fila(5, msg(76), txt(49))
+                fila(6, msg(215), "")
+            Case "SVP"
+                mostraFiles(10)
+                fila(1, msg(216), txt(60))
+                fila(2, msg(216), txt(60))
+                fila(3, msg(216), txt(60))
+                fila(4, msg(218), txt(60))
+                fila(5, msg(218), txt(60))
+                fila(6, msg(218), txt(60))
+                fila(7, msg(217), "%")
+                fila(8, msg(219), "%")
+                fila(9, msg(76), txt(49))
+                fila(10, msg(215), "")
+        End Select
+    End Sub
+
+    ' Shows rows 1 to n and hides the rest.
+    Private Sub mostraFiles(ByVal n As Integer)
+        Dim i As Integer
+        For i = 1 To 10
+            Controls.Find("PnlVal" & Format(i, "00"), True)(0).Visible = (i <= n)
+        Next
+    End Sub
+
+    Private Sub fila(ByVal n As Integer, ByVal magnitud As String, ByVal unitat As String)
+        If magnitud IsNot Nothing Then Controls.Find("LblMag" & Format(n, "00"), True)(0).Text = magnitud
+        If unitat IsNot Nothing Then Controls.Find("LblUnit" & Format(n, "00"), True)(0).Text = unitat
     End Sub
 
     ''' <summary>
@@ -86,28 +168,14 @@ Public Class uCDisplay
     ''' mA as its second reading, so the ripple moves to the third row.
     ''' </summary>
     Sub loadinguCDisplaySAB()
-        PnlVal01.Visible = True
-        PnlVal02.Visible = True
-        PnlVal04.Visible = False
-        PnlVal05.Visible = False
-        PnlVal06.Visible = False
-        PnlVal07.Visible = False
-        PnlVal08.Visible = False
-        PnlVal09.Visible = False
-        PnlVal10.Visible = False
-
-        LblMag01.Text = msg(75)
-        LblUnit01.Text = txt(57)
+        fila(1, msg(75), txt(57))
         If Model(NodeActiu).ToUpper = "SAB93A0011A" Then
-            LblMag02.Text = msg(75)
-            LblUnit02.Text = txt(59)
-            LblMag03.Text = msg(79)
-            LblUnit03.Text = txt(48)
-            PnlVal03.Visible = True
+            mostraFiles(3)
+            fila(2, msg(75), txt(59))
+            fila(3, msg(79), txt(48))
         Else
-            LblMag02.Text = msg(79)
-            LblUnit02.Text = txt(48)
-            PnlVal03.Visible = False
+            mostraFiles(2)
+            fila(2, msg(79), txt(48))
         End If
     End Sub
 

@@ -55,4 +55,19 @@ Public Class DisplayTests
             bus.Kill()
         End Try
     End Sub
+
+    ' After New, SVA's readings tab shows its three readings only, each named with its unit.
+    <Fact>
+    Public Sub ReadingsNamedAfterNew()
+        Arrenca()
+        Dim f As SVA = NouSva()
+        Try
+            Dim d As uCDisplay = f.UCDisplay
+            Assert.Equal({msg(74), txt(60), msg(76), txt(49), msg(77), txt(67)}, Fes(Function() New String() {d.LblMag01.Text, d.LblUnit01.Text, d.LblMag02.Text, d.LblUnit02.Text, d.LblMag03.Text, d.LblUnit03.Text}))
+            Dim visible As Reflection.FieldInfo = GetType(Control).GetField("is_visible", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            Assert.Equal({True, True, True, False}, Fes(Function() New Control() {d.PnlVal01, d.PnlVal02, d.PnlVal03, d.PnlVal04}.Select(Function(p) CBool(visible.GetValue(p))).ToArray()))
+        Finally
+            TancaTot()
+        End Try
+    End Sub
 End Class
