@@ -57,8 +57,9 @@ Public Class FileTests
         Dim segon As SVA = NouSva()
         Try
             Dim clic As MethodInfo = GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance)
-            For Each f As SVA In {primer, segon}
-                Dim node As Integer = Array.IndexOf({primer, segon}, f)
+            Dim finestres() As SVA = {primer, segon}
+            For node As Integer = 0 To 1
+                Dim f As SVA = finestres(node)
                 Fes(Sub()
                         fPrincipal.ArbreDevices.SelectedNode = fPrincipal.ArbreDevices.Nodes(node)
                         clic.Invoke(fPrincipal.ArbreDevices, New Object() {EventArgs.Empty})
