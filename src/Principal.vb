@@ -220,7 +220,8 @@ Public Class Principal
 
         While NodeActiu < CType(vNDispositius, Integer)
             ' Retries one address until it answers, returns a code that exits, or intents reaches
-            ' comptadorMaxim (4).
+            ' comptadorMaxim (4). Each address starts its own count.
+            intents = 0
             While intents < comptadorMaxim
                 valRet = RecuperaDades(True)
                 Select Case valRet

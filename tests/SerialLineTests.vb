@@ -15,22 +15,23 @@ Public Class SerialLineTests
         End Try
     End Sub
 
-    ' RS-485 with two devices: each relay found opens in its own slot, under its own node.
+    ' RS-485 with four devices: each relay found opens in its own slot, under its own node, and
+    ' the relay after two empty addresses is still asked for.
     <Fact>
     Public Sub SearchOnRs485FillsEachSlot()
         Arrenca()
-        Dim bus As Process = Linia(Rele(0, "SVA93A0vv230_Prg0.dgt", 8) & " " & Rele(1, "SAC93A0vvV10_Prg0.dgt", 10))
+        Dim bus As Process = Linia(Rele(0, "SVA93A0vv230_Prg0.dgt", 8) & " " & Rele(3, "SAC93A0vvV10_Prg0.dgt", 10))
         Dim mode As String = vMFuncionament
         Try
             Fes(Sub()
                     vMFuncionament = "MF_RS485"
-                    vNDispositius = "2"
+                    vNDispositius = "4"
                 End Sub)
             Comença(Sub() fPrincipal.cercarAparells())
             Dialeg(Of SAC)()
             Espera(Function() Not withinProgressBarProces AndAlso Not fPrincipal.TmrTreeView.Enabled)
-            Assert.Equal({"01:" & MODEL_RELE, "02:SAC93A000V10"}, Fes(Function() fPrincipal.ArbreDevices.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToArray()))
-            Assert.Equal({MODEL_RELE, "SAC93A000V10"}, Fes(Function() New String() {fSVA(0).LblModel.Text, fSAC(1).LblModel.Text}))
+            Assert.Equal({"01:" & MODEL_RELE, "04:SAC93A000V10"}, Fes(Function() fPrincipal.ArbreDevices.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToArray()))
+            Assert.Equal({MODEL_RELE, "SAC93A000V10"}, Fes(Function() New String() {fSVA(0).LblModel.Text, fSAC(3).LblModel.Text}))
         Finally
             TancaTot()
             bus.Kill()
