@@ -297,6 +297,10 @@ fi: checkOrdreFormulari()
 
     '-----------------------------------------------------------
     Public Sub tabControlChanges(ByVal tabControl As Windows.Forms.TabControl)
+        ' Mono hides the page it leaves only between two real indexes, not after SelectedIndex -1.
+        For Each pagina As Control In tabControl.TabPages
+            pagina.Visible = pagina Is tabControl.SelectedTab
+        Next
         ' Activem el mòdul de pooling si aquest està seleccionat.
         If modePooling = False Then
             If tabControl.SelectedTab.Name = "TPLog" Then

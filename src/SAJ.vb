@@ -292,10 +292,10 @@ Partial Public Class SAJ
             'correcte
             ic = 1
             ' The first pair is the input current and the second the value in the chosen mode and unit,
-            ' which uCInfoGral titles on row 1.
+            ' which uCInfoGral titles on row 1, on the limit boxes' scale (nDecCI).
             UCDisplay.TBVal02.Text = AdaptaValorsVisualitzacio(AgrupaHexValues(ValorsLog(ic), ValorsLog(ic + 1)), "IDC", ndecIDC)
             ic = ic + 2
-            UCDisplay.TBVal01.Text = AdaptaValorsVisualitzacio(AgrupaHexValues(ValorsLog(ic), ValorsLog(ic + 1)), cteIng, 16384.0, ndecIDC)
+            UCDisplay.TBVal01.Text = AdaptaValorsVisualitzacio(AgrupaHexValues(ValorsLog(ic), ValorsLog(ic + 1)), cteIng, 16384.0, nDecCI)
             ic = ic + 2
             Dec2Bin(ValorsLog(ic))
             UCDisplay.stRL1 = bit8

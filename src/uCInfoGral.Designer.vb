@@ -196,6 +196,7 @@ Partial Class uCInfoGral
         '
         'CMBInf4
         '
+        Me.CMBInf4.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.CMBInf4.Font = New System.Drawing.Font("Verdana", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.CMBInf4.Location = New System.Drawing.Point(144, 184)
         Me.CMBInf4.Name = "CMBInf4"
@@ -232,6 +233,7 @@ Partial Class uCInfoGral
         '
         'CMBInf5
         '
+        Me.CMBInf5.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.CMBInf5.Font = New System.Drawing.Font("Verdana", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.CMBInf5.Location = New System.Drawing.Point(144, 208)
         Me.CMBInf5.Name = "CMBInf5"

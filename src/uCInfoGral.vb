@@ -1455,11 +1455,12 @@ Public Class uCInfoGral
 
     Private Sub TBInf3_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TBInf3.Leave
         Me.TBInf3.Font = New System.Drawing.Font("VERDANA", origFontSize, FontStyle.Regular)
-        ' canviVMinim and the message run whatever controlValParametre returns. TBInf3 is shown
-        ' only for SAJ, which is why fSAJ is used without testing the type.
-        controlValParametre(4)
-        fSAJ(NodeActiu).canviVMinim()
-        MsgBox(msg(133))
+        ' canviVMinim and the message run only when controlValParametre accepts the box. TBInf3 is
+        ' shown only for SAJ, which is why fSAJ is used without testing the type.
+        If controlValParametre(4) Then
+            fSAJ(NodeActiu).canviVMinim()
+            MsgBox(msg(133))
+        End If
     End Sub
 #End Region
 

@@ -49,9 +49,9 @@
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.TBTDet = New System.Windows.Forms.TextBox
-        Me.CMBGRep = New System.Windows.Forms.ComboBox
+        Me.CMBGRep = New CaixaRang
         Me.CMBMRep = New System.Windows.Forms.ComboBox
-        Me.CMBGDet = New System.Windows.Forms.ComboBox
+        Me.CMBGDet = New CaixaRang
         Me.CMBMDet = New System.Windows.Forms.ComboBox
         Me.LblTitol = New System.Windows.Forms.Label
         Me.LblDet = New System.Windows.Forms.Label
@@ -78,7 +78,7 @@
         Me.LblTA = New System.Windows.Forms.Label
         Me.LblAAct = New System.Windows.Forms.Label
         Me.LblGA = New System.Windows.Forms.Label
-        Me.CMBGA = New System.Windows.Forms.ComboBox
+        Me.CMBGA = New CaixaRang
         Me.PDet.SuspendLayout()
         Me.PRep.SuspendLayout()
         Me.PArranc.SuspendLayout()

@@ -1086,5 +1086,23 @@ Public Class uCTRL
         'Valida caixa de text
     End Sub
 
+    ''' <summary>
+    ''' Range combo. Each form's AplicaValors chooses the range by setting Text, and the range
+    ''' handler then writes the stored time into the box, also when the range stays the same.
+    ''' </summary>
+    Friend Class CaixaRang
+        Inherits System.Windows.Forms.ComboBox
+
+        Public Overrides Property Text() As String
+            Get
+                Return MyBase.Text
+            End Get
+            Set(ByVal value As String)
+                Dim idx As Integer = SelectedIndex
+                MyBase.Text = value
+                If SelectedIndex = idx Then OnSelectedIndexChanged(EventArgs.Empty)
+            End Set
+        End Property
+    End Class
 
 End Class

@@ -44,12 +44,16 @@ Public Class DeviceFormTests
         End Try
     End Sub
 
-    ' Edit, a value typed in the box, OK on the device toolbar: gives the error list shown, checks
+    ' Edit, a value typed in the box and Tab, OK on the device toolbar: gives the error list shown, checks
     ' that edit mode stays, then Cancel, and gives the box.
     Private Shared Function Refusa(ByVal caixa As TextBox, ByVal valor As String, ByRef errors As String) As String
         Clica(fPrincipal.ToolBarDev, fPrincipal.TBEdit)
         Espera(Function() fPrincipal.TBEd_OK.Enabled)
-        Fes(Sub() caixa.Text = valor)
+        Fes(Sub()
+                caixa.Focus()
+                caixa.Text = valor
+                caixa.Parent.SelectNextControl(caixa, True, True, True, True)
+            End Sub)
         Clica(fPrincipal.ToolBarDev, fPrincipal.TBEd_OK)
         Dim dlg As ShowErrorsEdicio = Dialeg(Of ShowErrorsEdicio)()
         Espera(Function() dlg.TBErrorsEdicio.Text <> "")
@@ -73,6 +77,36 @@ Public Class DeviceFormTests
             Assert.True(Fes(Function() fPrincipal.Visible))
         Finally
             TancaTot()
+        End Try
+    End Sub
+
+    ' A relay time emptied, refused and cancelled: the range stays, and the box shows the stored
+    ' time again.
+    <Fact>
+    Public Sub CancelledTimeComesBack()
+        Arrenca()
+        Dim f As SVA = NouSva()
+        Try
+            Dim abans As String = Fes(Function() f.UCTRL1.TBTDet.Text)
+            Assert.Equal(abans, Refusa(f.UCTRL1.TBTDet, "", Nothing))
+        Finally
+            TancaTot()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub SajRefusesAnEmptiedMinimum()
+        Arrenca()
+        Dim bus As Process = Nothing
+        Try
+            Dim f As SAJ = BuscaRele(Of SAJ)("SAJ93A0vvA02_Prg0.dgt", 6, bus)
+            Dim abans As String = Fes(Function() f.UCInfoGral.TBInf3.Text)
+            Dim errors As String = Nothing
+            Assert.Equal(abans, Refusa(f.UCInfoGral.TBInf3, "", errors))
+            Assert.Contains(msg(113), errors)
+        Finally
+            TancaTot()
+            bus.Kill()
         End Try
     End Sub
 

@@ -1,4 +1,7 @@
 Public Class DisplayTests
+    ' Mono's own flag of whether a control is shown, apart from its parents.
+    Private Shared ReadOnly visible As Reflection.FieldInfo = GetType(Control).GetField("is_visible", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+
     ' Opens the stand-in relay's SVA form on its Log tab, once the reading the tab takes is done.
     Private Shared Function LogSva(ByRef bus As Process) As SVA
         Dim f As SVA = BuscaRele(Of SVA)("SVA93A0vv230_Prg0.dgt", 8, bus)
@@ -64,10 +67,45 @@ Public Class DisplayTests
         Try
             Dim d As uCDisplay = f.UCDisplay
             Assert.Equal({msg(74), txt(60), msg(76), txt(49), msg(77), txt(67)}, Fes(Function() New String() {d.LblMag01.Text, d.LblUnit01.Text, d.LblMag02.Text, d.LblUnit02.Text, d.LblMag03.Text, d.LblUnit03.Text}))
-            Dim visible As Reflection.FieldInfo = GetType(Control).GetField("is_visible", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
             Assert.Equal({True, True, True, False}, Fes(Function() New Control() {d.PnlVal01, d.PnlVal02, d.PnlVal03, d.PnlVal04}.Select(Function(p) CBool(visible.GetValue(p))).ToArray()))
         Finally
             TancaTot()
+        End Try
+    End Sub
+
+    ' The device toolbar's Inspector button shows the readings page in place of the page shown.
+    <Fact>
+    Public Sub InspectorButtonShowsTheReadings()
+        Arrenca()
+        Dim bus As Process = Nothing
+        Try
+            Dim f As SVA = BuscaRele(Of SVA)("SVA93A0vv230_Prg0.dgt", 8, bus)
+            Dim abans As TabPage = Fes(Function() f.TabControl.SelectedTab)
+            Clica(fPrincipal.ToolBarDev, fPrincipal.TBLog)
+            Espera(Function() f.TabControl.SelectedTab Is f.TPLog AndAlso fPrincipal.ArbreDevices.Enabled)
+            Assert.Equal({True, False}, Fes(Function() New TabPage() {f.TPLog, abans}.Select(Function(p) CBool(visible.GetValue(p))).ToArray()))
+        Finally
+            TancaTot()
+            bus.Kill()
+        End Try
+    End Sub
+
+    ' SAJ's first row, the value in the chosen mode, is on the scale of its limit boxes.
+    <Fact>
+    Public Sub SajFirstRowOnTheLimitScale()
+        Arrenca()
+        Dim bus As Process = Nothing
+        Try
+            Dim f As SAJ = BuscaRele(Of SAJ)("SAJ93A0vvA02_Prg0.dgt", 6, bus)
+            Fes(Sub()
+                    f.UCDisplay.TBVal01.Text = ""
+                    f.TabControl.SelectedTab = f.TPLog
+                End Sub)
+            Espera(Function() f.UCDisplay.TBVal01.Text <> "" AndAlso fPrincipal.ArbreDevices.Enabled)
+            Assert.Equal(Fes(Function() CStr(AdaptaValorsVisualitzacio(AgrupaHexValues(ValorsLog(3), ValorsLog(4)), f.cteIng, 16384.0, f.nDecCI))), Fes(Function() f.UCDisplay.TBVal01.Text))
+        Finally
+            TancaTot()
+            bus.Kill()
         End Try
     End Sub
 End Class
