@@ -2531,8 +2531,12 @@ Module Idiomes
         If canvi = Cnf Then
             ' Walks all 31 slots, 0 to 30, so fActiu, TipusDevice and the form arrays for every
             ' type must accept index 30.
+            ' Each window's controls read their own record through NodeActiu, so it points at the
+            ' slot being translated and is given back afterwards.
+            Dim actiu As Integer = NodeActiu
             For i = 0 To 30
                 If fActiu(i) = Cnf Then
+                    NodeActiu = i
                     ' The device type code is passed as the form name. Each code stored in
                     ' TipusDevice must match one of the device Case labels in
                     ' canviIdiomaFormulari, or the window is silently left in its old language.
@@ -2561,6 +2565,7 @@ Module Idiomes
                     End Select
                 End If
             Next
+            NodeActiu = actiu
         End If
     End Sub
 End Module

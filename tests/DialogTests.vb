@@ -36,6 +36,32 @@ Public Class DialogTests
         Assert.Equal("MF_OFFLINE", vMFuncionament)
     End Sub
 
+    ' Options to English with an SHA window open behind an SVA one: each window is translated
+    ' with its own record, and the SVA stays the active one.
+    <Fact>
+    Public Sub LanguageChangeReachesEveryWindow()
+        Arrenca()
+        Dim sha As SHA = Nou(Of SHA)(Sub() Clica(fPrincipal.ToolBarGen, fPrincipal.TBBSHA), Function() fSHA)
+        NouSva()
+        Dim actiu As Integer = Fes(Function() NodeActiu)
+        Try
+            For Each angles As Boolean In {True, False}
+                Comença(Sub() fPrincipal.MnuOpcions.PerformClick())
+                Dim opc As FormOpcions = Dialeg(Of FormOpcions)()
+                Fes(Sub()
+                        opc.RBEnglish.Checked = angles
+                        opc.RBEspanol.Checked = Not angles
+                        opc.BtnOK.PerformClick()
+                    End Sub)
+                Espera(Function() Not opc.Visible)
+                If angles Then Assert.Equal(txt(25), Fes(Function() sha.UCTRL1.CMBGA.Items(0)))
+            Next
+            Assert.Equal(actiu, Fes(Function() NodeActiu))
+        Finally
+            TancaTot()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub ExitCancelKeepsProgramOpen()
         Arrenca()
