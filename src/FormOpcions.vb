@@ -100,8 +100,29 @@ Public Class FormOpcions
             End If
         End If
 
-        ' The language and the menus are applied before the RS-485 count is checked. GuardaConfig
-        ' only runs at the end, after every check has passed.
+        ' The RS-485 count is checked before the language, the menus or the mode are changed.
+        ' GuardaConfig only runs at the end, after every check has passed.
+        If Me.CBOffline.Checked <> vok AndAlso Me.RBMFRS485.Checked = vok Then
+            If IsNumeric(Me.txtBNDispositius.Text) = vok Then
+                ' 31 is the largest number of devices allowed on the RS-485 network.
+                If CType(Me.txtBNDispositius.Text, Double) > 31 Then
+                    MsgBox(msg(109))
+                    Me.TabControl.TabPages.Item(0).Select()
+                    Me.TabControl.TabPages.Item(0).Focus()
+                    Me.txtBNDispositius.SelectAll()
+                    Me.txtBNDispositius.Focus()
+                    Exit Sub
+                End If
+            Else
+                MsgBox(Me.LblNDispositius.Text & " " & msg(113))
+                Me.TabControl.TabPages.Item(0).Select()
+                Me.TabControl.TabPages.Item(0).Focus()
+                Me.txtBNDispositius.SelectAll()
+                Me.txtBNDispositius.Focus()
+                Exit Sub
+            End If
+        End If
+
         If Me.RBCatala.Checked = vok Then
             Idioma = "CATALA"
         ElseIf Me.RBEspanol.Checked = vok Then
@@ -132,9 +153,6 @@ Public Class FormOpcions
             '**************************************************************************************************************************
         Else
             v = True
-            'activa menú de comunicacions, barra eines de comunicacions
-            fPrincipal.MnuComm.Enabled = True
-            fPrincipal.ToolBarGen.Buttons.Item(2).Enabled = True
 
             'si venim del mode offline tanquem tots els documents oberts abans d'activar el mode de funcionament online
             If vMFuncionament = "MF_OFFLINE" Then
@@ -144,34 +162,18 @@ Public Class FormOpcions
             End If
 
             If v = True Then
+                'activa menú de comunicacions, barra eines de comunicacions
+                fPrincipal.MnuComm.Enabled = True
+                fPrincipal.ToolBarGen.Buttons.Item(2).Enabled = True
+
                 If Me.RBMFProgramacio.Checked = vok Then
                     vMFuncionament = "MF_PROGRAMACIO"
                     vModeFOnline = "MF_PROGRAMACIO"
                 ElseIf Me.RBMFRS485.Checked = vok Then
                     vMFuncionament = "MF_RS485"
                     vModeFOnline = "MF_RS485"
-
-                    If IsNumeric(Me.txtBNDispositius.Text) = vok Then
-                        ' 31 is the largest number of devices allowed on the RS-485 network.
-                        If CType(Me.txtBNDispositius.Text, Double) <= 31 Then
-                            vNDispRS485 = Me.txtBNDispositius.Text
-                            vNDispositius = vNDispRS485
-                        Else
-                            MsgBox(msg(109))
-                            Me.TabControl.TabPages.Item(0).Select()
-                            Me.TabControl.TabPages.Item(0).Focus()
-                            Me.txtBNDispositius.SelectAll()
-                            Me.txtBNDispositius.Focus()
-                            Exit Sub
-                        End If
-                    Else
-                        MsgBox(Me.LblNDispositius.Text & " " & msg(113))
-                        Me.TabControl.TabPages.Item(0).Select()
-                        Me.TabControl.TabPages.Item(0).Focus()
-                        Me.txtBNDispositius.SelectAll()
-                        Me.txtBNDispositius.Focus()
-                        Exit Sub
-                    End If
+                    vNDispRS485 = Me.txtBNDispositius.Text
+                    vNDispositius = vNDispRS485
 
                 End If
 
