@@ -167,8 +167,8 @@ fi: checkOrdreFormulari()
     Public Sub checkOrdreFormulari()
         Dim k As Integer, j As Integer
 
-        ' Starts at 1, so entries 0 and 1 are never compared.
-        k = 1
+        ' Starts at 0, so entries 0 and 1 are compared too.
+        k = 0
         Do While k < fSeqInd
             If fSeqForms(k) = fSeqForms(k + 1) Then
 
