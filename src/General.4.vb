@@ -198,8 +198,8 @@ Partial Module General
                             Exit Do
                         End If
                     ' For a six-character limit the first three characters decide. The next three
-                    ' count only when the first three are equal, and a lower first part also ends
-                    ' the search.
+                    ' count only when the first three are equal, and a lower first part steps down
+                    ' a level.
                     Case 6
                         If versio.Substring(0, 3) > sTmp.Substring(0, 3) Then
                             Exit Do
@@ -207,8 +207,6 @@ Partial Module General
                             If versio.Substring(3, 3) >= sTmp.Substring(3, 3) Then
                                 Exit Do
                             End If
-                        Else
-                            Exit Do
                         End If
                 End Select
                 ' Reaching -1 means the version is below every limit checked. The stored level
@@ -286,8 +284,6 @@ Partial Module General
                             If versio.Substring(3, 3) >= sTmp.Substring(3, 3) Then
                                 Exit Do
                             End If
-                        Else
-                            Exit Do
                         End If
                 End Select
                 nModVerFW(NodeActiu) -= 1
@@ -303,7 +299,7 @@ Partial Module General
         Dim ctrlAct As Boolean
         Dim vDwngrad(), vUPgrad() As String
         Dim quinNGama As Integer
-        ' resp starts as No, so any path that shows no Yes/No box ends with a return of 4.
+        ' resp starts as No, so a Yes/No box not answered Yes ends with a return of 4.
         Dim resp As MsgBoxResult = MsgBoxResult.No
         Dim vLimitFW1 As String(,,)
         Dim esUpgrad As Boolean
@@ -333,6 +329,8 @@ Partial Module General
             Case "SNI"
                 vLimitFW1 = vLimitFW_SNI
                 quinNGama = 0
+                ReDim Preserve vDwngrad(0)
+                ReDim Preserve vUPgrad(0)
             Case "SAA"
                 vLimitFW1 = vLimitFW_SAA
                 quinNGama = 0
@@ -418,6 +416,8 @@ Partial Module General
                     resp = MsgBox(vTmp & " - " & versioFW & vbCrLf & vbCrLf & msg(140) & msg(146), MsgBoxStyle.OkOnly)
                     Return 0
                 End If
+            Else
+                Return 0
             End If
         Else
             'ES DOWNGRADE DE VERDAD
