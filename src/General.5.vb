@@ -230,7 +230,7 @@ Partial Module General
             ' replaces the previous reference.
             Case "CAL" 'Conjunt de calefaccio
                 TipusDevice(NodeActiu) = "CAL"
-                strGama = mdl.Substring(3, 6)
+                strGama = mdl.Substring(3, 3)
                 Select Case strGama
                     Case "SVA"
                         fCALSVA = New calSVA
