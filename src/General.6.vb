@@ -119,7 +119,7 @@ Partial Module General
         Else
             If conE = True And pHist = conG Then    'Comprove si nomes si mostra el 420 i les historiques
                 cont += 2
-                sizeX -= (uc420.Size.Width - ucHist.Size.Width)
+                sizeX -= (uc420.Size.Width + ucHist.Size.Width)
                 sizeX = sizeX / (cont + 1)
                 pXE = sizeX * cont
                 pXE += ucIG.Size.Width
@@ -130,7 +130,7 @@ Partial Module General
                 pYH = sizeY
             ElseIf conE = True And p6Mod = conG Then   'Comprove si nomes es mostra el 420 mes els 6 moduls
                 cont += 2
-                sizeX -= (uc420.Size.Width - uc6Mod.Size.Width)
+                sizeX -= (uc420.Size.Width + uc6Mod.Size.Width)
                 sizeX = sizeX / (cont + 1)
                 pXE = sizeX * cont
                 pXE += ucIG.Size.Width
