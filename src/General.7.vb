@@ -197,7 +197,7 @@ Partial Module General
             'Longitud SNI
             longLOG = 3
             ' Firmware at or above the limit adds 4 log entries, giving 7 instead of 3.
-            If Versio(NodeActiu).Substring(0, 3) >= vLimitFW_SNI(tDevice(NodeActiu), nGama(NodeActiu), 0) Then
+            If versioTmp.Substring(0, 3) >= vLimitFW_SNI(tDevice(NodeActiu), nGama(NodeActiu), 0) Then
                 longLOG = longLOG + 4
             End If
         ElseIf modelTmp.Substring(0, 3) = "SVA" Then
@@ -541,6 +541,8 @@ Partial Module General
                     Case 2
                         'Multiplicar per 100
                         valor = CStr(CDbl(ucT.TBTDet.Text) * 100)
+                    Case Else
+                        valor = ucT.TBTDet.Text
                 End Select
             Case "REP"
                 Select Case ucT.nDecR
@@ -550,6 +552,8 @@ Partial Module General
                     Case 2
                         'Multiplicar per 100
                         valor = CStr(CDbl(ucT.TBTRep.Text) * 100)
+                    Case Else
+                        valor = ucT.TBTRep.Text
                 End Select
             Case "ARR"
                 Select Case ucT.nDecA
@@ -559,6 +563,8 @@ Partial Module General
                     Case 2
                         'Multiplicar per 100
                         valor = CStr(CDbl(ucT.TBTA.Text) * 100)
+                    Case Else
+                        valor = ucT.TBTA.Text
                 End Select
         End Select
 
