@@ -151,6 +151,7 @@ Module Idiomes
                         fPrincipal.MnuNouICC.Text = "Intensidad &CC"
                         fPrincipal.MnuObrir.Text = "&Abrir"
                         fPrincipal.MnuObrirNivell.Text = "&Nivel"
+                        fPrincipal.MnuObrirV1fCA.Text = "&Tensión monofásica CA"
                         fPrincipal.MnuObrirV1fCC.Text = "T&ensión CC"
                         fPrincipal.MnuObrirV3f.Text = "Tensión tri&fásica"
                         fPrincipal.MnuObrirICA.Text = "Intensidad C&A"
@@ -1507,9 +1508,9 @@ Module Idiomes
                 ' Spaces on both sides set the relay count off from the text around it; for
                 ' example " amb " & "2" & " relés" gives " amb 2 relés".
                 msg(64) = " amb "
-                ' MissatgeDescriptiu keeps only the first five characters of this entry when the
-                ' device has a single relay. Any translation must keep the leading space and stay
-                ' at least five characters long.
+                ' MissatgeDescriptiu drops the last character of this entry when the
+                ' device has a single relay. Any translation must keep the leading space and be
+                ' the singular plus one final letter.
                 msg(65) = " relés"
                 msg(66) = " de fins a 80 mòduls"
                 ' Followed directly by the Gama value, so the colon and the trailing space belong
@@ -1904,7 +1905,8 @@ Module Idiomes
                             "El dato se truncará directamente." & vbCrLf & vbCrLf & _
                             "Desea actualizar igualmente la configuración del equipo?"
                 msg(163) = "La funcionalidad de alarma por desviación de frecuencia desaparece." & vbCrLf & _
-                            "La configuración se adaptará a la nueva situación." & vbCrLf & vbCrLf
+                            "La configuración se adaptará a la nueva situación." & vbCrLf & vbCrLf & _
+                            "Desea actualizar igualmente la configuración del equipo?"
                 msg(164) = "Desea actualizar igualmente la configuración del equipo?"
                 msg(165) = "El rango de intensidad permitida por mínima se amplia de una decena una centena del fondo de escala." & vbCrLf & vbCrLf
                 msg(166) = "El rango de corriente admitida por mínima se reduce de una centena a una decena del fondo de escala." & vbCrLf & vbCrLf
@@ -2013,7 +2015,7 @@ Module Idiomes
                 msg(62) = " with 4-20mA loop communication bus"
                 msg(63) = " with RS485 communication bus"
                 msg(64) = " with "
-                ' MissatgeDescriptiu keeps only the first five characters of this entry for a
+                ' MissatgeDescriptiu drops the last character of this entry for a
                 ' single relay.
                 msg(65) = " relays"
                 msg(66) = " with up to 80 modules"
@@ -2487,12 +2489,12 @@ Module Idiomes
         ' msg(64) opens the relay line; the count and msg(65) follow on the same line.
         CursorLocal += vbCrLf & msg(64)
         If NumReles(NodeActiu) = 1 Then
-            ' With one relay the plural ending is dropped by keeping only the first five
-            ' characters of msg(65). For example, " relés" becomes " relé", giving " amb 1 relé".
-            ' msg(65) must therefore be at least five characters long in every language, or
+            ' With one relay the plural ending is dropped by removing the last
+            ' character of msg(65). For example, " relés" becomes " relé", giving " amb 1 relé".
+            ' msg(65) must therefore not be empty in any language, or
             ' Substring throws ArgumentOutOfRangeException. The plural also has to be the singular
             ' plus one trailing letter for this cut to give a word.
-            CursorLocal += CStr(NumReles(NodeActiu)) & msg(65).Substring(0, 5) & vbCrLf
+            CursorLocal += CStr(NumReles(NodeActiu)) & msg(65).Substring(0, msg(65).Length - 1) & vbCrLf
         Else : CursorLocal += CStr(NumReles(NodeActiu)) & msg(65) & vbCrLf
         End If
         ' The line break here closes the Gama line whether or not a bus text follows. If no bus
