@@ -541,7 +541,7 @@ Partial Public Class SAA
             UCMTRL2.UCParam3.vMax = 5000
             UCMTRL2.UCParam3.vMin = 0
 
-            UCMTRL3.UCParam1.nDec = 1
+            UCMTRL3.UCParam1.nDec = 2
             UCMTRL3.UCParam1.cteIng = 1024
             UCMTRL3.UCParam1.vMax = 1000
 
@@ -1604,7 +1604,7 @@ Partial Public Class SAA
             End Select
 
             Select Case UC420.CMBSel420.SelectedIndex
-                Case 2
+                Case 1
                     emplenaValorsTB(UC420.TB4mA.Text, UCMTRL1.UCParam2)
                     emplenaValorsTB(UC420.TB20mA.Text, UCMTRL1.UCParam2)
                     vFlagLlC = 5
@@ -1614,7 +1614,7 @@ Partial Public Class SAA
             End Select
 
             Select Case UC420.CMBSel420.SelectedIndex
-                Case 1
+                Case 2
                     emplenaValorsTB(UC420.TB4mA.Text, UCMTRL1.UCParam3)
                     emplenaValorsTB(UC420.TB20mA.Text, UCMTRL1.UCParam3)
                     vFlagLlC = 4
