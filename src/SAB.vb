@@ -226,6 +226,10 @@ Public Class SAB
         If Not fSalvat(NodeActiu) Then
             If Resposta = MsgBoxResult.Yes Then
                 saveSpecificFile(Me.FileName)
+                If Not fSalvat(NodeActiu) Then
+                    e.Cancel = True
+                    Exit Sub
+                End If
             End If
         End If
 
