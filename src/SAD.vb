@@ -1342,7 +1342,7 @@ Public Class SAD
                 EmplenaValorsTB(AdaptaValorsVisualitzacio(vI20mA, UCMTRL1.UCParam1), UCMTRL1.UCParam1)
             End If
 
-            If UC420.CMBSel420.SelectedIndex = 2 Then
+            If UC420.CMBSel420.SelectedIndex = 1 Then
                 emplenaValorsTB(UC420.TB4mA.Text, UCMTRL1.UCParam2)
                 emplenaValorsTB(UC420.TB20mA.Text, UCMTRL1.UCParam2)
                 vFlagLlC = 5
@@ -1371,6 +1371,7 @@ Public Class SAD
         'Refrescament llaç de corrent
         Valors(idxV) = 0
         Valors(idxV) = Valors(idxV) Or (UCInterf.CMBRefresc.SelectedIndex * 4)
+        If es420(NodeActiu) = True Then Valors(idxV) = Valors(idxV) Or (UC420.CMBSel420.SelectedIndex * 16)
         idxV = idxV + 1
 
         If Versio(NodeActiu).Substring(0, 3) >= vLimitTROM_SAD(tDevice(NodeActiu), nGama(NodeActiu), 5) Then
@@ -1384,10 +1385,14 @@ Public Class SAD
 
             idxV = idxV + 1
 
+            'Unitat tensió reposo
+            Valors(idxV) = UCInfoGral.CMBInf4.SelectedIndex * 1
+            idxV = idxV + 1
+        Else
+            'Magnitud
+            Valors(idxV) = vMagVar
+            idxV = idxV + 1
         End If
-        'Unitat tensió reposo
-        Valors(idxV) = UCInfoGral.CMBInf4.SelectedIndex * 1
-        idxV = idxV + 1
 
         'Signe i unitat de les tensions de Setpoint i reset + desfase del LAC
         If (UCInfoGral.TBInf2.Text.Substring(0, 1) = "-") Then
