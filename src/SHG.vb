@@ -219,6 +219,10 @@ Public Class SHG
         If fSalvat(NodeActiu) = False Then
             If resposta = vbYes Then
                 Me.saveSpecificFile(FileName)
+                If fSalvat(NodeActiu) = False Then
+                    e.Cancel = True
+                    Exit Sub
+                End If
             End If
         End If
         ' The node number is taken before remFormulari, so the erased tree node is this form's
