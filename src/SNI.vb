@@ -781,8 +781,8 @@ Public Class SNI
                 UCMTRL1.UCParam1.TBMaxRep.Enabled = True
             End If
 
-            UCMTRL1.UCParam1.vMaxDet = Dec2Hex(vModDetecR1)
-            UCMTRL1.UCParam1.vMaxRep = Dec2Hex(vModReposR1)
+            UCMTRL1.UCParam1.vMaxDet = vModDetecR1
+            UCMTRL1.UCParam1.vMaxRep = vModReposR1
 
             ' Recupera els ticks de les caixes de temps de TMR
             TextesCaixesTempoRi(UCTRL1.CMBMDet, UCTRL1.CMBMRep, algunParamActiu(1), vDetRetardadaR1, vRepRetardadaR1)
