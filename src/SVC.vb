@@ -729,6 +729,10 @@ LogicaExit:
             vHistMaxV = AgrupaHexValues(vHistMaxV_2, vHistMaxV_1)
             .UCHist.vHist1 = vHistMaxV
             If es420(NodeActiu) = retorn Then
+                vV4mA = AgrupaHexValues(vV4mA_2, vV4mA_1)
+                vV20mA = AgrupaHexValues(vV20mA_2, vV20mA_1)
+                vR4mA = AgrupaHexValues(vR4mA_2, vR4mA_1)
+                vR20mA = AgrupaHexValues(vR20mA_2, vR20mA_1)
                 .UC420.CMBSel420.Text = .UC420.CMBSel420.Items(Int(vAcReLlaç / 16))
                 Select Case Int(vAcReLlaç / 16)
                     Case Is = 0
