@@ -474,6 +474,10 @@ Public Class SVI
         Me.UCHist.vHist1 = vHistMaxV
 
         If es420(modConstants.NodeActiu) = True Then
+            vV4mA = AgrupaHexValues(vV4mA_2, vV4mA_1)
+            vV20mA = AgrupaHexValues(vV20mA_2, vV20mA_1)
+            vR4mA = AgrupaHexValues(vR4mA_2, vR4mA_1)
+            vR20mA = AgrupaHexValues(vR20mA_2, vR20mA_1)
             Me.UC420.CMBSel420.Text = Me.UC420.CMBSel420.Items(Int(vAcReLlaç / 16))
             Select Case (Int(vAcReLlaç / 16))
                 Case 0
@@ -744,6 +748,7 @@ Public Class SVI
         idxV = idxV + 1
         Valors(idxV) = 0
         Valors(idxV) = Valors(idxV) Or (Me.UCInterf.CMBRefresc.SelectedIndex * 4)
+        If es420(modConstants.NodeActiu) = True Then Valors(idxV) = Valors(idxV) Or (Me.UC420.CMBSel420.SelectedIndex * 16)
         idxV = idxV + 1
         If modConstants.NumReles(NodeActiu) > 0 Then
             emplenaValorsTB_TMR(Me.UCTRL1, True)
