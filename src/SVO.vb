@@ -358,6 +358,10 @@ Public Class SVO
         If fSalvat(NodeActiu) = False Then
             If resposta = MsgBoxResult.Yes Then
                 saveSpecificFile(Me.FileName)
+                If fSalvat(NodeActiu) = False Then
+                    e.Cancel = True
+                    Exit Sub
+                End If
             End If
         End If
 
@@ -1924,6 +1928,9 @@ Public Class SVO
                     Exit Sub
                 ElseIf resposta = MsgBoxResult.Yes Then
                     saveSpecificFile(Me.FileName)
+                    If fSalvat(NodeActiu) = False Then
+                        Exit Sub
+                    End If
                 End If
             End If
         End If
@@ -2221,11 +2228,11 @@ Public Class SVO
 
             If es420(NodeActiu) = ModelCEC_W Then
                 Select Case UC420.CMBSel420.SelectedIndex
-                    Case 0
+                    Case 0, 1, 2
                         UC420.controlValParametre(UCMTRL1.UCParam1, 0)
-                    Case 1
+                    Case 3
                         UC420.controlValParametre(UCMTRL1.UCParam3, 0)
-                    Case 2
+                    Case 4
                         UC420.controlValParametre(UCMTRL1.UCParam2, 0)
                 End Select
             End If
