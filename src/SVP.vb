@@ -454,6 +454,10 @@ Public Class SVP
 		If fSalvat(NodeActiu) = False Then
 			If response = MsgBoxResult.Yes Then
 				saveSpecificFile(Me.FileName)
+				If fSalvat(NodeActiu) = False Then
+					e.Cancel = True
+					Exit Sub
+				End If
 			End If
 		End If
 		' Salvem el node que tanca i netegem les variables corresponents
