@@ -293,11 +293,15 @@ Partial Module General
                 ct1 = 16384
 
                 Select Case (CInt(Gama(NodeActiu)))
+                    Case "110"
+                        ct2 = 456
                     Case "230"
                         ct2 = 456
                     Case "400"
                         ' NO ES CARREGA LA CTE D'INGENIERIA / 2 PER CALCULAR, 
                         ' PER TANT ES DIVIDEIX PER DOS EL RESULTAT DE CONVERSIO DE HEX2DEC
+                        ct2 = 456
+                    Case "440"
                         ct2 = 456
                     Case "690"
                         ct2 = 456
@@ -308,6 +312,8 @@ Partial Module General
                 Select Case Gama(NodeActiu).ToUpper
                     Case "24V"
                         ct2 = 1600
+                    Case "48V"
+                        ct2 = 9120
                     Case "125"
                         ct2 = 832
                     Case "V10"
@@ -324,6 +330,8 @@ Partial Module General
                 ct1 = 16384
                 Select Case Gama(NodeActiu).ToUpper
                     Case "24V"
+                        ct2 = 2280
+                    Case "48V"
                         ct2 = 2280
                     Case "125"
                         ct2 = 2280
