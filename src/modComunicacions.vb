@@ -449,6 +449,13 @@ TancaPort:
                     BytesInici(0) = CByte(NodeActiu + 1)
                     BytesInici(1) = CINC
                     CanviTipus = 1
+                ElseIf ctrlParitat(NodeActiu) <> typeCtrlParitat.segonsDadaAddr Then
+                    BytesInici(0) = CByte(NodeActiu + 1)
+                    BytesInici(1) = CINI
+                    BytesInici(2) = CDOS
+                    BytesInici(3) = CTRE
+                    BytesInici(4) = CCMC
+                    CanviTipus = 4
                 End If
             Else
                 ' control d'error de recepció
