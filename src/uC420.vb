@@ -11,6 +11,8 @@ Public Class uC420
     ''' changing the size.
     ''' </summary>
     Dim origFontSize As Single
+    Dim fontNegreta As Font
+    Dim fontNormal As Font
     ''' <summary>
     ''' Values are held in device units scaled by 10^nDec, so 12.5 with nDec = 1 is stored as 125.
     ''' The setters divide only for display.
@@ -566,10 +568,11 @@ Public Class uC420
         ' The size is taken from the control font when the control loads. Later changes to the
         ' control font are not picked up by the focus handlers.
         origFontSize = Me.Font.Size
+        fontNegreta = New Font("VERDANA", origFontSize, FontStyle.Bold)
+        fontNormal = New Font("VERDANA", origFontSize, FontStyle.Regular)
     End Sub
     Private Sub TB4mA_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TB4mA.Enter
-        ' A new Font is built on every focus change, always in VERDANA at origFontSize.
-        TB4mA.Font = New Font("VERDANA", origFontSize, FontStyle.Bold)
+        TB4mA.Font = fontNegreta
     End Sub
 
     ''' <summary>
@@ -577,7 +580,7 @@ Public Class uC420
     ''' is still reset if it is in range.
     ''' </summary>
     Private Sub TB4mA_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TB4mA.Leave
-        TB4mA.Font = New Font("VERDANA", origFontSize, FontStyle.Regular)
+        TB4mA.Font = fontNormal
 
         ' For each device type, the parameter control chosen here decides the limits that are
         ' checked. It should stay aligned with the parameter used in
@@ -665,9 +668,9 @@ Public Class uC420
                     Case 0, 1, 2
                         Call controlValParametre(fSVO(NodeActiu).UCMTRL1.UCParam1, 1)
                     Case 3
-                        Call controlValParametre(fSVO(NodeActiu).UCMTRL1.UCParam2, 1)
-                    Case 4
                         Call controlValParametre(fSVO(NodeActiu).UCMTRL1.UCParam3, 1)
+                    Case 4
+                        Call controlValParametre(fSVO(NodeActiu).UCMTRL1.UCParam2, 1)
 
                 End Select
 
@@ -695,14 +698,14 @@ Public Class uC420
     End Sub
 
     Private Sub TB20mA_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TB20mA.Enter
-        TB20mA.Font = New Font("VERDANA", origFontSize, FontStyle.Bold)
+        TB20mA.Font = fontNegreta
     End Sub
 
     ''' <summary>
     ''' Same as TB4mA_Leave, but with ord 2, so only the 20 mA box can turn red.
     ''' </summary>
     Private Sub TB20mA_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TB20mA.Leave
-        TB20mA.Font = New Font("VERDANA", origFontSize, FontStyle.Regular)
+        TB20mA.Font = fontNormal
         Select Case TipusDevice(NodeActiu)
             Case "SAA"
                 Select Case CMBSel420.SelectedIndex
@@ -786,9 +789,9 @@ Public Class uC420
                     Case 0, 1, 2
                         Call controlValParametre(fSVO(NodeActiu).UCMTRL1.UCParam1, 2)
                     Case 3
-                        Call controlValParametre(fSVO(NodeActiu).UCMTRL1.UCParam2, 2)
-                    Case 4
                         Call controlValParametre(fSVO(NodeActiu).UCMTRL1.UCParam3, 2)
+                    Case 4
+                        Call controlValParametre(fSVO(NodeActiu).UCMTRL1.UCParam2, 2)
 
                 End Select
 
