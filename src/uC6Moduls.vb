@@ -4,10 +4,12 @@
 ''' </summary>
 Public Class uC6Moduls
     ''' <summary>
-    ''' Read from the control's font in Load. The Enter and Leave handlers build fonts from it, so
-    ''' Load must run before any box gets focus, or a size of zero makes the Font constructor throw.
+    ''' Read from the control's font in Load, where the bold and regular fonts used by the Enter and
+    ''' Leave handlers are built from it, so Load must run before any box gets focus.
     ''' </summary>
     Dim origFontSize As Single
+    Dim fontBold As Font
+    Dim fontRegular As Font
 
     Public Sub New()
         MyBase.New()
@@ -192,9 +194,16 @@ Public Class uC6Moduls
     Private Sub uC6Moduls_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Captured once, so the bold and regular fonts keep the control's size.
         origFontSize = MyBase.Font.Size
+        fontBold = New Font("VERDANA", origFontSize, FontStyle.Bold)
+        fontRegular = New Font("VERDANA", origFontSize, FontStyle.Regular)
+    End Sub
+
+    Private Sub uC6Moduls_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
+        If fontBold IsNot Nothing Then fontBold.Dispose()
+        If fontRegular IsNot Nothing Then fontRegular.Dispose()
     End Sub
     Private Sub TBProp1_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TBProp1.Enter
-        TBProp1.Font = New Font("VERDANA", origFontSize, FontStyle.Bold)
+        TBProp1.Font = fontBold
     End Sub
 
     ''' <summary>
@@ -202,51 +211,51 @@ Public Class uC6Moduls
     ''' the only feedback.
     ''' </summary>
     Private Sub TBProp1_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TBProp1.Leave
-        TBProp1.Font = New Font("VERDANA", origFontSize, FontStyle.Regular)
+        TBProp1.Font = fontRegular
         controlValParametre(1)
     End Sub
 
     Private Sub TBProp2_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TBProp2.Enter
-        TBProp2.Font = New Font("VERDANA", origFontSize, FontStyle.Bold)
+        TBProp2.Font = fontBold
     End Sub
 
     Private Sub TBProp2_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TBProp2.Leave
-        TBProp2.Font = New Font("VERDANA", origFontSize, FontStyle.Regular)
+        TBProp2.Font = fontRegular
         controlValParametre(2)
     End Sub
     Private Sub TBProp3_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TBProp3.Enter
-        TBProp3.Font = New Font("VERDANA", origFontSize, FontStyle.Bold)
+        TBProp3.Font = fontBold
     End Sub
 
     Private Sub TBProp3_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TBProp3.Leave
-        TBProp3.Font = New Font("VERDANA", origFontSize, FontStyle.Regular)
+        TBProp3.Font = fontRegular
         controlValParametre(3)
 
     End Sub
     Private Sub TBProp4_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TBProp4.Enter
-        TBProp4.Font = New Font("VERDANA", origFontSize, FontStyle.Bold)
+        TBProp4.Font = fontBold
     End Sub
 
     Private Sub TBProp4_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TBProp4.Leave
-        TBProp4.Font = New Font("VERDANA", origFontSize, FontStyle.Regular)
+        TBProp4.Font = fontRegular
         controlValParametre(4)
 
     End Sub
     Private Sub TBProp5_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TBProp5.Enter
-        TBProp5.Font = New Font("VERDANA", origFontSize, FontStyle.Bold)
+        TBProp5.Font = fontBold
     End Sub
 
     Private Sub TBProp5_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TBProp5.Leave
-        TBProp5.Font = New Font("VERDANA", origFontSize, FontStyle.Regular)
+        TBProp5.Font = fontRegular
         controlValParametre(5)
 
     End Sub
     Private Sub TBProp6_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TBProp6.Enter
-        TBProp6.Font = New Font("VERDANA", origFontSize, FontStyle.Bold)
+        TBProp6.Font = fontBold
     End Sub
 
     Private Sub TBProp6_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TBProp6.Leave
-        TBProp6.Font = New Font("VERDANA", origFontSize, FontStyle.Regular)
+        TBProp6.Font = fontRegular
         controlValParametre(6)
 
     End Sub
