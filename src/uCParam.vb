@@ -21,6 +21,8 @@ Public Class uCParam
     ''' </summary>
     Public nDec As Integer
     Private origFontSize As Single
+    Private fontNegreta As Font
+    Private fontNormal As Font
 #End Region
 
 #Region "      Constructor"
@@ -157,6 +159,8 @@ Public Class uCParam
     Private Sub uCParam_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'guarda el tamany de la tipograia de el textbox
         origFontSize = Me.Font.Size
+        fontNegreta = New Font("VERDANA", Me.origFontSize, FontStyle.Bold)
+        fontNormal = New Font("VERDANA", Me.origFontSize, FontStyle.Regular)
 
         ' The boxes are hidden only once, at load. paramMxMn must be set before the control loads,
         ' and later changes do not show or hide anything.
@@ -260,10 +264,10 @@ Public Class uCParam
 
     Private Sub TBMinDet_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TBMinDet.Enter
         'cuan es rep el focus li posam en negret
-        Me.TBMinDet.Font = New Font("VERDANA", Me.origFontSize, FontStyle.Bold)
+        Me.TBMinDet.Font = fontNegreta
     End Sub
     Private Sub TBMinDet_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TBMinDet.Leave
-        Me.TBMinDet.Font = New Font("VERDANA", Me.origFontSize, FontStyle.Regular)
+        Me.TBMinDet.Font = fontNormal
 
         ' Leaving a box checks every field but flags only this one. Other wrong fields stay as
         ' last coloured.
@@ -271,27 +275,27 @@ Public Class uCParam
     End Sub
     Private Sub TBMinRep_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TBMinRep.Enter
         'cuan es rep el focus li posam en negret
-        Me.TBMinRep.Font = New Font("VERDANA", Me.origFontSize, FontStyle.Bold)
+        Me.TBMinRep.Font = fontNegreta
     End Sub
     Private Sub TBMinRep_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TBMinRep.Leave
-        Me.TBMinRep.Font = New Font("VERDANA", Me.origFontSize, FontStyle.Regular)
+        Me.TBMinRep.Font = fontNormal
 
         controlValParametre(2)
     End Sub
     Private Sub TBMaxDet_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TBMaxDet.Enter
         'cuan es rep el focus li posam en negret
-        Me.TBMaxDet.Font = New Font("VERDANA", Me.origFontSize, FontStyle.Bold)
+        Me.TBMaxDet.Font = fontNegreta
     End Sub
     Private Sub TBMaxDet_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TBMaxDet.Leave
-        Me.TBMaxDet.Font = New Font("VERDANA", Me.origFontSize, FontStyle.Regular)
+        Me.TBMaxDet.Font = fontNormal
         controlValParametre(4)
     End Sub
     Private Sub TBMaxRep_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TBMaxRep.Enter
         'cuan es rep el focus li posam en negret
-        Me.TBMaxRep.Font = New Font("VERDANA", Me.origFontSize, FontStyle.Bold)
+        Me.TBMaxRep.Font = fontNegreta
     End Sub
     Private Sub TBMaxRep_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TBMaxRep.Leave
-        Me.TBMaxRep.Font = New Font("VERDANA", Me.origFontSize, FontStyle.Regular)
+        Me.TBMaxRep.Font = fontNormal
 
         controlValParametre(3)
     End Sub
