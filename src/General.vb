@@ -60,7 +60,8 @@ Module General
             Next
 
             modConstants.saveAllFiles = 0
-            Return True
+            ' A window whose save failed stays open, and then not every window is closed.
+            Return Inici.fPrincipal.MdiChildren.Length = 0
         Else
             Return False
         End If

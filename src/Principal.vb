@@ -1024,7 +1024,7 @@ Public Class Principal
         Else
             '1 = precondició cas de tancar
             'disparada per un event
-            closeMdiWindows(3)
+            If Not closeMdiWindows(3) Then e.Cancel = True
 
         End If
 

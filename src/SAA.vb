@@ -356,7 +356,13 @@ Partial Public Class SAA
 
         ' Saves only when the data is still unsaved and the answer is Yes.
         If fSalvat(NodeActiu) = False Then
-            If Resp = MsgBoxResult.Yes Then saveSpecificFile(Me.FileName)
+            If Resp = MsgBoxResult.Yes Then
+                saveSpecificFile(Me.FileName)
+                If fSalvat(NodeActiu) = False Then
+                    e.Cancel = True
+                    Exit Sub
+                End If
+            End If
         End If
 
         ' NodeActiu is read before remFormulari, so eraseTreeViewNode gets the node this form had

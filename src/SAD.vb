@@ -217,6 +217,10 @@ Public Class SAD
         ElseIf fSalvat(modConstants.NodeActiu) = False Then
             If msgboxres = MsgBoxResult.Yes Then
                 saveSpecificFile(Me.FileName)
+                If fSalvat(modConstants.NodeActiu) = False Then
+                    e.Cancel = True
+                    Exit Sub
+                End If
             End If
         End If
 

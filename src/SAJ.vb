@@ -219,7 +219,13 @@ Partial Public Class SAJ
 
         'tancar el formulari
         If fSalvat(NodeActiu) = False Then
-            If result = MsgBoxResult.Yes Then saveSpecificFile(Me.FileName)
+            If result = MsgBoxResult.Yes Then
+                saveSpecificFile(Me.FileName)
+                If fSalvat(NodeActiu) = False Then
+                    e.Cancel = True
+                    Exit Sub
+                End If
+            End If
         End If
         Dim auxI As Integer
         ' NodeActiu is read before remFormulari runs, so the node erased is this form's.

@@ -302,6 +302,10 @@ Public Class SHA
         If fSalvat(NodeActiu) = False Then
             If respSha = MsgBoxResult.Yes Then
                 Me.saveSpecificFile(Me.FileName)
+                If fSalvat(NodeActiu) = False Then
+                    e.Cancel = True
+                    Exit Sub
+                End If
             End If
         End If
 

@@ -258,6 +258,10 @@ Public Class SNI
             If result = MsgBoxResult.Yes Then
                 ' Desa l'historial del formulari especificat
                 saveSpecificFile(Me.FileName)
+                If Not fSalvat(NodeActiu) Then
+                    e.Cancel = True
+                    Exit Sub
+                End If
             End If
 
         End If

@@ -317,6 +317,10 @@ Public Class SVA
             If fSalvat(NodeActiu) = False Then
                 If nRet = MsgBoxResult.Yes Then
                     saveSpecificFile(FileName)
+                    If fSalvat(NodeActiu) = False Then
+                        e.Cancel = True
+                        Exit Sub
+                    End If
                 End If
 
             End If

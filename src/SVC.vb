@@ -174,6 +174,10 @@ Public Class SVC
         If fSalvat(NodeActiu) = False Then
             If res = MsgBoxResult.Yes Then
                 saveSpecificFile(Me.FileName)
+                If fSalvat(NodeActiu) = False Then
+                    e.Cancel = True
+                    Exit Sub
+                End If
             End If
         End If
 

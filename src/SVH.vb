@@ -330,6 +330,10 @@ Public Class SVH
         If Not fSalvat(NodeActiu) Then
             If Resposta = MsgBoxResult.Yes Then
                 Call saveSpecificFile(Me.FileName)
+                If Not fSalvat(NodeActiu) Then
+                    e.Cancel = True
+                    Exit Sub
+                End If
             End If
         End If
 

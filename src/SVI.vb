@@ -180,6 +180,10 @@ Public Class SVI
         If fSalvat(modConstants.NodeActiu) = False Then
             If resposta = MsgBoxResult.Yes Then
                 saveSpecificFile(Me.FileName)
+                If modConstants.fSalvat(modConstants.NodeActiu) = False Then
+                    e.Cancel = True
+                    Exit Sub
+                End If
             End If
         End If
         ' NodeActiu is copied before remFormulari runs, so eraseTreeViewNode gets this form's node

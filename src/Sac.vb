@@ -340,6 +340,10 @@ Public Class SAC
         If Not modConstants.fSalvat(modConstants.NodeActiu) Then
             If res = MsgBoxResult.Yes Then
                 saveSpecificFile(FileName)
+                If Not modConstants.fSalvat(modConstants.NodeActiu) Then
+                    e.Cancel = True
+                    Exit Sub
+                End If
             End If
         End If
 
