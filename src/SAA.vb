@@ -1905,6 +1905,7 @@ Partial Public Class SAA
                     Exit Sub
                 ElseIf Resp = MsgBoxResult.Yes Then
                     saveSpecificFile(Me.FileName)
+                    If fSalvat(NodeActiu) = False Then Exit Sub
                 End If
             End If
         End If

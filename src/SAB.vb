@@ -1211,7 +1211,10 @@ Public Class SAB
             If Not fSalvat(NodeActiu) Then
                 Resposta = MsgBox(Idiomes.msg(115) & ControlChars.NewLine & ControlChars.NewLine & Idiomes.msg(116), MsgBoxStyle.YesNoCancel)
                 If Resposta = MsgBoxResult.Cancel Then Exit Sub
-                If Resposta = MsgBoxResult.Yes Then saveSpecificFile(Me.FileName)
+                If Resposta = MsgBoxResult.Yes Then
+                    saveSpecificFile(Me.FileName)
+                    If Not fSalvat(NodeActiu) Then Exit Sub
+                End If
             End If
         End If
 

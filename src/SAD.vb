@@ -1622,6 +1622,7 @@ Public Class SAD
                 MsgBoxStyle.YesNoCancel)
                     Case MsgBoxResult.Yes
                         saveSpecificFile(Me.FileName)
+                        If fSalvat(NodeActiu) = False Then Exit Sub
                     Case MsgBoxResult.Cancel
                         Exit Sub
                 End Select

@@ -1404,7 +1404,10 @@ Partial Public Class SAJ
             If Not fSalvat(NodeActiu) Then
                 result = MsgBox(Idiomes.msg(115) & vbCrLf & vbCrLf & Idiomes.msg(116), MsgBoxStyle.YesNoCancel)
                 If result = MsgBoxResult.Cancel Then Exit Sub
-                If result = MsgBoxResult.Yes Then saveSpecificFile(Me.FileName)
+                If result = MsgBoxResult.Yes Then
+                    saveSpecificFile(Me.FileName)
+                    If Not fSalvat(NodeActiu) Then Exit Sub
+                End If
             End If
         End If
 

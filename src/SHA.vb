@@ -1374,6 +1374,7 @@ Public Class SHA
                     Exit Sub
                 ElseIf respMBoxMain = MsgBoxResult.Yes Then
                     Me.saveSpecificFile(Me.FileName)
+                    If Not fSalvat(NodeActiu) Then Exit Sub
 
                 End If
             End If

@@ -1081,6 +1081,7 @@ Public Class SHG
 
                     Case vbYes
                         Me.saveSpecificFile(FileName)
+                        If fSalvat(NodeActiu) = False Then Exit Sub
                 End Select
             End If
         End If

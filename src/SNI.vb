@@ -1216,6 +1216,7 @@ Public Class SNI
                 ' Si l'usuari vol desar l'actual:
                 If result = MsgBoxResult.Yes Then
                     saveSpecificFile(Me.FileName)
+                    If Not fSalvat(NodeActiu) Then Exit Sub
                 ElseIf result = MsgBoxResult.Cancel Then
                     ' No fa res i surt de la rutina, tal i com havia entrat.
                     ' Si no vol desar el formulari se segueix amb la recuperació de l'aparell

@@ -1704,6 +1704,7 @@ Public Class SVA
                 End If
                 If nRet = MsgBoxResult.Yes Then
                     saveSpecificFile(FileName)
+                    If fSalvat(NodeActiu) = False Then Exit Sub
                 End If
             End If
         End If

@@ -1224,6 +1224,7 @@ LogicaExit:
                 If resultat1 = MsgBoxResult.Cancel Then Exit Sub
                 If resultat1 = MsgBoxResult.Yes Then
                     saveSpecificFile(Me.FileName)
+                    If fSalvat(NodeActiu) = False Then Exit Sub
                 End If
             End If
         End If

@@ -1568,7 +1568,10 @@ Public Class SVH
             If Not fSalvat(NodeActiu) Then
                 Resposta = MsgBox(msg(115) & vbCrLf & vbCrLf & msg(116), MsgBoxStyle.YesNoCancel)
                 If (Resposta = MsgBoxResult.Cancel) Then Exit Sub
-                If (Resposta = MsgBoxResult.Yes) Then Call Me.saveSpecificFile(Me.FileName)
+                If (Resposta = MsgBoxResult.Yes) Then
+                    Call Me.saveSpecificFile(Me.FileName)
+                    If Not fSalvat(NodeActiu) Then Exit Sub
+                End If
             End If
         End If
 

@@ -880,6 +880,7 @@ Public Class SVI
                     Exit Sub
                 ElseIf r = MsgBoxResult.Yes Then
                     Me.saveSpecificFile(Me.FileName)
+                    If modConstants.fSalvat(modConstants.NodeActiu) = False Then Exit Sub
                 End If
             End If
         End If

@@ -2297,6 +2297,7 @@ Public Class SVP
 					Exit Sub
 				ElseIf response = MsgBoxResult.Yes Then 
 					saveSpecificFile(Me.FileName)
+					If fSalvat(NodeActiu) = False Then Exit Sub
 				End If
 			End If
 		End If

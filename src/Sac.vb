@@ -1632,6 +1632,7 @@ Sortir:
                     Exit Sub
                 ElseIf res = MsgBoxResult.Yes Then
                     saveSpecificFile(FileName)
+                    If Not modConstants.fSalvat(modConstants.NodeActiu) Then Exit Sub
                 End If
             End If
         End If
