@@ -1443,22 +1443,22 @@ Public Class SVA
             End If
 
             If UC420.CMBSel420.SelectedIndex = 1 Then
-                emplenaValorsTB(UC420.TB4mA.Text, UCMTRL1.UCParam3)
-                emplenaValorsTB(UC420.TB20mA.Text, UCMTRL1.UCParam3)
+                emplenaValorsTB(UC420.TB4mA.Text, UCMTRL1.UCParam2)
+                emplenaValorsTB(UC420.TB20mA.Text, UCMTRL1.UCParam2)
                 vFlagLlC = 13
             Else
-                emplenaValorsTB(AdaptaValorsVisualitzacio(vCC4mA, UCMTRL1.UCParam3), UCMTRL1.UCParam3)
-                emplenaValorsTB(AdaptaValorsVisualitzacio(vCC20mA, UCMTRL1.UCParam3), UCMTRL1.UCParam3)
+                emplenaValorsTB(AdaptaValorsVisualitzacio(vF4mA, UCMTRL1.UCParam2), UCMTRL1.UCParam2)
+                emplenaValorsTB(AdaptaValorsVisualitzacio(vF20mA, UCMTRL1.UCParam2), UCMTRL1.UCParam2)
 
             End If
 
             If UC420.CMBSel420.SelectedIndex = 2 Then
-                emplenaValorsTB(UC420.TB4mA.Text, UCMTRL1.UCParam2)
-                emplenaValorsTB(UC420.TB20mA.Text, UCMTRL1.UCParam2)
+                emplenaValorsTB(UC420.TB4mA.Text, UCMTRL1.UCParam3)
+                emplenaValorsTB(UC420.TB20mA.Text, UCMTRL1.UCParam3)
                 vFlagLlC = 11
             Else
-                emplenaValorsTB(AdaptaValorsVisualitzacio(vF4mA, UCMTRL1.UCParam2), UCMTRL1.UCParam2)
-                emplenaValorsTB(AdaptaValorsVisualitzacio(vF20mA, UCMTRL1.UCParam2), UCMTRL1.UCParam2)
+                emplenaValorsTB(AdaptaValorsVisualitzacio(vCC4mA, UCMTRL1.UCParam3), UCMTRL1.UCParam3)
+                emplenaValorsTB(AdaptaValorsVisualitzacio(vCC20mA, UCMTRL1.UCParam3), UCMTRL1.UCParam3)
 
             End If
             Valors(idxV) = vFlagLlC

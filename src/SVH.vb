@@ -1286,20 +1286,20 @@ Public Class SVH
                 Call emplenaValorsTB(AdaptaValorsVisualitzacio(vV20mA, UCMTRL1.UCParam1), UCMTRL1.UCParam1)
             End If
             If Me.UC420.CMBSel420.SelectedIndex = 1 Then
-                Call emplenaValorsTB(UC420.TB4mA.Text, UCMTRL1.UCParam3)
-                Call emplenaValorsTB(UC420.TB20mA.Text, UCMTRL1.UCParam3)
-                vFlagLlC = 13
-            Else
-                Call emplenaValorsTB(AdaptaValorsVisualitzacio(vCC4mA, UCMTRL1.UCParam3), UCMTRL1.UCParam3)
-                Call emplenaValorsTB(AdaptaValorsVisualitzacio(vCC20mA, UCMTRL1.UCParam3), UCMTRL1.UCParam3)
-            End If
-            If Me.UC420.CMBSel420.SelectedIndex = 2 Then
                 Call emplenaValorsTB(UC420.TB4mA.Text, UCMTRL1.UCParam2)
                 Call emplenaValorsTB(UC420.TB20mA.Text, UCMTRL1.UCParam2)
-                vFlagLlC = 11
+                vFlagLlC = 13
             Else
                 Call emplenaValorsTB(AdaptaValorsVisualitzacio(vF4mA, UCMTRL1.UCParam2), UCMTRL1.UCParam2)
                 Call emplenaValorsTB(AdaptaValorsVisualitzacio(vF20mA, UCMTRL1.UCParam2), UCMTRL1.UCParam2)
+            End If
+            If Me.UC420.CMBSel420.SelectedIndex = 2 Then
+                Call emplenaValorsTB(UC420.TB4mA.Text, UCMTRL1.UCParam3)
+                Call emplenaValorsTB(UC420.TB20mA.Text, UCMTRL1.UCParam3)
+                vFlagLlC = 11
+            Else
+                Call emplenaValorsTB(AdaptaValorsVisualitzacio(vCC4mA, UCMTRL1.UCParam3), UCMTRL1.UCParam3)
+                Call emplenaValorsTB(AdaptaValorsVisualitzacio(vCC20mA, UCMTRL1.UCParam3), UCMTRL1.UCParam3)
             End If
 
             Valors(idxV) = vFlagLlC

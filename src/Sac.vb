@@ -1334,7 +1334,7 @@ Sortir:
                 emplenaValorsTB(AdaptaValorsVisualitzacio(vI20mA, UCMTRL1.UCParam1), UCMTRL1.UCParam1)
             End If
 
-            If UC420.CMBSel420.SelectedIndex = 2 Then
+            If UC420.CMBSel420.SelectedIndex = 1 Then
                 'F4mA
                 emplenaValorsTB(UC420.TB4mA.Text, UCMTRL1.UCParam2)
                 '20mA
@@ -1345,7 +1345,7 @@ Sortir:
                 emplenaValorsTB(AdaptaValorsVisualitzacio(vF20mA, UCMTRL1.UCParam2), UCMTRL1.UCParam2)
             End If
 
-            If UC420.CMBSel420.SelectedIndex = 1 Then
+            If UC420.CMBSel420.SelectedIndex = 2 Then
                 'CC4mA
                 emplenaValorsTB(UC420.TB4mA.Text, UCMTRL1.UCParam3)
                 '20mA
@@ -1909,6 +1909,8 @@ Sortir:
                             UC420.controlValParametre(UCMTRL1.UCParam1, 0)
                         Case 1
                             UC420.controlValParametre(UCMTRL1.UCParam2, 0)
+                        Case 2
+                            UC420.controlValParametre(UCMTRL1.UCParam3, 0)
                     End Select
                 End If
 
@@ -1978,6 +1980,8 @@ Sortir:
                     auxi = UC420.controlValParametre(Me.UCMTRL1.UCParam1, 0)
                 Case 1
                     auxi = UC420.controlValParametre(Me.UCMTRL1.UCParam2, 0)
+                Case 2
+                    auxi = UC420.controlValParametre(Me.UCMTRL1.UCParam3, 0)
             End Select
             If auxi = False Then success = auxi
         End If
