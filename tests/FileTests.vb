@@ -76,4 +76,53 @@ Public Class FileTests
             bus.Kill()
         End Try
     End Sub
+
+    ' Close on a changed window, Yes to saving, then Cancel in the save dialog: the window and its
+    ' node stay, and closing every window says so.
+    <Fact>
+    Public Sub CloseKeepsAWindowWhoseSaveIsCancelled()
+        Arrenca()
+        Dim bus As Process = Nothing
+        Dim f As SVA = BuscaRele(Of SVA)("SVA93A0vv230_Prg0.dgt", 8, bus)
+        Try
+            Fes(Sub() fSalvat(0) = False)
+            Clica(fPrincipal.ToolBarDev, fPrincipal.TBClose)
+            Missatge(DialogResult.Yes)
+            Dim cancel As Button = CType(GetType(FileDialog).GetField("cancelButton", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(fPrincipal.SaveFileDialog), Button)
+            Espera(Function() cancel.Visible)
+            Fes(Sub() cancel.PerformClick())
+            ' The close goes on once the dialog has gone, before the next call the program takes.
+            Espera(Function() Not cancel.Visible)
+            Fes(Sub() Application.DoEvents())
+            Assert.False(Fes(Function() f.IsDisposed))
+            Assert.Equal(1, Fes(Function() fPrincipal.ArbreDevices.GetNodeCount(False)))
+        Finally
+            TancaTot()
+            bus.Kill()
+        End Try
+    End Sub
+
+    ' Load on the device toolbar with a file for a later firmware than the relay's, which is past
+    ' the family's limit: the form takes the file.
+    <Fact>
+    Public Sub LoadTakesAFileForALaterFirmware()
+        Arrenca()
+        Dim fitxer As String = IO.Path.Combine(IO.Path.GetTempPath(), "posterior.dgt")
+        Dim linies() As String = IO.File.ReadAllLines(Plantilla)
+        linies(1) = "0080000000"
+        IO.File.WriteAllLines(fitxer, linies)
+        Dim bus As Process = Nothing
+        Dim f As SVA = BuscaRele(Of SVA)("SVA93A0vv230_Prg0.dgt", 8, bus)
+        Try
+            Fes(Sub() fSalvat(0) = True)
+            Clica(fPrincipal.ToolBarDev, fPrincipal.ToolBarDev.Buttons(0))
+            TriaFitxer(fPrincipal.OpenFileDialog, fitxer)
+            Missatge(DialogResult.No)
+            Espera(Function() f.FileName.EndsWith("posterior.dgt"))
+        Finally
+            TancaTot()
+            bus.Kill()
+            IO.File.Delete(fitxer)
+        End Try
+    End Sub
 End Class
