@@ -21,7 +21,7 @@ Public Class FormOpcions
     End Sub
 
     Private Sub FormOpcions_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim vok As Boolean = True, trobat As Boolean = False, jcounter As Integer, vcmptrobats As Integer = 0
+        Dim trobat As Boolean = False, jcounter As Integer, vcmptrobats As Integer = 0
 
         adaptaSizeScreenForm(Me, False)
 
@@ -65,7 +65,7 @@ Public Class FormOpcions
         ' jcounter is 2, the index of "5".
         For i As Integer = 1 To 60
             'si la comm està disponible l'afagim a la list i comptem el número de ports disponibles
-            If availableComm(i) = vok Then
+            If availableComm(i) = True Then
                 Me.cbComm.Items.Add(i.ToString)
                 If i.ToString = PortCom Then trobat = True
                 If trobat = False Then jcounter += 1
@@ -85,7 +85,7 @@ Public Class FormOpcions
     End Sub
 
     Private Sub BtnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnOK.Click
-        Dim vok As Boolean = True, v As Boolean
+        Dim v As Boolean
 
         ' The port is tested only when one is selected. Any failure returns before the language or
         ' the mode is changed, so nothing is saved.
@@ -102,8 +102,8 @@ Public Class FormOpcions
 
         ' The RS-485 count is checked before the language, the menus or the mode are changed.
         ' GuardaConfig only runs at the end, after every check has passed.
-        If Me.CBOffline.Checked <> vok AndAlso Me.RBMFRS485.Checked = vok Then
-            If IsNumeric(Me.txtBNDispositius.Text) = vok Then
+        If Me.CBOffline.Checked <> True AndAlso Me.RBMFRS485.Checked = True Then
+            If IsNumeric(Me.txtBNDispositius.Text) = True Then
                 ' 31 is the largest number of devices allowed on the RS-485 network.
                 If CType(Me.txtBNDispositius.Text, Double) > 31 Then
                     MsgBox(msg(109))
@@ -123,11 +123,11 @@ Public Class FormOpcions
             End If
         End If
 
-        If Me.RBCatala.Checked = vok Then
+        If Me.RBCatala.Checked = True Then
             Idioma = "CATALA"
-        ElseIf Me.RBEspanol.Checked = vok Then
+        ElseIf Me.RBEspanol.Checked = True Then
             Idioma = "ESPAÑOL"
-        ElseIf Me.RBEnglish.Checked = vok Then
+        ElseIf Me.RBEnglish.Checked = True Then
             Idioma = "ENGLISH"
         End If
 
@@ -136,7 +136,7 @@ Public Class FormOpcions
         '**************************************************************************************************************************
         'Mode funcionament SENSE CONEXIÓ (OFFLINE)
         '**************************************************************************************************************************
-        If Me.CBOffline.Checked = vok Then
+        If Me.CBOffline.Checked = True Then
             'desactiva menú de comunicacions, barra eines de comunicacions
             fPrincipal.MnuComm.Enabled = False
             fPrincipal.ToolBarGen.Buttons.Item(2).Enabled = False
@@ -166,10 +166,10 @@ Public Class FormOpcions
                 fPrincipal.MnuComm.Enabled = True
                 fPrincipal.ToolBarGen.Buttons.Item(2).Enabled = True
 
-                If Me.RBMFProgramacio.Checked = vok Then
+                If Me.RBMFProgramacio.Checked = True Then
                     vMFuncionament = "MF_PROGRAMACIO"
                     vModeFOnline = "MF_PROGRAMACIO"
-                ElseIf Me.RBMFRS485.Checked = vok Then
+                ElseIf Me.RBMFRS485.Checked = True Then
                     vMFuncionament = "MF_RS485"
                     vModeFOnline = "MF_RS485"
                     vNDispRS485 = Me.txtBNDispositius.Text
@@ -195,10 +195,9 @@ Public Class FormOpcions
     End Sub
 
     Private Sub CBOnline_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CBOnline.CheckedChanged
-        Dim v As Boolean = True
 
         Select Case Me.CBOnline.Checked
-            Case v
+            Case True
                 Me.CBOffline.Checked = False
                 Me.RBMFProgramacio.Enabled = True
                 Me.RBMFRS485.Enabled = True
@@ -214,7 +213,7 @@ Public Class FormOpcions
                 End Select
 
                 'si el mode de funcionament es estacio remota activem quadre text i label
-                If Me.RBMFRS485.Checked = v Then
+                If Me.RBMFRS485.Checked = True Then
                     Me.txtBNDispositius.Enabled = True
                     Me.LblNDispositius.Enabled = True
                 End If
@@ -228,10 +227,9 @@ Public Class FormOpcions
     End Sub
 
     Private Sub CBOffline_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CBOffline.CheckedChanged
-        Dim v As Boolean = True
 
         Select Case Me.CBOffline.Checked
-            Case v
+            Case True
                 Me.CBOnline.Checked = False
                 Me.RBMFProgramacio.Enabled = False
                 Me.RBMFRS485.Enabled = False
@@ -246,9 +244,8 @@ Public Class FormOpcions
     End Sub
 
     Private Sub RBMFRS485_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RBMFRS485.CheckedChanged
-        Dim v As Boolean = True
 
-        If Me.RBMFRS485.Checked = v Then
+        If Me.RBMFRS485.Checked = True Then
             Me.txtBNDispositius.Enabled = True
             Me.LblNDispositius.Enabled = True
         End If
@@ -256,9 +253,8 @@ Public Class FormOpcions
     End Sub
 
     Private Sub RBMFProgramacio_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RBMFProgramacio.CheckedChanged
-        Dim v As Boolean = True
 
-        If Me.RBMFProgramacio.Checked = v Then
+        If Me.RBMFProgramacio.Checked = True Then
             ' Direct programming always works with a single device.
             vNDispositius = "1"
             Me.txtBNDispositius.Enabled = False

@@ -9,7 +9,6 @@ Partial Module General
     'Retorna si hi ha cap error.
     'Format esdevindrà: "Concepte:\r\nMotiu", retornarà true si la DATA no és correcta.
     Public Function controlNewDadesCI(ByVal lbl As String, ByVal txtB As Windows.Forms.TextBox, ByVal strMin As String, ByVal strMax As String, ByVal ndec As Integer, Optional ByVal negativeValueAllowed As Boolean = False) As Boolean
-        Const TRUE_1 As Boolean = True
         Dim BoolSign As Boolean
         Dim PosSign As Boolean
         Dim SignError As Boolean
@@ -17,10 +16,10 @@ Partial Module General
         'Activat a la versió multilenguatge
         strParcial = ""
         '
-        If negativeValueAllowed = TRUE_1 Then
+        If negativeValueAllowed = True Then
             If txtB.Text.Length > 0 AndAlso (txtB.Text.Substring(0, 1) = "-" Or txtB.Text.Substring(0, 1) = "+") Then
-                BoolSign = TRUE_1
-                If txtB.Text.Substring(0, 1) = "-" Then PosSign = TRUE_1
+                BoolSign = True
+                If txtB.Text.Substring(0, 1) = "-" Then PosSign = True
                 txtB.Text = txtB.Text.Substring(1)
             End If
         End If
@@ -80,8 +79,8 @@ Partial Module General
         ' restored.
         controlNewDadesCI = SignError
 
-        If BoolSign = TRUE_1 Then
-            If PosSign = TRUE_1 Then
+        If BoolSign = True Then
+            If PosSign = True Then
                 txtB.Text = "-" & txtB.Text
             Else
                 txtB.Text = "+" & txtB.Text
@@ -94,10 +93,9 @@ Partial Module General
     ' Visualització de les formes carregades
     Public Sub showSeqForms(ByVal iniciaSeqForms As Boolean)
 
-        Const TRUE_1 As Boolean = True
         Dim k As Integer
         fPrincipal.TB_Test1.Text = CStr(fSeqInd)
-        If iniciaSeqForms = TRUE_1 Then
+        If iniciaSeqForms = True Then
             fPrincipal.TB_Test2.Text = ""
         Else
             ' Without a restart, the new listing is added after a "|" instead of replacing the old
@@ -194,7 +192,6 @@ fi: checkOrdreFormulari()
         'Reposició repetida
         '------------------------------
 
-        Const TRUE_1 As Boolean = True
 
         CBMDetRi.Items.Clear()
         CBMRepRi.Items.Clear()
@@ -204,7 +201,7 @@ fi: checkOrdreFormulari()
         CBMDetRi.Items.Add(txt(23))
         CBMRepRi.Items.Add(txt(23))
         '
-        If vDetRepRi = TRUE_1 Then
+        If vDetRepRi = True Then
             CBMDetRi.Items.Add(txt(24))
             CBMRepRi.Items.Add(txt(24))
         Else
@@ -212,13 +209,13 @@ fi: checkOrdreFormulari()
             CBMRepRi.Items.Add(txt(22))
         End If
 
-        If vDetRetRi = TRUE_1 Then
+        If vDetRetRi = True Then
             CBMDetRi.Text = CBMDetRi.Items(0)
         Else
             CBMDetRi.Text = CBMDetRi.Items(1)
         End If
 
-        If vRepRetRi = TRUE_1 Then
+        If vRepRetRi = True Then
             CBMRepRi.Text = CBMRepRi.Items(0)
         Else
             CBMRepRi.Text = CBMRepRi.Items(1)
@@ -229,14 +226,13 @@ fi: checkOrdreFormulari()
     '----------------------------------
     ' Funció d'anàlisi de TDetRi
     Public Sub AnalisiCaixesTDetRi(ByRef vDetRetRi As Boolean, ByVal CBGDetRi As Windows.Forms.ComboBox, ByVal CBMDetRi As Windows.Forms.ComboBox, ByVal txtTDetRi As Windows.Forms.TextBox)
-        Const TRUE_1 As Boolean = True
 
 
         Select Case CBMDetRi.SelectedIndex
             Case 0          'Caixa activada
-                CBGDetRi.Enabled = TRUE_1
-                txtTDetRi.Enabled = TRUE_1
-                vDetRetRi = TRUE_1
+                CBGDetRi.Enabled = True
+                txtTDetRi.Enabled = True
+                vDetRetRi = True
             Case 1          'Caixa desactivada
                 CBGDetRi.Enabled = False
                 txtTDetRi.Enabled = False
@@ -248,12 +244,11 @@ fi: checkOrdreFormulari()
     '----------------------------------
     ' Funció d'anàlisi de TRepRi
     Public Sub AnalisiCaixesTRepRi(ByRef vRepRetRi As Boolean, ByVal CBGRepRi As Windows.Forms.ComboBox, ByVal CBMRepRi As Windows.Forms.ComboBox, ByVal txtTRepRi As Windows.Forms.TextBox)
-        Const TRUE_1 As Boolean = True
         Select Case CBMRepRi.SelectedIndex
             Case 0          'Caixa activada
-                CBGRepRi.Enabled = TRUE_1
-                txtTRepRi.Enabled = TRUE_1
-                vRepRetRi = TRUE_1
+                CBGRepRi.Enabled = True
+                txtTRepRi.Enabled = True
+                vRepRetRi = True
             Case 1          'Caixa desactivada
                 CBGRepRi.Enabled = False
                 txtTRepRi.Enabled = False

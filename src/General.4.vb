@@ -296,7 +296,6 @@ Partial Module General
     ' 4 retorna si no és gravable
     ' Entrada: PAS (mTmp) i VERSIO (VTmp)
     Friend Function ctrlVersions(ByVal mTmp As String, ByVal vTmp As String) As Integer
-        Dim ctrlAct As Boolean
         Dim vDwngrad(), vUPgrad() As String
         Dim quinNGama As Integer
         ' resp starts as No, so a Yes/No box not answered Yes ends with a return of 4.
@@ -306,7 +305,6 @@ Partial Module General
         Dim sTmp As String
         Dim versioFW As String
 
-        ctrlAct = True
         'Comprovar que el que volem gravar i el que tenim al device no és igual. Si és igual sortim.
         Select Case fPresent(NodeActiu)
             Case 1, 2, 3
@@ -430,9 +428,8 @@ Partial Module General
             esUpgrad = False
         End If
         If resp = MsgBoxResult.Yes Then
-            ' ctrlAct is always True here, so this tests esUpgrad. Exactly one of the two flags
-            ' gets set on Yes.
-            If esUpgrad = ctrlAct Then
+            ' Exactly one of the two flags gets set on Yes.
+            If esUpgrad = True Then
                 upgrading(NodeActiu) = True
             Else
                 downgrading(NodeActiu) = True

@@ -9,7 +9,6 @@ Imports Microsoft.Win32
 Partial Module General
 
     Public Sub carregaTabPageGeneralGral(ByVal ucIG As uCInfoGral, ByVal ucIntf As uCInterf, ByVal uc420 As uC420, ByVal pHist As Boolean, ByVal ucHist As uCHist, ByVal p6Mod As Boolean, ByVal uc6Mod As uC6Moduls)
-        Dim conG As Boolean = True
         Dim conI As Boolean
         Dim conE As Boolean
         Dim sizeX As Integer
@@ -29,7 +28,7 @@ Partial Module General
             conI = True
         End If
 
-        If es420(NodeActiu) = conG Then
+        If es420(NodeActiu) = True Then
             conE = True
         Else
             conE = False
@@ -47,7 +46,7 @@ Partial Module General
             ' The 420 and the history panel share one column, so only the wider of the two takes
             ' horizontal space. If both pHist and p6Mod are set, this branch wins and the
             ' six-module panel keeps position 0.
-            If conE = True And pHist = conG Then 'Comprovem si mostrem la interficie RDSI, el 420 i les historiques
+            If conE = True And pHist = True Then 'Comprovem si mostrem la interficie RDSI, el 420 i les historiques
                 cont += 1
                 If uc420.Size.Width > ucHist.Size.Width Then
                     sizeX -= uc420.Size.Width
@@ -69,7 +68,7 @@ Partial Module General
                 ' again. The gap comes from sizeY, which was centred on ucIG's height.
                 pYH = pYE * 2
                 pYH += uc420.Size.Height
-            ElseIf conE = True And p6Mod = conG Then    'Comprovem si mostrem la interficie RDSI, el 420 i 6 moduls
+            ElseIf conE = True And p6Mod = True Then    'Comprovem si mostrem la interficie RDSI, el 420 i 6 moduls
                 cont += 1
                 If uc420.Size.Width > uc6Mod.Size.Width Then
                     sizeX -= uc420.Size.Width
@@ -94,7 +93,7 @@ Partial Module General
                 pXE += ucIG.Size.Width
                 pXE += ucIntf.Size.Width
                 pYE = sizeY
-            ElseIf conE = False And pHist = conG And p6Mod = False Then   'Comptem si mostrem l'historic mes la interficie RDSI
+            ElseIf conE = False And pHist = True And p6Mod = False Then   'Comptem si mostrem l'historic mes la interficie RDSI
                 cont += 1
                 sizeX -= ucHist.Size.Width
                 sizeX = sizeX / (cont + 1)
@@ -102,7 +101,7 @@ Partial Module General
                 pXH += ucIG.Size.Width
                 pXH += ucIntf.Size.Width
                 pYH = sizeY
-            ElseIf conE = False And pHist = False And p6Mod = conG Then  'Comptem si mostrem els 6 moduls mes la interficie RDSI
+            ElseIf conE = False And pHist = False And p6Mod = True Then  'Comptem si mostrem els 6 moduls mes la interficie RDSI
                 cont += 1
                 sizeX -= uc6Mod.Size.Width
                 sizeX = sizeX / (cont + 1)
@@ -117,7 +116,7 @@ Partial Module General
             pXI = sizeX * 2   'Atenent al parell
             pXI += ucIG.Size.Width
         Else
-            If conE = True And pHist = conG Then    'Comprove si nomes si mostra el 420 i les historiques
+            If conE = True And pHist = True Then    'Comprove si nomes si mostra el 420 i les historiques
                 cont += 2
                 sizeX -= (uc420.Size.Width + ucHist.Size.Width)
                 sizeX = sizeX / (cont + 1)
@@ -128,7 +127,7 @@ Partial Module General
                 pXH += uc420.Size.Width
                 pYE = sizeY
                 pYH = sizeY
-            ElseIf conE = True And p6Mod = conG Then   'Comprove si nomes es mostra el 420 mes els 6 moduls
+            ElseIf conE = True And p6Mod = True Then   'Comprove si nomes es mostra el 420 mes els 6 moduls
                 cont += 2
                 sizeX -= (uc420.Size.Width + uc6Mod.Size.Width)
                 sizeX = sizeX / (cont + 1)
@@ -146,14 +145,14 @@ Partial Module General
                 pXE = sizeX * cont
                 pXE += ucIG.Size.Width
                 pYE = sizeY
-            ElseIf conE = False And pHist = conG And p6Mod = False Then   'Comptem si nomes es mostra l'historic mes l'info del equip
+            ElseIf conE = False And pHist = True And p6Mod = False Then   'Comptem si nomes es mostra l'historic mes l'info del equip
                 cont += 1
                 sizeX -= ucHist.Size.Width
                 sizeX = sizeX / (cont + 1)
                 pXH = sizeX * cont
                 pXH += ucIG.Size.Width
                 pYH = sizeY
-            ElseIf conE = False And pHist = False And p6Mod = conG Then    'Comptem si nomes es mostra els 6 moduls mes l'info del equip
+            ElseIf conE = False And pHist = False And p6Mod = True Then    'Comptem si nomes es mostra els 6 moduls mes l'info del equip
                 cont += 1
                 sizeX -= uc6Mod.Size.Width
                 sizeX = sizeX / (cont + 1)
@@ -349,7 +348,6 @@ Partial Module General
     End Sub
 
     Public Function testComm(ByVal str As String, ByVal search As Boolean) 'Prova el port
-        Dim fals As Boolean = True
         Dim error1 As Boolean
 
         ' IsNumeric also accepts decimals, such as "3.6", which CInt rounds to port 4.
@@ -369,9 +367,9 @@ Partial Module General
                 MsgBox(msg(103) & str & msg(104))    '(133) ¡ ERROR ! No es pot obrir el port de comunicacions 
             End If
         End Try
-        ' fals holds True, so this branch is the failed open and returns 2; 0 means the port
+        ' This branch is the failed open and returns 2; 0 means the port
         ' opened and was closed again, and 1 means the text was not numeric.
-        If error1 = fals Then
+        If error1 = True Then
             Return 2
         Else   'Hi ha un port valid
             ' The port is opened only to prove it is usable, and it is closed again before

@@ -242,11 +242,10 @@ Partial Module General
 
     Public Function openfile(ByVal deviceStr As String, Optional ByVal askFor As Boolean = True) As Object
         Dim r As String
-        Const True1 = True
 
         Dim deviceIdx As Integer = 0
 
-        If askFor = True1 Then
+        If askFor = True Then
             'joc de dades
             'cargamos el fichero de Datos
             deviceIdx = deviceStr2deviceIdx(deviceStr)
@@ -395,7 +394,6 @@ Partial Module General
     Public Function controlNewDades(ByVal lbl As String, ByVal txtB As TextBox, ByVal strMin As String, ByVal strMax As String, ByVal ndec As Integer) As Boolean
         Dim error_dada As Boolean
         ' -> funcions, tenint en compte també decimals ( *exp10(nzeros)
-        Const True1 = True
         strParcial = ""
 
         Dim Negatiu, Plus As Boolean
@@ -466,8 +464,8 @@ Partial Module General
         End If
 
         ' Puts back the sign removed earlier, whether or not the value passed.
-        If Plus = True1 Then
-            If Negatiu = True1 Then
+        If Plus = True Then
+            If Negatiu = True Then
                 txtB.Text = "-" & txtB.Text
             Else
                 txtB.Text = "+" & txtB.Text

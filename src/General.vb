@@ -17,7 +17,6 @@ Module General
     ''' </summary>
     Public Function closeMdiWindows(ByVal alert As Byte) As Boolean
         Dim i As Integer
-        Dim NoFileAct As Boolean = True
         Dim resMsgBox As MsgBoxResult
         Dim fHijos() As System.Windows.Forms.Form 'Array amb totes les fiques obertes per l'usuari
         fHijos = Inici.fPrincipal.MdiChildren() 'array amb els formularis fills oberts de la MDIForm principal
@@ -49,7 +48,7 @@ Module General
                 modConstants.saveAllFiles = 2
             End If
             For i = 0 To fHijos.GetLength(0) - 1
-                If (fHijos(i).IsMdiChild = NoFileAct) Then
+                If (fHijos(i).IsMdiChild = True) Then
                     ' Characters 6 and 7 of each child window's title must hold the one-based
                     ' two-digit device number. For example, "05" there sets NodeActiu to 4.
                     ' NodeActiu is set before each Close, so during the close it points at that
@@ -68,13 +67,12 @@ Module General
     End Function
 
     Public Function lastNodeAct()
-        Dim NoFileAct As Boolean = True
         Dim i As Integer
         ' Scans indices 31 down to 1. Index 0 is never tested, so a result of 0 means either slot
         ' 0 or no slot in use. A slot counts as used when it is active or fPresent is 1, 2, 3 or
         ' 6.
         For i = 0 To 30
-            If (fActiu(31 - i) = NoFileAct) Then
+            If (fActiu(31 - i) = True) Then
                 Return 31 - i
             End If
             If (fPresent(31 - i) = 1) Then
@@ -112,7 +110,6 @@ Module General
 
         Dim i As Integer
         Dim nNode As Integer
-        Dim Actiu As Boolean = True
         Dim tmpTreeNode As TreeNode
 
         For i = 0 To Inici.fPrincipal.ArbreDevices.GetNodeCount(False) - 1
@@ -136,7 +133,7 @@ Module General
             Else
                 ' The selected icon of other nodes is refreshed only when a node is being added,
                 ' and only on the node that was last selected.
-                If (nouTreeNode = Actiu) And ((lastSelectedTreeNode) = nNode) Then
+                If (nouTreeNode = True) And ((lastSelectedTreeNode) = nNode) Then
                     If ((fPresent(nNode) = 4) Or (fPresent(nNode) = 5)) Then
                         tmpTreeNode.SelectedImageIndex = 0
                     Else
@@ -251,7 +248,6 @@ Module General
         CtrlIconesConexio(nAct, False)
     End Sub
     Public Sub openTreeViewNode()
-        Dim Actiu As Boolean = True
         Dim esSV As Boolean = False
         Dim tipusDev As String
 
@@ -261,50 +257,50 @@ Module General
         tipusDev = Model(NodeActiu).Substring(0, 3)
         'Dependra del tipus de sisma:
         If tipusDev = "SNI" Then
-            esSV = Actiu
+            esSV = True
             fSNI(NodeActiu).Activate()
         ElseIf tipusDev = "SVA" Then
-            esSV = Actiu
+            esSV = True
             fSVA(NodeActiu).Activate()
         ElseIf tipusDev = "SVC" Then
-            esSV = Actiu
+            esSV = True
             fSVC(NodeActiu).Activate()
         ElseIf ((tipusDev = "SVF") OrElse (tipusDev = "SVP")) Then
-            esSV = Actiu
+            esSV = True
             fSVP(NodeActiu).Activate()
         ElseIf ((tipusDev = "SVE") OrElse (tipusDev = "SVO")) Then
-            esSV = Actiu
+            esSV = True
             fSVO(NodeActiu).Activate()
         ElseIf tipusDev = "SVI" Then
-            esSV = Actiu
+            esSV = True
             fSVI(NodeActiu).Activate()
         ElseIf tipusDev = "SVH" Then
-            esSV = Actiu
+            esSV = True
             fSVH(NodeActiu).Activate()
         ElseIf tipusDev = "SAA" Then
-            esSV = Actiu
+            esSV = True
             fSAA(NodeActiu).Activate()
         ElseIf tipusDev = "SAB" Then
-            esSV = Actiu
+            esSV = True
             fSAB(NodeActiu).Activate()
         ElseIf tipusDev = "SAC" Then
-            esSV = Actiu
+            esSV = True
             fSAC(NodeActiu).Activate()
         ElseIf tipusDev = "SAD" Then
-            esSV = Actiu
+            esSV = True
             fSAD(NodeActiu).Activate()
         ElseIf tipusDev = "SAJ" Then
-            esSV = Actiu
+            esSV = True
             fSAJ(NodeActiu).Activate()
         ElseIf tipusDev = "SHA" Then
-            esSV = Actiu
+            esSV = True
             fSHA(NodeActiu).Activate()
         ElseIf tipusDev = "SHG" Then
-            esSV = Actiu
+            esSV = True
             fSHG(NodeActiu).Activate()
         End If
 
-        If esSV = Actiu Then
+        If esSV = True Then
             ' The first time a device window is brought forward, it is marked active.
             If (Not fActiu(NodeActiu)) Then
                 fActiu(NodeActiu) = True
@@ -451,7 +447,6 @@ Module General
         End If
     End Sub
     Public Sub selConfiguracioEdicio(ByVal edicio As Boolean)
-        Dim Activat As Boolean = True
         Dim frmChild As Form
         Dim i As Integer
 
@@ -472,7 +467,7 @@ Module General
 
         modeEdicio = edicio
 
-        If edicio = Activat Then
+        If edicio = True Then
 
             ' ToolBarGenSt and ToolBarDevSt hold the enabled state from before edit mode, so calls
             ' must alternate True and False. A second True in a row overwrites the saved state
@@ -501,7 +496,6 @@ Module General
 
 
     Public Sub selConfiguracioLogging(ByVal logging As Boolean)
-        Dim EDICIO As Boolean = True
         Dim frmChild As Form
         Dim i As Integer
 
@@ -517,7 +511,7 @@ Module General
         ' Logging saves into the same ToolBarGenSt and ToolBarDevSt arrays as edit mode, so
         ' entering one mode while the other is on loses the state the first one saved. Device
         ' buttons 0 to 14 are saved here, two more than in edit mode.
-        If logging = EDICIO Then
+        If logging = True Then
 
             For i = 0 To 25
                 ToolBarGenSt(i) = Inici.fPrincipal.ToolBarGen.Buttons(i).Enabled
@@ -579,7 +573,6 @@ Module General
     End Sub
 
     Public Sub surtDeEdicioGeneral(ByVal aplicantCanvis As Boolean)
-        Dim Sortit As Boolean = True
         Dim EdicioSortida As Boolean
         Select Case TipusDevice(NodeActiu)
 
@@ -619,12 +612,12 @@ Module General
         End Select
         ' The toolbar is unlocked only when the device form reports that it left edit mode. An
         ' unknown TipusDevice leaves EdicioSortida False, so the toolbar stays locked.
-        If EdicioSortida = Sortit Then
+        If EdicioSortida = True Then
             selConfiguracioEdicio(False)
         End If
         ' If the form stayed in edit mode while applying changes, the error list is shown. If it
         ' stayed without applying, nothing more happens.
-        If EdicioSortida = Sortit Or aplicantCanvis = False Then
+        If EdicioSortida = True Or aplicantCanvis = False Then
             Exit Sub
         End If
 

@@ -13,9 +13,6 @@ Module Idiomes
     Public txt(100) As String
 
     Public Sub canviIdiomaFormulari(ByVal formulari As String, ByVal idiomaLocal As String, ByVal ind As Integer)
-        ' Cnf only holds True for the comparisons below; writing "x = Cnf" is the same test as x
-        ' on its own.
-        Dim Cnf As Boolean = True
         Select Case formulari
             Case "principal"
                 ' The fixed header is assigned with = before the language paragraph is appended
@@ -288,7 +285,7 @@ Module Idiomes
                         ' True on a radio button clears the others in the same container and
                         ' raises CheckedChanged on each of them. Any handler attached to these
                         ' buttons therefore runs inside this call.
-                        If configFileExists = Cnf Then fOpcions.RBCatala.Checked = True
+                        If configFileExists = True Then fOpcions.RBCatala.Checked = True
                         ' Tab pages are addressed by position, so reordering pages in the designer
                         ' swaps their captions. The TabControl needs at least three pages or the
                         ' indexer throws ArgumentOutOfRangeException.
@@ -305,7 +302,7 @@ Module Idiomes
                     ' Same three tabs and controls as the Catalan branch. The radio button preset
                     ' here is the Spanish one, under the same configFileExists condition.
                     Case "ESPAÑOL"
-                        If configFileExists = Cnf Then fOpcions.RBEspanol.Checked = True
+                        If configFileExists = True Then fOpcions.RBEspanol.Checked = True
                         fOpcions.TabControl.TabPages(0).Text = "Modo funcionamento"
                         fOpcions.TabControl.TabPages(1).Text = "Puertos comunicación"
                         fOpcions.TabControl.TabPages(2).Text = "Idioma"
@@ -319,7 +316,7 @@ Module Idiomes
                     ' Same three tabs and controls as the Catalan branch. The radio button preset
                     ' here is the English one, under the same configFileExists condition.
                     Case "ENGLISH"
-                        If configFileExists = Cnf Then fOpcions.RBEnglish.Checked = True
+                        If configFileExists = True Then fOpcions.RBEnglish.Checked = True
                         fOpcions.TabControl.TabPages(0).Text = "Working mode"
                         fOpcions.TabControl.TabPages(1).Text = "Communication ports"
                         fOpcions.TabControl.TabPages(2).Text = "Language"
@@ -2521,7 +2518,6 @@ Module Idiomes
     ''' device windows keep their old captions.
     ''' </summary>
     Public Sub ConfigIdioma(ByVal canvi As Boolean)
-        Dim Cnf As Boolean = True
         Dim i As Integer
 
         ' msg and txt are refilled before any form is touched, so every step after this sees the
@@ -2530,14 +2526,14 @@ Module Idiomes
         ' Nothing is passed for the Integer ind and becomes 0; the principal branch does not read
         ' it.
         canviIdiomaFormulari("principal", Idioma, Nothing)
-        If canvi = Cnf Then
+        If canvi = True Then
             ' Walks all 31 slots, 0 to 30, so fActiu, TipusDevice and the form arrays for every
             ' type must accept index 30.
             ' Each window's controls read their own record through NodeActiu, so it points at the
             ' slot being translated and is given back afterwards.
             Dim actiu As Integer = NodeActiu
             For i = 0 To 30
-                If fActiu(i) = Cnf Then
+                If fActiu(i) = True Then
                     NodeActiu = i
                     ' The device type code is passed as the form name. Each code stored in
                     ' TipusDevice must match one of the device Case labels in

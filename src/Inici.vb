@@ -52,11 +52,9 @@ Module Inici
 
     'Função de Inicialização do aplicativo
     Public Sub Main()
-        Dim okConfig As Boolean
         Dim linia As String
         Dim idx As Int16
         Dim j As Integer
-        okConfig = True
         idx = 1
 
         fPrincipal.TBVersioAplicacio.Text = "fenviRio 1.6.1"
@@ -134,7 +132,7 @@ Module Inici
 
         ' The settings file is read only when configFileExists is True. The Catch sets it False,
         ' so file number 1 is never read after a failed open.
-        If configFileExists = okConfig Then
+        If configFileExists = True Then
 
             While Not EOF(1)
                 ' Input reads one comma-delimited field, so a comma inside a path splits it into
@@ -188,8 +186,6 @@ Module Inici
     End Sub
     Public Sub Inicialitzacio()
         Dim idx As Int32
-        Dim ok As Boolean
-        ok = True
 
         ' Each timer tick runs one step and restarts the timer to run the next step. Port probing
         ' takes one port per tick, 1 to 60.

@@ -88,14 +88,13 @@ Public Class Principal
         'El codi es compleix per activar o desactivar. 
         'Per evidenciar els dos casos apliquem el següent tractament condicional
 
-        Const i As Boolean = True
 
         ArbreDevices.Enabled = Not activarDesactivar
         mnuFitxer.Enabled = Not activarDesactivar
         MnuEines.Enabled = Not activarDesactivar
         MnuEdit.Enabled = Not activarDesactivar
         ' Disabling always reaches MnuComm, but it is re-enabled only when MirallMnuComm is True.
-        If MirallMnuComm = i Or activarDesactivar = i Then MnuComm.Enabled = Not activarDesactivar
+        If MirallMnuComm = True Or activarDesactivar = True Then MnuComm.Enabled = Not activarDesactivar
         MnuAjuda.Enabled = Not activarDesactivar
         ToolBarDev.Enabled = Not activarDesactivar
         ToolBarGen.Enabled = Not activarDesactivar
@@ -109,11 +108,10 @@ Public Class Principal
         'Paràmetres d'entrada
         '-activarDesactivar: True inicia la cerca. False la finalitza
 
-        Const b1 As Boolean = True
 
         ' True shows the search panel and resets the progress bar. False only hides the panel and
         ' clears the flag, leaving the bar value as it was.
-        If activarDesactivar = b1 Then
+        If activarDesactivar = True Then
 
             'Conversa de Coordenades Panel
             '-Es definiran Unitats del compilador: les del "Form", en aquest cas 210.
@@ -164,7 +162,6 @@ Public Class Principal
 
         Dim valRet As Integer
         Dim statusBarText As String
-        Dim b1 As Boolean = True
         Dim comptErrors As Integer
         Dim resultat As Integer
         Dim desverificat As Boolean
@@ -312,7 +309,7 @@ Public Class Principal
         If stopSearching = False Then
             ' The summary appears only when no unit was verified. Once any unit answers, failures
             ' on other addresses are not reported.
-            If desverificat = b1 Then
+            If desverificat = True Then
                 If comptErrors <> 0 Then
                     ' msg(153) heads a single failure, msg(154) several.
                     If comptErrors = 1 Then
@@ -1037,7 +1034,6 @@ Public Class Principal
 
     Private Sub TimerInici_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TimerInici.Tick
 
-        Const b1 As Boolean = True
 
 
         ' Runs once, after the form has started. The messages appear only when Inicialitzacio left
@@ -1050,11 +1046,11 @@ Public Class Principal
                 Opcions(2)
             End If
 
-            If alarmOffline = b1 Then
+            If alarmOffline = True Then
                 MsgBox(CType(msg(127), String))
             End If
 
-            If alarmPort = b1 Then
+            If alarmPort = True Then
                 MsgBox(CType(msg(131), String) + CType(idxComm, String) + vbCrLf + msg(132))
             End If
         End If
@@ -1077,9 +1073,8 @@ Public Class Principal
 
     Private Sub BtnStopSearch_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnStopSearch.MouseLeave
 
-        Const b1 As Boolean = True
 
-        If withinProgressBarProces = b1 Then
+        If withinProgressBarProces = True Then
             Cursor = Cursors.WaitCursor
         End If
 
@@ -1115,7 +1110,6 @@ Public Class Principal
         '-Control dels clicks per canviar l'aspecte
         'de les pestanyes del formulari de log i comandament
 
-        Const b1 As Boolean = True
 
         Dim model As String
 
@@ -1244,11 +1238,11 @@ Public Class Principal
 
         ' After a repeat request the next tick comes in 10 ms, then every 50 ms while repetirTrama
         ' stays set. With neither flag set, the previous interval is kept.
-        If modePooling = b1 Then
-            If repetirTrama = b1 Then
+        If modePooling = True Then
+            If repetirTrama = True Then
                 TmrPool.Interval = 50
             Else
-                If peticioRepetirTrama = b1 Then
+                If peticioRepetirTrama = True Then
                     repetirTrama = True
                     TmrPool.Interval = 10
                 End If
@@ -1276,7 +1270,6 @@ Public Class Principal
         'Control dels clicks per canviar l'aspecte
         'de les pestanyes del formulari de log i comandament
 
-        Const b1 As Boolean = True
 
         Dim model As String
 
@@ -1318,7 +1311,7 @@ Public Class Principal
                 canviantTextLog(Inici.fSHG(NodeActiu).TPLog.Text, modePooling)
         End Select
 
-        If modePooling = b1 Then
+        If modePooling = True Then
             TmrBlinkPool.Start()
         End If
 

@@ -275,32 +275,30 @@ Partial Public Class SAA
     ''' TextesCaixesTempoRi.
     ''' </summary>
     Public Function algunParamActiu(ByVal nRele As Integer) As Boolean
-        Dim Actiu As Boolean
         Dim varAux As Boolean
 
-        Actiu = True
 
         Select Case nRele
             Case 1
-                varAux = (UCMTRL1.UCParam1.CBMin.Checked = Actiu) Or (UCMTRL1.UCParam1.CBMax.Checked = Actiu)
+                varAux = (UCMTRL1.UCParam1.CBMin.Checked = True) Or (UCMTRL1.UCParam1.CBMax.Checked = True)
                 If varAux Then algunParamActiu = True
-                varAux = (UCMTRL1.UCParam2.CBMin.Checked = Actiu) Or (UCMTRL1.UCParam2.CBMax.Checked = Actiu)
+                varAux = (UCMTRL1.UCParam2.CBMin.Checked = True) Or (UCMTRL1.UCParam2.CBMax.Checked = True)
                 If varAux Then algunParamActiu = True
-                varAux = UCMTRL1.UCParam3.CBMax.Checked = Actiu
+                varAux = UCMTRL1.UCParam3.CBMax.Checked = True
                 If varAux Then algunParamActiu = True
             Case 2
-                varAux = (UCMTRL2.UCParam1.CBMin.Checked = Actiu) Or (UCMTRL2.UCParam1.CBMax.Checked = Actiu)
+                varAux = (UCMTRL2.UCParam1.CBMin.Checked = True) Or (UCMTRL2.UCParam1.CBMax.Checked = True)
                 If varAux Then algunParamActiu = True
-                varAux = (UCMTRL2.UCParam2.CBMin.Checked = Actiu) Or (UCMTRL2.UCParam2.CBMax.Checked = Actiu)
+                varAux = (UCMTRL2.UCParam2.CBMin.Checked = True) Or (UCMTRL2.UCParam2.CBMax.Checked = True)
                 If varAux Then algunParamActiu = True
-                varAux = UCMTRL2.UCParam3.CBMax.Checked = Actiu
+                varAux = UCMTRL2.UCParam3.CBMax.Checked = True
                 If varAux Then algunParamActiu = True
             Case 3
-                varAux = (UCMTRL3.UCParam1.CBMin.Checked = Actiu) Or (UCMTRL3.UCParam1.CBMax.Checked = Actiu)
+                varAux = (UCMTRL3.UCParam1.CBMin.Checked = True) Or (UCMTRL3.UCParam1.CBMax.Checked = True)
                 If varAux Then algunParamActiu = True
-                varAux = (UCMTRL3.UCParam2.CBMin.Checked = Actiu) Or (UCMTRL3.UCParam2.CBMax.Checked = Actiu)
+                varAux = (UCMTRL3.UCParam2.CBMin.Checked = True) Or (UCMTRL3.UCParam2.CBMax.Checked = True)
                 If varAux Then algunParamActiu = True
-                varAux = UCMTRL3.UCParam3.CBMax.Checked = Actiu
+                varAux = UCMTRL3.UCParam3.CBMax.Checked = True
                 If varAux Then algunParamActiu = True
         End Select
     End Function
@@ -327,10 +325,8 @@ Partial Public Class SAA
     ''' already saved, Resp stays 0, which is not Cancel.
     ''' </summary>
     Private Sub SAA_Closing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
-        Dim Est As Boolean
         Dim Resp As MsgBoxResult
 
-        Est = True
 
         If UCLog.saved = False Then
             Resp = MsgBox(msg(149) & vbNewLine & msg(116), MsgBoxStyle.YesNoCancel, msg(114))
@@ -373,7 +369,7 @@ Partial Public Class SAA
         remFormulari()
         eraseTreeViewNode(NodeActArb)
 
-        If modeEdicio = Est Then selConfiguracioEdicio(False)
+        If modeEdicio = True Then selConfiguracioEdicio(False)
     End Sub
 
     ''' <summary>
@@ -672,11 +668,9 @@ Partial Public Class SAA
     ''' name. strDescrErrors is cleared at the start of each pass.
     ''' </summary>
     Public Function VerificaNewDades() As Boolean
-        Dim Est As Boolean
         Dim Resp As Boolean
         Dim [Error] As Boolean
 
-        Est = True
         Resp = True
         [Error] = True
 
@@ -689,7 +683,7 @@ Partial Public Class SAA
 
         ' Only the 4-20 mA pair chosen in CMBSel420 is checked, against the parameter block its
         ' index maps to here.
-        If es420(NodeActiu) = Est Then
+        If es420(NodeActiu) = True Then
             Select Case UC420.CMBSel420.SelectedIndex
                 Case 0
                     [Error] = UC420.controlValParametre(UCMTRL1.UCParam1, 0)
@@ -760,14 +754,12 @@ Partial Public Class SAA
     ''' wrong slot. prenVersio only decides whether the version box is overwritten.
     ''' </summary>
     Public Sub AplicaValors(ByVal prenVersio As Boolean)
-        Dim Est As Boolean
         Dim aux As Boolean
 
-        Est = True
         aux = False
 
         Me.LblModel.Text = Model(NodeActiu)
-        If prenVersio = Est Then Me.UCInfoGral.txtVersio.Text = Versio(NodeActiu)
+        If prenVersio = True Then Me.UCInfoGral.txtVersio.Text = Versio(NodeActiu)
 
 #Region "Valor Màxims i Mínims univariable"
         ' idxV is the shared cursor into Valors. Slot 0 is never used, so both reading and writing
@@ -806,7 +798,7 @@ Partial Public Class SAA
         End If
         '**************Updates nous SAA-------------
 
-        If es420(NodeActiu) = Est Then
+        If es420(NodeActiu) = True Then
 
             vI4mA_2 = CByte(Valors(idxV))
             idxV += 1
@@ -1137,7 +1129,7 @@ Partial Public Class SAA
         Me.UCInterf.CMBBloqueig.Text = Me.UCInterf.CMBBloqueig.Items((vIdBlPant And &H4) / 4)
         Me.UCInterf.CMBRefresc.Text = Me.UCInterf.CMBRefresc.Items(Int((vAcReLlaç And &HC) / 4))
 
-        If es420(NodeActiu) = Est Then
+        If es420(NodeActiu) = True Then
             'S'enten que un SAA ha de venir amb 4-20mA
             Me.UC420.Lbl4mA.Text = msg(75) & "- 4mA"
             Me.UC420.Lbl20mA.Text = msg(75) & "- 20mA"
@@ -1159,7 +1151,7 @@ Partial Public Class SAA
                         aux = True
                     End If
                 End If
-                If aux = Est Then
+                If aux = True Then
                     Dim strMsg As String
 
                     strMsg = msg(136)
@@ -1216,7 +1208,7 @@ Partial Public Class SAA
 #End Region
 
 #Region "Valors 4-20 mA"
-        If es420(NodeActiu) = Est Then
+        If es420(NodeActiu) = True Then
             ' The bits from weight 16 up pick which pair the 4-20 mA boxes show: 0 the vI pair, 1
             ' the vF pair, 2 the vCC pair.
             Me.UC420.CMBSel420.Text = Me.UC420.CMBSel420.Items(Int(vAcReLlaç / 16))
@@ -1255,12 +1247,12 @@ Partial Public Class SAA
             vRepRetardadaR1 = Not bit8
 
             If bit2 = False And bit4 = False Then Me.UCTRL1.CMBGDet.Text = Me.UCTRL1.CMBGDet.Items(0)
-            If bit2 = Est And bit4 = False Then Me.UCTRL1.CMBGDet.Text = Me.UCTRL1.CMBGDet.Items(1)
-            If bit2 = False And bit4 = Est Then Me.UCTRL1.CMBGDet.Text = Me.UCTRL1.CMBGDet.Items(2)
+            If bit2 = True And bit4 = False Then Me.UCTRL1.CMBGDet.Text = Me.UCTRL1.CMBGDet.Items(1)
+            If bit2 = False And bit4 = True Then Me.UCTRL1.CMBGDet.Text = Me.UCTRL1.CMBGDet.Items(2)
 
             If bit16 = False And bit32 = False Then Me.UCTRL1.CMBGRep.Text = Me.UCTRL1.CMBGRep.Items(0)
-            If bit16 = Est And bit32 = False Then Me.UCTRL1.CMBGRep.Text = Me.UCTRL1.CMBGRep.Items(1)
-            If bit16 = False And bit32 = Est Then Me.UCTRL1.CMBGRep.Text = Me.UCTRL1.CMBGRep.Items(2)
+            If bit16 = True And bit32 = False Then Me.UCTRL1.CMBGRep.Text = Me.UCTRL1.CMBGRep.Items(1)
+            If bit16 = False And bit32 = True Then Me.UCTRL1.CMBGRep.Text = Me.UCTRL1.CMBGRep.Items(2)
 
             If bit64 = False Then
                 Me.UCMTRL1.UcStR.CMBAlR.Text = Me.UCMTRL1.UcStR.CMBAlR.Items(0)
@@ -1361,12 +1353,12 @@ Partial Public Class SAA
             vRepRetardadaR2 = Not bit8
 
             If bit2 = False And bit4 = False Then Me.UCTRL2.CMBGDet.Text = Me.UCTRL2.CMBGDet.Items(0)
-            If bit2 = Est And bit4 = False Then Me.UCTRL2.CMBGDet.Text = Me.UCTRL2.CMBGDet.Items(1)
-            If bit2 = False And bit4 = Est Then Me.UCTRL2.CMBGDet.Text = Me.UCTRL2.CMBGDet.Items(2)
+            If bit2 = True And bit4 = False Then Me.UCTRL2.CMBGDet.Text = Me.UCTRL2.CMBGDet.Items(1)
+            If bit2 = False And bit4 = True Then Me.UCTRL2.CMBGDet.Text = Me.UCTRL2.CMBGDet.Items(2)
 
             If bit16 = False And bit32 = False Then Me.UCTRL2.CMBGRep.Text = Me.UCTRL2.CMBGRep.Items(0)
-            If bit16 = Est And bit32 = False Then Me.UCTRL2.CMBGRep.Text = Me.UCTRL2.CMBGRep.Items(1)
-            If bit16 = False And bit32 = Est Then Me.UCTRL2.CMBGRep.Text = Me.UCTRL2.CMBGRep.Items(2)
+            If bit16 = True And bit32 = False Then Me.UCTRL2.CMBGRep.Text = Me.UCTRL2.CMBGRep.Items(1)
+            If bit16 = False And bit32 = True Then Me.UCTRL2.CMBGRep.Text = Me.UCTRL2.CMBGRep.Items(2)
 
             If bit64 = False Then
                 Me.UCMTRL2.UcStR.CMBAlR.Text = Me.UCMTRL2.UcStR.CMBAlR.Items(0)
@@ -1467,12 +1459,12 @@ Partial Public Class SAA
             vRepRetardadaR3 = Not bit8
 
             If bit2 = False And bit4 = False Then Me.UCTRL3.CMBGDet.Text = Me.UCTRL3.CMBGDet.Items(0)
-            If bit2 = Est And bit4 = False Then Me.UCTRL3.CMBGDet.Text = Me.UCTRL3.CMBGDet.Items(1)
-            If bit2 = False And bit4 = Est Then Me.UCTRL3.CMBGDet.Text = Me.UCTRL3.CMBGDet.Items(2)
+            If bit2 = True And bit4 = False Then Me.UCTRL3.CMBGDet.Text = Me.UCTRL3.CMBGDet.Items(1)
+            If bit2 = False And bit4 = True Then Me.UCTRL3.CMBGDet.Text = Me.UCTRL3.CMBGDet.Items(2)
 
             If bit16 = False And bit32 = False Then Me.UCTRL3.CMBGRep.Text = Me.UCTRL3.CMBGRep.Items(0)
-            If bit16 = Est And bit32 = False Then Me.UCTRL3.CMBGRep.Text = Me.UCTRL3.CMBGRep.Items(1)
-            If bit16 = False And bit32 = Est Then Me.UCTRL3.CMBGRep.Text = Me.UCTRL3.CMBGRep.Items(2)
+            If bit16 = True And bit32 = False Then Me.UCTRL3.CMBGRep.Text = Me.UCTRL3.CMBGRep.Items(1)
+            If bit16 = False And bit32 = True Then Me.UCTRL3.CMBGRep.Text = Me.UCTRL3.CMBGRep.Items(2)
 
             If bit64 = False Then
                 Me.UCMTRL3.UcStR.CMBAlR.Text = Me.UCMTRL3.UcStR.CMBAlR.Items(0)
@@ -1572,8 +1564,6 @@ Partial Public Class SAA
     ''' are only ORed into therefore start from 0, and nothing from an earlier pack survives.
     ''' </summary>
     Public Sub emplenaValors()
-        Dim Est As Boolean
-        Est = True
 
         ReDim Valors(extreuLongRAM(Model(NodeActiu), Versio(NodeActiu), False))
         idxV = 1
@@ -1597,7 +1587,7 @@ Partial Public Class SAA
         ' others are repacked from the stored vI, vF and vCC strings. vFlagLlC becomes 6, 5 or 4
         ' depending on the case taken. When no case matches, the flag read from the device is
         ' written back.
-        If es420(NodeActiu) = Est Then
+        If es420(NodeActiu) = True Then
 
             Select Case UC420.CMBSel420.SelectedIndex
                 Case 0
@@ -1654,7 +1644,7 @@ Partial Public Class SAA
         Valors(idxV) = 0
         Valors(idxV) = Valors(idxV) Or UCInterf.CMBRefresc.SelectedIndex * 4
 
-        If es420(NodeActiu) = Est Then Valors(idxV) = Valors(idxV) Or (UC420.CMBSel420.SelectedIndex * 16)
+        If es420(NodeActiu) = True Then Valors(idxV) = Valors(idxV) Or (UC420.CMBSel420.SelectedIndex * 16)
         idxV += 1
 
         If esGama(NodeActiu) > 1 Then
@@ -1681,7 +1671,7 @@ Partial Public Class SAA
 
             ' emplenaValorsTB_TMR packs the relay's timer bytes first. AplicaValors reads four
             ' timer bytes ahead of the two configuration bytes.
-            emplenaValorsTB_TMR(UCTRL1, Est)
+            emplenaValorsTB_TMR(UCTRL1, True)
 
             ' First configuration byte, the inverse of the decoding in AplicaValors. CMBMDet index
             ' goes at weight 1, CMBGDet index times 2 at weights 2 to 4, CMBMRep index at 8,
@@ -1722,7 +1712,7 @@ Partial Public Class SAA
 
         If NumReles(NodeActiu) > 1 Then
 
-            emplenaValorsTB_TMR(UCTRL2, Est)
+            emplenaValorsTB_TMR(UCTRL2, True)
 
             Valors(idxV) = 0
             Valors(idxV) = Valors(idxV) Or UCTRL2.CMBMDet.SelectedIndex
@@ -1759,7 +1749,7 @@ Partial Public Class SAA
 
         If NumReles(NodeActiu) > 2 Then
 
-            emplenaValorsTB_TMR(UCTRL3, Est)
+            emplenaValorsTB_TMR(UCTRL3, True)
 
             Valors(idxV) = 0
             Valors(idxV) = Valors(idxV) Or UCTRL3.CMBMDet.SelectedIndex
@@ -1893,12 +1883,10 @@ Partial Public Class SAA
     ''' restored by the last calls whatever the outcome.
     ''' </summary>
     Public Sub RecuperaDadesFromDevice(ByVal advice As Boolean)
-        Dim Est As Boolean
-        Est = True
         Dim aux As Integer
         Dim Resp As MsgBoxResult
 
-        If advice = Est Then
+        If advice = True Then
             If fSalvat(NodeActiu) = False Then
                 Resp = MsgBox(msg(115) & vbNewLine & vbNewLine & msg(116), MsgBoxStyle.YesNoCancel)
                 If Resp = MsgBoxResult.Cancel Then
@@ -1955,9 +1943,7 @@ Partial Public Class SAA
     ''' the controls and keeps the version box.
     ''' </summary>
     Public Sub sendDadesToDevice()
-        Dim Est As Boolean
         Dim Resp As MsgBoxResult
-        Est = True
 
         If VerificaNewDades() = False Then
             presentaErrorsEdicio(True)
@@ -1968,7 +1954,7 @@ Partial Public Class SAA
         If Resp = MsgBoxResult.Yes Then
             Dim aux As Integer
             Me.Cursor = Cursors.WaitCursor
-            Inici.fPrincipal.desHabilitaControlsEntrada(Est)
+            Inici.fPrincipal.desHabilitaControlsEntrada(True)
             deshabilitaMenuLocal()
             emplenaValors()
             intents = 0
@@ -2047,8 +2033,6 @@ Partial Public Class SAA
     ''' fPresent 1 to 3.
     ''' </summary>
     Public Sub LoadInstancia()
-        Dim Est As Boolean
-        Est = True
 
 #Region "Load UC"
         UCInfoGral.carregaUserControl()
@@ -2076,7 +2060,7 @@ Partial Public Class SAA
 #Region "SubMenu Comunicacions"
 
         ' The communications menu is disabled when working offline or while loading.
-        If vMFuncionament = "MF_OFFLINE" Or fromLoad = Est Then
+        If vMFuncionament = "MF_OFFLINE" Or fromLoad = True Then
             Me.MnuComm.Enabled = False
 
         ElseIf fPresent(NodeActiu) = 1 Then
@@ -2111,10 +2095,8 @@ Partial Public Class SAA
     ''' them through AplicaValors. The log tab stays disabled while editing.
     ''' </summary>
     Public Sub entraEnEdicio()
-        Dim Est As Boolean
         Dim aux As Integer
 
-        Est = True
 
         MnuModData.Enabled = False
         MnuAplicaCanvis.Enabled = True
@@ -2125,7 +2107,7 @@ Partial Public Class SAA
 
         For aux = 0 To Me.TabControl.TabCount - 1
             If Me.TabControl.TabPages(aux).Name <> "TPLog" Then
-                Me.TabControl.TabPages(aux).Enabled = Est
+                Me.TabControl.TabPages(aux).Enabled = True
             Else
                 Me.TabControl.TabPages(aux).Enabled = False
             End If
@@ -2133,13 +2115,9 @@ Partial Public Class SAA
     End Sub
 
     Public Function surtDeEdicio(ByVal aceptat As Boolean) As Boolean
-        Dim Est As Boolean
         Dim aux As Integer
-        Dim Retorn As Boolean
 
-        Retorn = True
 
-        Est = True
         ' Cancel reloads the controls from the Valors packed on entry. The validation calls only
         ' refresh the controls' state, and their results are ignored.
         If aceptat = False Then
@@ -2149,7 +2127,7 @@ Partial Public Class SAA
             UCInfoGral.controlValParametre(2)
             UCInfoGral.controlValParametre(3)
 
-            If es420(NodeActiu) = Est Then
+            If es420(NodeActiu) = True Then
                 Select Case UC420.CMBSel420.SelectedIndex
                     Case 0
                         UC420.controlValParametre(UCMTRL1.UCParam1, 0)
@@ -2193,7 +2171,7 @@ Partial Public Class SAA
                 End If
             End If
         Next
-        surtDeEdicio = Retorn
+        surtDeEdicio = True
     End Function
 
 #Region "Controls de formularis"

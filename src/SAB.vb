@@ -146,24 +146,23 @@ Public Class SAB
 
     Function algunParamActiu(ByVal nRele As Integer) As Boolean
         Dim paramActiu As Boolean
-        Dim respuesta As Boolean = True
 
         Select Case nRele
             Case 1
-                If (UCMTRL1.UCParam1.CBMin.Checked = respuesta) Or (UCMTRL1.UCParam1.CBMax.Checked = respuesta) Then
+                If (UCMTRL1.UCParam1.CBMin.Checked = True) Or (UCMTRL1.UCParam1.CBMax.Checked = True) Then
                     paramActiu = True
                 End If
-                If UCMTRL1.UCParam2.CBMax.Checked = respuesta Then paramActiu = True
+                If UCMTRL1.UCParam2.CBMax.Checked = True Then paramActiu = True
             Case 2
-                If (UCMTRL2.UCParam1.CBMin.Checked = respuesta) Or (UCMTRL2.UCParam1.CBMax.Checked = respuesta) Then
+                If (UCMTRL2.UCParam1.CBMin.Checked = True) Or (UCMTRL2.UCParam1.CBMax.Checked = True) Then
                     paramActiu = True
                 End If
-                If UCMTRL2.UCParam2.CBMax.Checked = respuesta Then paramActiu = True
+                If UCMTRL2.UCParam2.CBMax.Checked = True Then paramActiu = True
             Case 3
-                If (UCMTRL3.UCParam1.CBMin.Checked = respuesta) Or (UCMTRL3.UCParam1.CBMax.Checked = respuesta) Then
+                If (UCMTRL3.UCParam1.CBMin.Checked = True) Or (UCMTRL3.UCParam1.CBMax.Checked = True) Then
                     paramActiu = True
                 End If
-                If UCMTRL3.UCParam2.CBMax.Checked = respuesta Then paramActiu = True
+                If UCMTRL3.UCParam2.CBMax.Checked = True Then paramActiu = True
         End Select
 
         Return paramActiu
@@ -194,7 +193,6 @@ Public Class SAB
 
     Private Sub SAB_Closing(ByVal sender As Object, ByVal e As CancelEventArgs) Handles MyBase.Closing
 
-        Const MODE_CEC = True
         Dim Resposta As MsgBoxResult
 
         ' pregunta a tancar el log
@@ -238,7 +236,7 @@ Public Class SAB
 
         remFormulari()
         eraseTreeViewNode(Node)
-        If modeEdicio = MODE_CEC Then selConfiguracioEdicio(False)
+        If modeEdicio = True Then selConfiguracioEdicio(False)
 
 
     End Sub ' end sub SAB_Closing
@@ -450,7 +448,6 @@ Public Class SAB
         Dim result As Boolean
         result = True
         Dim resultAux As Boolean
-        Dim respuesta As Boolean = True
 
         ' Llegim valors u.c. informacio general
         StrDescrErrors = ""
@@ -458,7 +455,7 @@ Public Class SAB
         If resultAux = False Then result = False
 
         ' si l'aparell es 420 pasem les caixes de text a format hex
-        If es420(NodeActiu) = respuesta Then
+        If es420(NodeActiu) = True Then
             Select Case UC420.CMBSel420.SelectedIndex
                 Case 0
                     resultAux = UC420.controlValParametre(UCMTRL1.UCParam1, 0)
@@ -515,11 +512,10 @@ Public Class SAB
     Sub AplicaValors(ByVal prenVersio As Boolean)
         ' aboca els parametres rebuts en el buffer de recepcio
 
-        Dim respuesta As Boolean = True
 
         ' dispositiu tipus
         LblModel.Text = Model(NodeActiu)
-        If prenVersio = respuesta Then UCInfoGral.txtVersio.Text = Versio(NodeActiu)
+        If prenVersio = True Then UCInfoGral.txtVersio.Text = Versio(NodeActiu)
 
         ' Llegim valors f histress
         idxV = 1
@@ -535,7 +531,7 @@ Public Class SAB
         idxV = idxV + 1
 
         ' Llegim valors del 4-20 mA
-        If es420(NodeActiu) = respuesta Then
+        If es420(NodeActiu) = True Then
             vI4mA_2 = Valors(idxV)
             idxV = idxV + 1
             vI4mA_1 = Valors(idxV)
@@ -648,7 +644,7 @@ Public Class SAB
 
         'update version 6.69
         'si posem amb l opcio upgrading un dispositiu off es recupera versió random
-        If (upgrading(NodeActiu) = respuesta Or downgrading(NodeActiu) = respuesta) AndAlso _
+        If (upgrading(NodeActiu) = True Or downgrading(NodeActiu) = True) AndAlso _
                 (fPresent(NodeActiu) <> 1 And fPresent(NodeActiu) <> 2 And fPresent(NodeActiu) <> 3) Then
 
             Idiomes.canviIdiomaFormulari("SAB", Idioma, NodeActiu)
@@ -695,7 +691,7 @@ Public Class SAB
         UCInterf.CMBRefresc.Text = UCInterf.CMBRefresc.Items(Int((vAcReLlaç And 12) / 4))
 
         ' llegim imax i imin dels rellotges
-        If es420(NodeActiu) = respuesta Then
+        If es420(NodeActiu) = True Then
             UC420.CMBSel420.Text = UC420.CMBSel420.Items(Int(vAcReLlaç / 16))
 
             Select Case Int(vAcReLlaç / 16)
@@ -719,14 +715,14 @@ Public Class SAB
             vRepRetardadaR1 = Not bit8
 
             If bit2 = False And bit4 = False Then UCTRL1.CMBGDet.Text = UCTRL1.CMBGDet.Items(0) '  detecció normal
-            If bit2 = respuesta And bit4 = False Then UCTRL1.CMBGDet.Text = UCTRL1.CMBGDet.Items(1) '  detecció demanada
-            If bit2 = False And bit4 = respuesta Then UCTRL1.CMBGDet.Text = UCTRL1.CMBGDet.Items(2) '  detecció retardada
+            If bit2 = True And bit4 = False Then UCTRL1.CMBGDet.Text = UCTRL1.CMBGDet.Items(1) '  detecció demanada
+            If bit2 = False And bit4 = True Then UCTRL1.CMBGDet.Text = UCTRL1.CMBGDet.Items(2) '  detecció retardada
             '  retardada GRep, repos
             If bit16 = False And bit32 = False Then UCTRL1.CMBGRep.Text = UCTRL1.CMBGRep.Items(0) '  detecció normal
             '  retardada GRep, repos
-            If bit16 = respuesta And bit32 = False Then UCTRL1.CMBGRep.Text = UCTRL1.CMBGRep.Items(1) '  detecció demanada
+            If bit16 = True And bit32 = False Then UCTRL1.CMBGRep.Text = UCTRL1.CMBGRep.Items(1) '  detecció demanada
             '  retardada GRep, repos
-            If bit16 = False And bit32 = respuesta Then UCTRL1.CMBGRep.Text = UCTRL1.CMBGRep.Items(2) '  detecció retardada
+            If bit16 = False And bit32 = True Then UCTRL1.CMBGRep.Text = UCTRL1.CMBGRep.Items(2) '  detecció retardada
 
             If bit64 = False Then
                 UCMTRL1.UcStR.CMBAlR.Text = UCMTRL1.UcStR.CMBAlR.Items(0) '  detecció normal
@@ -800,14 +796,14 @@ Public Class SAB
             vRepRetardadaR2 = Not bit8
 
             If bit2 = False And bit4 = False Then UCTRL2.CMBGDet.Text = UCTRL2.CMBGDet.Items(0) '  detecció normal
-            If bit2 = respuesta And bit4 = False Then UCTRL2.CMBGDet.Text = UCTRL2.CMBGDet.Items(1) '  detecció demanada
-            If bit2 = False And bit4 = respuesta Then UCTRL2.CMBGDet.Text = UCTRL2.CMBGDet.Items(2) '  detecció retardada
+            If bit2 = True And bit4 = False Then UCTRL2.CMBGDet.Text = UCTRL2.CMBGDet.Items(1) '  detecció demanada
+            If bit2 = False And bit4 = True Then UCTRL2.CMBGDet.Text = UCTRL2.CMBGDet.Items(2) '  detecció retardada
             ' retardada GRep, repos
             If bit16 = False And bit32 = False Then UCTRL2.CMBGRep.Text = UCTRL2.CMBGRep.Items(0) '  detecció normal
             ' retardada GRep, repos
-            If bit16 = respuesta And bit32 = False Then UCTRL2.CMBGRep.Text = UCTRL2.CMBGRep.Items(1) '  detecció demanada
+            If bit16 = True And bit32 = False Then UCTRL2.CMBGRep.Text = UCTRL2.CMBGRep.Items(1) '  detecció demanada
             ' retardada GRep, repos
-            If bit16 = False And bit32 = respuesta Then UCTRL2.CMBGRep.Text = UCTRL2.CMBGRep.Items(2) '  detecció retardada
+            If bit16 = False And bit32 = True Then UCTRL2.CMBGRep.Text = UCTRL2.CMBGRep.Items(2) '  detecció retardada
 
             If bit64 = False Then
                 UCMTRL2.UcStR.CMBAlR.Text = UCMTRL2.UcStR.CMBAlR.Items(0) '  detecció normal
@@ -880,14 +876,14 @@ Public Class SAB
             vRepRetardadaR3 = Not bit8
 
             If bit2 = False And bit4 = False Then UCTRL3.CMBGDet.Text = UCTRL3.CMBGDet.Items(0) '  detecció normal
-            If bit2 = respuesta And bit4 = False Then UCTRL3.CMBGDet.Text = UCTRL3.CMBGDet.Items(1) '  detecció demanada
-            If bit2 = False And bit4 = respuesta Then UCTRL3.CMBGDet.Text = UCTRL3.CMBGDet.Items(2) '  detecció retardada
+            If bit2 = True And bit4 = False Then UCTRL3.CMBGDet.Text = UCTRL3.CMBGDet.Items(1) '  detecció demanada
+            If bit2 = False And bit4 = True Then UCTRL3.CMBGDet.Text = UCTRL3.CMBGDet.Items(2) '  detecció retardada
             '  retardada GRep, repos
             If bit16 = False And bit32 = False Then UCTRL3.CMBGRep.Text = UCTRL3.CMBGRep.Items(0) '  detecció normal
             '  retardada GRep, repos
-            If bit16 = respuesta And bit32 = False Then UCTRL3.CMBGRep.Text = UCTRL3.CMBGRep.Items(1) '  detecció demanada
+            If bit16 = True And bit32 = False Then UCTRL3.CMBGRep.Text = UCTRL3.CMBGRep.Items(1) '  detecció demanada
             '  retardada GRep, repos
-            If bit16 = False And bit32 = respuesta Then UCTRL3.CMBGRep.Text = UCTRL3.CMBGRep.Items(2) '  detecció retardada
+            If bit16 = False And bit32 = True Then UCTRL3.CMBGRep.Text = UCTRL3.CMBGRep.Items(2) '  detecció retardada
 
             If bit64 = False Then
                 UCMTRL3.UcStR.CMBAlR.Text = UCMTRL3.UcStR.CMBAlR.Items(0) '  detecció normal
@@ -962,7 +958,6 @@ Public Class SAB
     Sub emplenaValors()
         ' Presenta en el buffer d'enviament els nous valors
 
-        Dim respuesta As Boolean = True
 
         ' actualitza la longitud del buffer de dades
         ReDim Valors(extreuLongRAM(Model(NodeActiu), Versio(NodeActiu), False))
@@ -979,7 +974,7 @@ Public Class SAB
 
         ' Llegim valors del 4-20 mA
         '---y2k420---
-        If es420(NodeActiu) = respuesta Then
+        If es420(NodeActiu) = True Then
             If UC420.CMBSel420.SelectedIndex = 0 Then
                 emplenaValorsTB(UC420.TB4mA.Text, UCMTRL1.UCParam1)
                 emplenaValorsTB(UC420.TB20mA.Text, UCMTRL1.UCParam1)
@@ -1028,7 +1023,7 @@ Public Class SAB
         Valors(idxV) = Valors(idxV) Or (UCInterf.CMBRefresc.SelectedIndex * 4)
         '---y2k420
         ' selector 4-20
-        If es420(NodeActiu) = respuesta Then
+        If es420(NodeActiu) = True Then
             Valors(idxV) = Valors(idxV) Or (UC420.CMBSel420.SelectedIndex * 16)
         End If
         idxV = idxV + 1
@@ -1204,10 +1199,9 @@ Public Class SAB
         ' demana recuperar les dades guardades en l'aparell
 
         Dim Resposta As MsgBoxResult
-        Dim respuesta As Boolean = True
 
         ' si no esta modificant el fitxer el guarda abans
-        If advice = respuesta Then
+        If advice = True Then
             If Not fSalvat(NodeActiu) Then
                 Resposta = MsgBox(Idiomes.msg(115) & ControlChars.NewLine & ControlChars.NewLine & Idiomes.msg(116), MsgBoxStyle.YesNoCancel)
                 If Resposta = MsgBoxResult.Cancel Then Exit Sub
@@ -1431,7 +1425,6 @@ Public Class SAB
     Function surtDeEdicio(ByVal aceptat As Boolean) As Boolean
         ' retorna false si dades incorrectes
         Dim i As Integer
-        Dim respuesta As Boolean = True
 
         If aceptat = False Then
             AplicaValors(False)
@@ -1439,7 +1432,7 @@ Public Class SAB
             UCInfoGral.controlValParametre(1)
 
             '---y2k420
-            If es420(NodeActiu) = respuesta Then
+            If es420(NodeActiu) = True Then
                 Select Case UC420.CMBSel420.SelectedIndex
                     Case 0
                         UC420.controlValParametre(UCMTRL1.UCParam1, 0)

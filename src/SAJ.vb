@@ -153,17 +153,16 @@ Partial Public Class SAJ
     ''' for nRele outside 1 to 3.
     ''' </summary>
     Public Function algunParamActiu(ByVal nRele As Integer) As Boolean
-        Dim mydata As Boolean = True
         Select Case nRele
             Case 1
-                If UCMTRL1.UCParam1.CBMin.Checked = mydata Or _
-                UCMTRL1.UCParam1.CBMax.Checked = mydata Then algunParamActiu = True
+                If UCMTRL1.UCParam1.CBMin.Checked = True Or _
+                UCMTRL1.UCParam1.CBMax.Checked = True Then algunParamActiu = True
             Case 2
-                If UCMTRL2.UCParam1.CBMin.Checked = mydata Or _
-                UCMTRL2.UCParam1.CBMax.Checked = mydata Then algunParamActiu = True
+                If UCMTRL2.UCParam1.CBMin.Checked = True Or _
+                UCMTRL2.UCParam1.CBMax.Checked = True Then algunParamActiu = True
             Case 3
-                If UCMTRL3.UCParam1.CBMin.Checked = mydata Or _
-                UCMTRL3.UCParam1.CBMax.Checked = mydata Then algunParamActiu = True
+                If UCMTRL3.UCParam1.CBMin.Checked = True Or _
+                UCMTRL3.UCParam1.CBMax.Checked = True Then algunParamActiu = True
         End Select
     End Function
 
@@ -187,7 +186,6 @@ Partial Public Class SAJ
     End Sub
 
     Private Sub SAJ_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
-        Dim mydata As Boolean = True
         Dim result As MsgBoxResult
 
         If Not UCLog.saved Then
@@ -233,7 +231,7 @@ Partial Public Class SAJ
         remFormulari()
         eraseTreeViewNode(auxI)
 
-        If modeEdicio = mydata Then selConfiguracioEdicio(False)
+        If modeEdicio = True Then selConfiguracioEdicio(False)
 
     End Sub
 
@@ -338,7 +336,6 @@ Partial Public Class SAJ
     ''' at once. The relay checks follow NumReles.
     ''' </summary>
     Public Function VerificaNewDades() As Boolean
-        Dim mydata As Boolean = True
         Dim OK As Boolean = True
         Dim result As Boolean = True
 
@@ -348,7 +345,7 @@ Partial Public Class SAJ
         result = UCInfoGral.controlValParametre(0)
         If Not result Then OK = False
 
-        If es420(NodeActiu) = mydata Then
+        If es420(NodeActiu) = True Then
             result = UC420.controlValParametre(UCMTRL1.UCParam1, 0)
             If Not result Then OK = False
         End If
@@ -399,12 +396,11 @@ Partial Public Class SAJ
     ''' other at the same place. With prenversio False the version box is left as it is.
     ''' </summary>
     Public Sub AplicaValors(ByVal prenversio As Boolean)
-        Dim mydata As Boolean = True
         Dim hiHaCanviPannel As Boolean
         hiHaCanviPannel = False
 
         Me.LblModel.Text = Model(NodeActiu)
-        If prenversio = mydata Then UCInfoGral.txtVersio.Text = Versio(NodeActiu)
+        If prenversio = True Then UCInfoGral.txtVersio.Text = Versio(NodeActiu)
 
         idxV = 1
         ' Pairs are read as _2 then _1 and joined with AgrupaHexValues(_2, _1). emplenaValors
@@ -429,7 +425,7 @@ Partial Public Class SAJ
         vMinim_1 = CByte(Valors(idxV))
         idxV = idxV + 1
 
-        If es420(NodeActiu) = mydata Then
+        If es420(NodeActiu) = True Then
             vI4mA_2 = CByte(Valors(idxV))
             idxV = idxV + 1
             vI4mA_1 = CByte(Valors(idxV))
@@ -761,14 +757,14 @@ Partial Public Class SAJ
 
         End If
 
-        If es420(NodeActiu) = mydata Then
+        If es420(NodeActiu) = True Then
             UC420.Lbl4mA.Text = UCInfoGral.CMBInf4.Text & " 4mA"
             UC420.Lbl20mA.Text = UCInfoGral.CMBInf4.Text & " 20mA"
         End If
 
         Dim auxs As String
 
-        If hiHaCanviPannel = mydata Then
+        If hiHaCanviPannel = True Then
             auxs = Idiomes.msg(136)
             If fPresent(NodeActiu) = 1 Or fPresent(NodeActiu) = 2 Or fPresent(NodeActiu) = 3 Then
                 auxs = auxs & vbCrLf & Idiomes.msg(137)
@@ -794,7 +790,7 @@ Partial Public Class SAJ
         UCInterf.CMBPantalla.Text = UCInterf.CMBPantalla.Items(Int((vIdBlPant And &H78) / 8))
         UCInterf.CMBRefresc.Text = UCInterf.CMBRefresc.Items(Int((vAcReLlaç And &HC) \ 4))
 
-        If es420(NodeActiu) = mydata Then
+        If es420(NodeActiu) = True Then
             vI4mA = AgrupaHexValues(vI4mA_2, vI4mA_1)
             UC420.v4mA = vI4mA
 
@@ -813,11 +809,11 @@ Partial Public Class SAJ
             ' When bits 1-2 are both set, no line matches and the box keeps its previous text. The
             ' same holds for bits 4-5 below.
             If bit2 = 0 And bit4 = 0 Then UCTRL1.CMBGDet.Text = UCTRL1.CMBGDet.Items(0)
-            If bit2 = mydata And bit4 = 0 Then UCTRL1.CMBGDet.Text = UCTRL1.CMBGDet.Items(1)
-            If bit2 = 0 And bit4 = mydata Then UCTRL1.CMBGDet.Text = UCTRL1.CMBGDet.Items(2)
+            If bit2 = True And bit4 = 0 Then UCTRL1.CMBGDet.Text = UCTRL1.CMBGDet.Items(1)
+            If bit2 = 0 And bit4 = True Then UCTRL1.CMBGDet.Text = UCTRL1.CMBGDet.Items(2)
             If bit16 = 0 And bit32 = 0 Then UCTRL1.CMBGRep.Text = UCTRL1.CMBGRep.Items(0)
-            If bit16 = mydata And bit32 = 0 Then UCTRL1.CMBGRep.Text = UCTRL1.CMBGRep.Items(1)
-            If bit16 = 0 And bit32 = mydata Then UCTRL1.CMBGRep.Text = UCTRL1.CMBGRep.Items(2)
+            If bit16 = True And bit32 = 0 Then UCTRL1.CMBGRep.Text = UCTRL1.CMBGRep.Items(1)
+            If bit16 = 0 And bit32 = True Then UCTRL1.CMBGRep.Text = UCTRL1.CMBGRep.Items(2)
             If bit64 = 0 Then
                 UCMTRL1.UcStR.CMBAlR.Text = UCMTRL1.UcStR.CMBAlR.Items(0)
             Else : UCMTRL1.UcStR.CMBAlR.Text = UCMTRL1.UcStR.CMBAlR.Items(1)
@@ -841,9 +837,9 @@ Partial Public Class SAJ
             UCMTRL1.UCParam1.vMaxRep = vIMaxRepR1
 
             If Not bit2 Then
-                UCMTRL1.UCParam1.CBMax.Checked = mydata
-                UCMTRL1.UCParam1.TBMaxDet.Enabled = mydata
-                UCMTRL1.UCParam1.TBMaxRep.Enabled = mydata
+                UCMTRL1.UCParam1.CBMax.Checked = True
+                UCMTRL1.UCParam1.TBMaxDet.Enabled = True
+                UCMTRL1.UCParam1.TBMaxRep.Enabled = True
             Else
                 UCMTRL1.UCParam1.CBMax.Checked = False
                 UCMTRL1.UCParam1.TBMaxDet.Enabled = False
@@ -855,9 +851,9 @@ Partial Public Class SAJ
             vIMinRepR1 = AgrupaHexValues(vIMinRepR1_2, vIMinRepR1_1)
             UCMTRL1.UCParam1.vMinRep = vIMinRepR1
             If Not bit4 Then
-                UCMTRL1.UCParam1.CBMin.Checked = mydata
-                UCMTRL1.UCParam1.TBMinDet.Enabled = mydata
-                UCMTRL1.UCParam1.TBMinRep.Enabled = mydata
+                UCMTRL1.UCParam1.CBMin.Checked = True
+                UCMTRL1.UCParam1.TBMinDet.Enabled = True
+                UCMTRL1.UCParam1.TBMinRep.Enabled = True
             Else
                 UCMTRL1.UCParam1.CBMin.Checked = False
                 UCMTRL1.UCParam1.TBMinDet.Enabled = False
@@ -876,11 +872,11 @@ Partial Public Class SAJ
             vDetRetardadaR2 = Not bit1
             vRepRetardadaR2 = Not bit8
             If bit2 = 0 And bit4 = 0 Then UCTRL2.CMBGDet.Text = UCTRL2.CMBGDet.Items(0)
-            If bit2 = mydata And bit4 = 0 Then UCTRL2.CMBGDet.Text = UCTRL2.CMBGDet.Items(1)
-            If bit2 = 0 And bit4 = mydata Then UCTRL2.CMBGDet.Text = UCTRL2.CMBGDet.Items(2)
+            If bit2 = True And bit4 = 0 Then UCTRL2.CMBGDet.Text = UCTRL2.CMBGDet.Items(1)
+            If bit2 = 0 And bit4 = True Then UCTRL2.CMBGDet.Text = UCTRL2.CMBGDet.Items(2)
             If bit16 = 0 And bit32 = 0 Then UCTRL2.CMBGRep.Text = UCTRL2.CMBGRep.Items(0)
-            If bit16 = mydata And bit32 = 0 Then UCTRL2.CMBGRep.Text = UCTRL2.CMBGRep.Items(1)
-            If bit16 = 0 And bit32 = mydata Then UCTRL2.CMBGRep.Text = UCTRL2.CMBGRep.Items(2)
+            If bit16 = True And bit32 = 0 Then UCTRL2.CMBGRep.Text = UCTRL2.CMBGRep.Items(1)
+            If bit16 = 0 And bit32 = True Then UCTRL2.CMBGRep.Text = UCTRL2.CMBGRep.Items(2)
             If bit64 = 0 Then
                 UCMTRL2.UcStR.CMBAlR.Text = UCMTRL2.UcStR.CMBAlR.Items(0)
             Else : UCMTRL2.UcStR.CMBAlR.Text = UCMTRL2.UcStR.CMBAlR.Items(1)
@@ -902,9 +898,9 @@ Partial Public Class SAJ
             UCMTRL2.UCParam1.vMaxRep = vIMaxRepR2
 
             If Not bit2 Then
-                UCMTRL2.UCParam1.CBMax.Checked = mydata
-                UCMTRL2.UCParam1.TBMaxDet.Enabled = mydata
-                UCMTRL2.UCParam1.TBMaxRep.Enabled = mydata
+                UCMTRL2.UCParam1.CBMax.Checked = True
+                UCMTRL2.UCParam1.TBMaxDet.Enabled = True
+                UCMTRL2.UCParam1.TBMaxRep.Enabled = True
             Else
                 UCMTRL2.UCParam1.CBMax.Checked = False
                 UCMTRL2.UCParam1.TBMaxDet.Enabled = False
@@ -917,9 +913,9 @@ Partial Public Class SAJ
             UCMTRL2.UCParam1.vMinRep = vIMinRepR2
 
             If Not bit4 Then
-                UCMTRL2.UCParam1.CBMin.Checked = mydata
-                UCMTRL2.UCParam1.TBMinDet.Enabled = mydata
-                UCMTRL2.UCParam1.TBMinRep.Enabled = mydata
+                UCMTRL2.UCParam1.CBMin.Checked = True
+                UCMTRL2.UCParam1.TBMinDet.Enabled = True
+                UCMTRL2.UCParam1.TBMinRep.Enabled = True
             Else
                 UCMTRL2.UCParam1.CBMin.Checked = False
                 UCMTRL2.UCParam1.TBMinDet.Enabled = False
@@ -937,11 +933,11 @@ Partial Public Class SAJ
             vDetRetardadaR3 = Not bit1
             vRepRetardadaR3 = Not bit8
             If bit2 = 0 And bit4 = 0 Then UCTRL3.CMBGDet.Text = UCTRL3.CMBGDet.Items(0)
-            If bit2 = mydata And bit4 = 0 Then UCTRL3.CMBGDet.Text = UCTRL3.CMBGDet.Items(1)
-            If bit2 = 0 And bit4 = mydata Then UCTRL3.CMBGDet.Text = UCTRL3.CMBGDet.Items(2)
+            If bit2 = True And bit4 = 0 Then UCTRL3.CMBGDet.Text = UCTRL3.CMBGDet.Items(1)
+            If bit2 = 0 And bit4 = True Then UCTRL3.CMBGDet.Text = UCTRL3.CMBGDet.Items(2)
             If bit16 = 0 And bit32 = 0 Then UCTRL3.CMBGRep.Text = UCTRL3.CMBGRep.Items(0)
-            If bit16 = mydata And bit32 = 0 Then UCTRL3.CMBGRep.Text = UCTRL3.CMBGRep.Items(1)
-            If bit16 = 0 And bit32 = mydata Then UCTRL3.CMBGRep.Text = UCTRL3.CMBGRep.Items(2)
+            If bit16 = True And bit32 = 0 Then UCTRL3.CMBGRep.Text = UCTRL3.CMBGRep.Items(1)
+            If bit16 = 0 And bit32 = True Then UCTRL3.CMBGRep.Text = UCTRL3.CMBGRep.Items(2)
             If bit64 = 0 Then
                 UCMTRL3.UcStR.CMBAlR.Text = UCMTRL3.UcStR.CMBAlR.Items(0)
             Else : UCMTRL3.UcStR.CMBAlR.Text = UCMTRL3.UcStR.CMBAlR.Items(1)
@@ -963,9 +959,9 @@ Partial Public Class SAJ
             UCMTRL3.UCParam1.vMaxRep = vIMaxRepR3
 
             If Not bit2 Then
-                UCMTRL3.UCParam1.CBMax.Checked = mydata
-                UCMTRL3.UCParam1.TBMaxDet.Enabled = mydata
-                UCMTRL3.UCParam1.TBMaxRep.Enabled = mydata
+                UCMTRL3.UCParam1.CBMax.Checked = True
+                UCMTRL3.UCParam1.TBMaxDet.Enabled = True
+                UCMTRL3.UCParam1.TBMaxRep.Enabled = True
             Else
                 UCMTRL3.UCParam1.CBMax.Checked = False
                 UCMTRL3.UCParam1.TBMaxDet.Enabled = False
@@ -978,9 +974,9 @@ Partial Public Class SAJ
             UCMTRL3.UCParam1.vMinRep = vIMinRepR3
 
             If Not bit4 Then
-                UCMTRL3.UCParam1.CBMin.Checked = mydata
-                UCMTRL3.UCParam1.TBMinDet.Enabled = mydata
-                UCMTRL3.UCParam1.TBMinRep.Enabled = mydata
+                UCMTRL3.UCParam1.CBMin.Checked = True
+                UCMTRL3.UCParam1.TBMinDet.Enabled = True
+                UCMTRL3.UCParam1.TBMinRep.Enabled = True
             Else
                 UCMTRL3.UCParam1.CBMin.Checked = False
                 UCMTRL3.UCParam1.TBMinDet.Enabled = False
@@ -1000,7 +996,6 @@ Partial Public Class SAJ
     ''' resized from extreuLongRAM, which drops its previous contents, and index 0 is not used.
     ''' </summary>
     Public Sub emplenaValors()
-        Dim mydata As Boolean = True
 
         ReDim Valors(extreuLongRAM(Model(NodeActiu), Versio(NodeActiu), False))
 
@@ -1026,7 +1021,7 @@ Partial Public Class SAJ
         vMIN2 = Valors(idxV - 2)
         vMIN1 = Valors(idxV - 1)
 
-        If es420(NodeActiu) = mydata Then
+        If es420(NodeActiu) = True Then
             emplenaValorsTB(UC420.TB4mA.Text, UCMTRL1.UCParam1)
             vin_4ma2 = Valors(idxV - 2)
             vin_4ma1 = Valors(idxV - 1)
@@ -1101,7 +1096,7 @@ Partial Public Class SAJ
         idxV = idxV + 1
 
         If NumReles(NodeActiu) > 0 Then
-            emplenaValorsTB_TMR(UCTRL1, mydata)
+            emplenaValorsTB_TMR(UCTRL1, True)
             Valors(idxV) = 0
             ' Same layout as read in AplicaValors. Example: CMBMDet 1, CMBGDet 2, CMBMRep 0,
             ' CMBGRep 1, AlR 0 and StR 1 give 1 Or 4 Or 0 Or 16 Or 0 Or 128 = 149.
@@ -1131,7 +1126,7 @@ Partial Public Class SAJ
         End If
 
         If NumReles(NodeActiu) > 1 Then
-            emplenaValorsTB_TMR(UCTRL2, mydata)
+            emplenaValorsTB_TMR(UCTRL2, True)
             Valors(idxV) = 0
             Valors(idxV) = Valors(idxV) Or UCTRL2.CMBMDet.SelectedIndex
             Valors(idxV) = Valors(idxV) Or (UCTRL2.CMBGDet.SelectedIndex << 1)
@@ -1154,7 +1149,7 @@ Partial Public Class SAJ
         End If
 
         If NumReles(NodeActiu) > 2 Then
-            emplenaValorsTB_TMR(UCTRL3, mydata)
+            emplenaValorsTB_TMR(UCTRL3, True)
 
             Valors(idxV) = 0
             Valors(idxV) = Valors(idxV) Or UCTRL3.CMBMDet.SelectedIndex
@@ -1398,9 +1393,8 @@ Partial Public Class SAJ
     ''' end on both paths.
     ''' </summary>
     Public Sub RecuperaDadesFromDevice(ByVal advice As Boolean)
-        Dim mydata As Boolean = True
         Dim result As MsgBoxResult
-        If advice = mydata Then
+        If advice = True Then
             If Not fSalvat(NodeActiu) Then
                 result = MsgBox(Idiomes.msg(115) & vbCrLf & vbCrLf & Idiomes.msg(116), MsgBoxStyle.YesNoCancel)
                 If result = MsgBoxResult.Cancel Then Exit Sub
@@ -1412,7 +1406,7 @@ Partial Public Class SAJ
         End If
 
         Cursor = System.Windows.Forms.Cursors.WaitCursor
-        fPrincipal.desHabilitaControlsEntrada(mydata)
+        fPrincipal.desHabilitaControlsEntrada(True)
         deshabilitaMenuLocal()
 
         ' Same retry rule as in log: RecuperaDades must raise intents on each failure.
@@ -1437,7 +1431,7 @@ Partial Public Class SAJ
             fPresent(NodeActiu) = 6
             ' Marked saved so that closing does not ask to save a node that holds no data read
             ' from the device.
-            fSalvat(NodeActiu) = mydata
+            fSalvat(NodeActiu) = True
             Cursor = System.Windows.Forms.Cursors.Default
             MsgBox(msg(102))
 
@@ -1456,7 +1450,6 @@ Partial Public Class SAJ
     ''' </summary>
     Public Sub sendDadesToDevice()
         Dim result As MsgBoxResult
-        Dim mydata As Boolean = True
         If Not VerificaNewDades() Then
             presentaErrorsEdicio(True)
             Exit Sub
@@ -1466,7 +1459,7 @@ Partial Public Class SAJ
         If result <> MsgBoxResult.Yes Then Exit Sub
 
         Cursor = System.Windows.Forms.Cursors.WaitCursor
-        fPrincipal.desHabilitaControlsEntrada(mydata)
+        fPrincipal.desHabilitaControlsEntrada(True)
         deshabilitaMenuLocal()
 
         emplenaValors()
@@ -1541,10 +1534,9 @@ Partial Public Class SAJ
     End Sub
 
     Public Sub LoadInstancia()
-        Dim mydata As Boolean = True
         UCInfoGral.carregaUserControl()
 
-        carregaTabPageGeneralGral(UCInfoGral, UCInterf, UC420, mydata, UCHist, False, Nothing)
+        carregaTabPageGeneralGral(UCInfoGral, UCInterf, UC420, True, UCHist, False, Nothing)
         carregaTabMTreball()
         carregaTabTmpGral(UCTRL1, UCTRL2, UCTRL3)
 
@@ -1561,7 +1553,7 @@ Partial Public Class SAJ
         ' vIdBlPant.
         Me.UCInterf.CMBIdioma.Items.Add(QuartIdioma(NodeActiu))
 
-        If vMFuncionament = "MF_OFFLINE" Or fromLoad = mydata Then
+        If vMFuncionament = "MF_OFFLINE" Or fromLoad = True Then
             Me.MnuComm.Enabled = False
         End If
 
@@ -1578,7 +1570,7 @@ Partial Public Class SAJ
                 If fPresent(NodeActiu) = 1 Or _
                     fPresent(NodeActiu) = 2 Or _
                     fPresent(NodeActiu) = 3 Then
-                    Me.TabControl.TabPages(j).Enabled = mydata
+                    Me.TabControl.TabPages(j).Enabled = True
                 Else
                     Me.TabControl.TabPages(j).Enabled = False
                 End If
@@ -1593,11 +1585,10 @@ Partial Public Class SAJ
     ''' while editing.
     ''' </summary>
     Public Sub entraEnEdicio()
-        Dim mydata As Boolean = True
 
         Me.MnuModData.Enabled = False
-        Me.MnuAplicaCanvis.Enabled = mydata
-        Me.MnuCancelaCanvis.Enabled = mydata
+        Me.MnuAplicaCanvis.Enabled = True
+        Me.MnuCancelaCanvis.Enabled = True
         fSalvat(NodeActiu) = False
 
         emplenaValors()
@@ -1605,7 +1596,7 @@ Partial Public Class SAJ
         Dim j As Integer
         For j = 0 To Me.TabControl.TabCount - 1
             If Me.TabControl.TabPages(j).Name <> "TPLog" Then
-                Me.TabControl.TabPages(j).Enabled = mydata
+                Me.TabControl.TabPages(j).Enabled = True
             Else
                 Me.TabControl.TabPages(j).Enabled = False
             End If
@@ -1619,7 +1610,6 @@ Partial Public Class SAJ
     ''' tabs in edit mode.
     ''' </summary>
     Public Function surtDeEdicio(ByVal aceptat As Boolean) As Boolean
-        Dim mydata As Boolean = True
 
         If aceptat = False Then
             AplicaValors(False)
@@ -1627,7 +1617,7 @@ Partial Public Class SAJ
             UCInfoGral.controlValParametre(2)
             UCInfoGral.controlValParametre(3)
             UCInfoGral.controlValParametre(4)
-            If es420(NodeActiu) = mydata Then UC420.controlValParametre(UCMTRL1.UCParam1, 0)
+            If es420(NodeActiu) = True Then UC420.controlValParametre(UCMTRL1.UCParam1, 0)
             If NumReles(NodeActiu) > 0 Then
                 UCMTRL1.controlValParametre()
                 UCTRL1.controlValParametre(0)
@@ -1644,7 +1634,7 @@ Partial Public Class SAJ
             If Not VerificaNewDades() Then Return False
         End If
 
-        Me.MnuModData.Enabled = mydata
+        Me.MnuModData.Enabled = True
         Me.MnuAplicaCanvis.Enabled = False
         Me.MnuCancelaCanvis.Enabled = False
         Dim j As Integer
@@ -1654,7 +1644,7 @@ Partial Public Class SAJ
             Else
                 If fPresent(NodeActiu) = 1 Or _
                     fPresent(NodeActiu) = 2 Or _
-                    fPresent(NodeActiu) = 3 Then Me.TabControl.TabPages(j).Enabled = mydata
+                    fPresent(NodeActiu) = 3 Then Me.TabControl.TabPages(j).Enabled = True
             End If
         Next
 

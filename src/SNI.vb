@@ -157,19 +157,18 @@ Public Class SNI
         ' Objectiu:         Esbrinar com haurien de ser les caixes de temps de relés (si estan actives o no les caixes de params)
         ' -----------------------------------------------------------------------------------------------
         ' Inicialització
-        Const paramActiu As Boolean = True
         ' Càlculs
         Select Case nRele
             Case 1
-                If UCMTRL1.UCParam1.CBMax.Checked = paramActiu Then
+                If UCMTRL1.UCParam1.CBMax.Checked = True Then
                     algunParamActiu = True
                 End If
             Case 2
-                If UCMTRL2.UCParam1.CBMax.Checked = paramActiu Then
+                If UCMTRL2.UCParam1.CBMax.Checked = True Then
                     algunParamActiu = True
                 End If
             Case 3
-                If UCMTRL3.UCParam1.CBMax.Checked = paramActiu Then
+                If UCMTRL3.UCParam1.CBMax.Checked = True Then
                     algunParamActiu = True
                 End If
         End Select
@@ -216,7 +215,6 @@ Public Class SNI
         '                       dades no desades
         '-------------------------------------------------------------------------------
         ' Declaracions
-        Const mCert As Boolean = True
         Dim result As MsgBoxResult
 
         ' Preguntem si es vol desar el log
@@ -273,7 +271,7 @@ Public Class SNI
         ' Ara hem d'eliminar el node del Tree View
         eraseTreeViewNode(nodeTmp)
 
-        If modeEdicio = mCert Then
+        If modeEdicio = True Then
             ' Si ve un altre formulari en edició, fem les adaptacions
             selConfiguracioEdicio(False)
         End If
@@ -413,7 +411,6 @@ Public Class SNI
         ' Output:       false si hi ha algun error
         '-------------------------------------------------------------------------------
         ' Declaracions
-        Dim cBEn As Boolean = True
         Dim tr As Integer
         Dim tr10 As Boolean = True
         Dim result As Boolean = True
@@ -438,7 +435,7 @@ Public Class SNI
         End If
 
         ' 420
-        If es420(NodeActiu) = cBEn Then
+        If es420(NodeActiu) = True Then
             tr10 = UC420.controlValParametre(1)
             If Not tr10 Then
                 result = False
@@ -521,12 +518,11 @@ Public Class SNI
         ' Objectiu:         extreu els valors de l'SNI
         ' -----------------------------------------------------------------------------------------------------
         ' Declaracions
-        Const cBen As Boolean = True
 
         ' Inicialitzacions
         ' Refresca els valors del Node global per als altres nodes
         Me.LblModel.Text = Model(NodeActiu)
-        If prenVersio = cBen Then
+        If prenVersio = True Then
             Me.UCInfoGral.txtVersio.Text = Versio(NodeActiu)
         End If
         ' Substring(9) keeps Model from its tenth character on, so Model must have at least 9
@@ -556,7 +552,7 @@ Public Class SNI
         vFE2 = Valors(idxV) : idxV += 1
         vFE1 = Valors(idxV) : idxV += 1
         ' 4 i 20 mA
-        If es420(NodeActiu) = cBen Then
+        If es420(NodeActiu) = True Then
             vProp4mA_2 = Valors(idxV) : idxV += 1
             vProp4mA_1 = Valors(idxV) : idxV += 1
             vProp4mA = AgrupaHexValues(vProp4mA_2, vProp4mA_1)
@@ -654,7 +650,7 @@ Public Class SNI
         cteIng = FE2CteIng_AC(vFE)
         nDecCI = FE2ndec(vFE)
         ' 4 i 20 mA:
-        If es420(NodeActiu) = cBen Then
+        If es420(NodeActiu) = True Then
             Me.UC420.v4mA = vProp4mA
             Me.UC420.v20mA = vProp20mA
         End If
@@ -740,20 +736,20 @@ Public Class SNI
             If Not bit2 And Not bit4 Then
                 UCTRL1.CMBGDet.Text = UCTRL1.CMBGDet.Items.Item(0)
             End If
-            If bit2 = cBen And Not bit4 Then
+            If bit2 = True And Not bit4 Then
                 UCTRL1.CMBGDet.Text = UCTRL1.CMBGDet.Items.Item(1)
             End If
-            If Not bit2 And bit4 = cBen Then
+            If Not bit2 And bit4 = True Then
                 UCTRL1.CMBGDet.Text = UCTRL1.CMBGDet.Items.Item(2)
             End If
             ' Temps de REPOSICIÓ
             If Not bit16 And Not bit32 Then
                 UCTRL1.CMBGRep.Text = UCTRL1.CMBGRep.Items.Item(0)
             End If
-            If bit16 = cBen And Not bit32 Then
+            If bit16 = True And Not bit32 Then
                 UCTRL1.CMBGRep.Text = UCTRL1.CMBGRep.Items.Item(1)
             End If
-            If Not bit16 And bit32 = cBen Then
+            If Not bit16 And bit32 = True Then
                 UCTRL1.CMBGRep.Text = UCTRL1.CMBGRep.Items.Item(2)
             End If
 
@@ -775,7 +771,7 @@ Public Class SNI
             ' The second config byte is an inverted flag. emplenaValors writes 0 when CBMax is
             ' checked and 1 when it is not, so a set bit 0 means the parameter is off and its
             ' boxes are disabled.
-            If bit1 = cBen Then
+            If bit1 = True Then
                 UCMTRL1.UCParam1.CBMax.Checked = False
                 UCMTRL1.UCParam1.TBMaxDet.Enabled = False
                 UCMTRL1.UCParam1.TBMaxRep.Enabled = False
@@ -806,20 +802,20 @@ Public Class SNI
             If Not bit2 And Not bit4 Then
                 UCTRL2.CMBGDet.Text = UCTRL2.CMBGDet.Items.Item(0)
             End If
-            If bit2 = cBen And Not bit4 Then
+            If bit2 = True And Not bit4 Then
                 UCTRL2.CMBGDet.Text = UCTRL2.CMBGDet.Items.Item(1)
             End If
-            If Not bit2 And bit4 = cBen Then
+            If Not bit2 And bit4 = True Then
                 UCTRL2.CMBGDet.Text = UCTRL2.CMBGDet.Items.Item(2)
             End If
             ' Temps de REPOSICIÓ
             If Not bit16 And Not bit32 Then
                 UCTRL2.CMBGRep.Text = UCTRL2.CMBGRep.Items.Item(0)
             End If
-            If bit16 = cBen And Not bit32 Then
+            If bit16 = True And Not bit32 Then
                 UCTRL2.CMBGRep.Text = UCTRL2.CMBGRep.Items.Item(1)
             End If
-            If Not bit16 And bit32 = cBen Then
+            If Not bit16 And bit32 = True Then
                 UCTRL2.CMBGRep.Text = UCTRL2.CMBGRep.Items.Item(2)
             End If
 
@@ -838,7 +834,7 @@ Public Class SNI
 
             ' Recupera els valors MTRL
             Dec2Bin(vConfigR2_2)
-            If bit1 = cBen Then
+            If bit1 = True Then
                 UCMTRL2.UCParam1.CBMax.Checked = False
                 UCMTRL2.UCParam1.TBMaxDet.Enabled = False
                 UCMTRL2.UCParam1.TBMaxRep.Enabled = False
@@ -868,20 +864,20 @@ Public Class SNI
             If Not bit2 And Not bit4 Then
                 UCTRL3.CMBGDet.Text = UCTRL3.CMBGDet.Items.Item(0)
             End If
-            If bit2 = cBen And Not bit4 Then
+            If bit2 = True And Not bit4 Then
                 UCTRL3.CMBGDet.Text = UCTRL3.CMBGDet.Items.Item(1)
             End If
-            If Not bit2 And bit4 = cBen Then
+            If Not bit2 And bit4 = True Then
                 UCTRL3.CMBGDet.Text = UCTRL3.CMBGDet.Items.Item(2)
             End If
             ' Temps de REPOSICIÓ
             If Not bit16 And Not bit32 Then
                 UCTRL3.CMBGRep.Text = UCTRL3.CMBGRep.Items.Item(0)
             End If
-            If bit16 = cBen And Not bit32 Then
+            If bit16 = True And Not bit32 Then
                 UCTRL3.CMBGRep.Text = UCTRL3.CMBGRep.Items.Item(1)
             End If
-            If Not bit16 And bit32 = cBen Then
+            If Not bit16 And bit32 = True Then
                 UCTRL3.CMBGRep.Text = UCTRL3.CMBGRep.Items.Item(2)
             End If
 
@@ -900,7 +896,7 @@ Public Class SNI
 
             ' Recupera els valors MTRL
             Dec2Bin(vConfigR3_2)
-            If bit1 = cBen Then
+            If bit1 = True Then
                 UCMTRL3.UCParam1.CBMax.Checked = False
                 UCMTRL3.UCParam1.TBMaxDet.Enabled = False
                 UCMTRL3.UCParam1.TBMaxRep.Enabled = False
@@ -934,7 +930,6 @@ Public Class SNI
         ' Output:           -
         ' Objectiu:         tradueix tot el formulari a codi tècnic
         ' ----------------------------------------------------------------------------------------------------
-        Const cBen As Boolean = True
 
         ' Inicialitzacions
         ReDim Valors(General.extreuLongRAM(Model(NodeActiu), Versio(NodeActiu), False))
@@ -954,7 +949,7 @@ Public Class SNI
         emplenaValorsTB(UCInfoGral.TBInf2.Text, 1, 1, 0)
 
         ' Ompli els valors de l'422_420
-        If es420(NodeActiu) = cBen Then
+        If es420(NodeActiu) = True Then
             emplenaValorsTB(UC420.TB4mA.Text, 512, 16384, 1)
             emplenaValorsTB(UC420.TB20mA.Text, 512, 16384, 1)
         End If
@@ -1028,7 +1023,7 @@ Public Class SNI
             Valors(idxV) = Valors(idxV) Or (Me.UCMTRL1.UcStR.CMBAlR.SelectedIndex * 64) : Valors(idxV) = Valors(idxV) Or (Me.UCMTRL1.UcStR.CMBStR.SelectedIndex * 128) : idxV += 1
 
             ' Omple els valors de màxim: activació, detecció i reposició
-            If Me.UCMTRL1.UCParam1.CBMax.Checked = cBen Then
+            If Me.UCMTRL1.UCParam1.CBMax.Checked = True Then
                 Valors(idxV) = 0
             Else
                 Valors(idxV) = 1
@@ -1054,7 +1049,7 @@ Public Class SNI
             Valors(idxV) = Valors(idxV) Or (Me.UCMTRL2.UcStR.CMBAlR.SelectedIndex * 64) : Valors(idxV) = Valors(idxV) Or (Me.UCMTRL2.UcStR.CMBStR.SelectedIndex * 128) : idxV += 1
 
             ' Omple els valors de màxim: activació, detecció i reposició
-            If Me.UCMTRL2.UCParam1.CBMax.Checked = cBen Then
+            If Me.UCMTRL2.UCParam1.CBMax.Checked = True Then
                 Valors(idxV) = 0
             Else
                 Valors(idxV) = 1
@@ -1080,7 +1075,7 @@ Public Class SNI
             Valors(idxV) = Valors(idxV) Or (Me.UCMTRL3.UcStR.CMBAlR.SelectedIndex * 64) : Valors(idxV) = Valors(idxV) Or (Me.UCMTRL3.UcStR.CMBStR.SelectedIndex * 128) : idxV += 1
 
             ' Omple els valors de màxim: activació, detecció i reposició
-            If Me.UCMTRL3.UCParam1.CBMax.Checked = cBen Then
+            If Me.UCMTRL3.UCParam1.CBMax.Checked = True Then
                 Valors(idxV) = 0
             Else
                 Valors(idxV) = 1
@@ -1204,10 +1199,9 @@ Public Class SNI
         ' ---------------------------------------------------------------------------
         ' Declaracions
         Dim result As MsgBoxResult
-        Const mAmbAdvertiment As Boolean = True
 
         ' Si hi ha la crida amb l'advertiment...
-        If advice = mAmbAdvertiment Then
+        If advice = True Then
 
             If Not fSalvat(NodeActiu) Then
                 result = MsgBox(msg(115) & Chr(13) & Chr(10) & Chr(13) & Chr(10) & msg(116), MsgBoxStyle.YesNoCancel)
@@ -1412,7 +1406,6 @@ Public Class SNI
         ' -------------------------------------------------------------------------------
         ' Processa:         omple els valors generals i idiomàtics del formulari
         ' -------------------------------------------------------------------------------
-        Const cBen As Boolean = True
 
         UCInfoGral.carregaUserControl()
         carregaTabMTreball()
@@ -1432,7 +1425,7 @@ Public Class SNI
         selExtremsSegonsGama()
 
         ' Communication is disabled when running offline or when fromLoad is True.
-        If vMFuncionament = "MF_OFFLINE" Or fromLoad = cBen Then
+        If vMFuncionament = "MF_OFFLINE" Or fromLoad = True Then
             MnuComm.Enabled = False
         End If
 
@@ -1486,7 +1479,6 @@ Public Class SNI
         ' Processa:         surt del mode edició, aplicant o cancel·lant els canvis
         ' Output:           false si les dades no són vàlides
         ' -------------------------------------------------------------------------------
-        Const cBen As Boolean = True
 
         If Not aceptat Then
             ' Restaura els valors anteriors
@@ -1494,7 +1486,7 @@ Public Class SNI
             UCInfoGral.controlValParametre(1)
             UCInfoGral.controlValParametre(2)
             UCInfoGral.controlValParametre(3)
-            If es420(NodeActiu) = cBen Then UC420.controlValParametre(0)
+            If es420(NodeActiu) = True Then UC420.controlValParametre(0)
             If NumReles(NodeActiu) > 0 Then
                 UCMTRL1.controlValParametre()
                 UCTRL1.controlValParametre(0)

@@ -215,7 +215,6 @@ Public Class SVA
     ''' </summary>
     Public Function algunParamActiu(ByVal nRele As Integer) As Boolean
 
-        Dim bTrue As Boolean = True
         Dim ua As Integer
 
         algunParamActiu = False
@@ -224,33 +223,33 @@ Public Class SVA
             Case Is = 1
                 'teig que veure si tots els controls de param estan desactivats
                 'portava active_MAX, actiu_MIN canviat a rep i p4, p6, que inclou cc, canviat a p2
-                If UCMTRL1.UCParam1.CBMin.Checked = bTrue Or UCMTRL1.UCParam1.CBMax.Checked = bTrue Then
+                If UCMTRL1.UCParam1.CBMin.Checked = True Or UCMTRL1.UCParam1.CBMax.Checked = True Then
                     algunParamActiu = True
                 End If
-                If UCMTRL1.UCParam2.CBMin.Checked = bTrue Or UCMTRL1.UCParam2.CBMax.Checked = bTrue Then
+                If UCMTRL1.UCParam2.CBMin.Checked = True Or UCMTRL1.UCParam2.CBMax.Checked = True Then
                     algunParamActiu = True
                 End If
-                If UCMTRL1.UCParam3.CBMax.Checked = bTrue Then
+                If UCMTRL1.UCParam3.CBMax.Checked = True Then
                     algunParamActiu = True
                 End If
             Case Is = 2
-                If UCMTRL2.UCParam1.CBMin.Checked = bTrue Or UCMTRL2.UCParam1.CBMax.Checked = bTrue Then
+                If UCMTRL2.UCParam1.CBMin.Checked = True Or UCMTRL2.UCParam1.CBMax.Checked = True Then
                     algunParamActiu = True
                 End If
-                If UCMTRL2.UCParam2.CBMin.Checked = bTrue Or UCMTRL2.UCParam2.CBMax.Checked = bTrue Then
+                If UCMTRL2.UCParam2.CBMin.Checked = True Or UCMTRL2.UCParam2.CBMax.Checked = True Then
                     algunParamActiu = True
                 End If
-                If UCMTRL2.UCParam3.CBMax.Checked = bTrue Then
+                If UCMTRL2.UCParam3.CBMax.Checked = True Then
                     algunParamActiu = True
                 End If
             Case Is = 3
-                If UCMTRL3.UCParam1.CBMin.Checked = bTrue Or UCMTRL3.UCParam1.CBMax.Checked = bTrue Then
+                If UCMTRL3.UCParam1.CBMin.Checked = True Or UCMTRL3.UCParam1.CBMax.Checked = True Then
                     algunParamActiu = True
                 End If
-                If UCMTRL3.UCParam2.CBMin.Checked = bTrue Or UCMTRL3.UCParam2.CBMax.Checked = bTrue Then
+                If UCMTRL3.UCParam2.CBMin.Checked = True Or UCMTRL3.UCParam2.CBMax.Checked = True Then
                     algunParamActiu = True
                 End If
-                If UCMTRL3.UCParam3.CBMax.Checked = bTrue Then
+                If UCMTRL3.UCParam3.CBMax.Checked = True Then
                     algunParamActiu = True
                 End If
 
@@ -285,7 +284,6 @@ Public Class SVA
     ''' No without asking.
     ''' </summary>
     Private Sub SVA_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
-        Dim bTrue As Boolean = True
         Dim nRet As MsgBoxResult
 
 
@@ -329,7 +327,7 @@ Public Class SVA
             Dim myNode As Integer = NodeActiu
             remFormulari()
             eraseTreeViewNode(myNode)
-            If modeEdicio = bTrue Then selConfiguracioEdicio(False)
+            If modeEdicio = True Then selConfiguracioEdicio(False)
         End If
 
     End Sub
@@ -577,7 +575,6 @@ Public Class SVA
     ''' </summary>
     Function VerificaNewDades() As Boolean
 
-        Dim bTrue As Boolean = True
         Dim bOK As Boolean = True
         Dim bRet As Boolean = True
         Dim ua As Integer
@@ -589,7 +586,7 @@ Public Class SVA
         End If
 
 
-        If es420(NodeActiu) = bTrue Then
+        If es420(NodeActiu) = True Then
             '##############################################################################
             'Info Val420
             '#############################################################################
@@ -674,7 +671,6 @@ Public Class SVA
     ''' </summary>
     Sub AplicaValors(ByVal prenVersio As Boolean)
 
-        Dim bTrue As Boolean = True
         Dim ua As Byte
 
 
@@ -682,7 +678,7 @@ Public Class SVA
         LblModel.Text = Model(NodeActiu)
 
         ' Passing False keeps the version box as it is, as after a send or a cancelled edit.
-        If prenVersio = bTrue Then
+        If prenVersio = True Then
             UCInfoGral.txtVersio.Text = Versio(NodeActiu)
         End If
 
@@ -713,7 +709,7 @@ Public Class SVA
 
         ' The 4–20 mA block exists only on es420 models. Reading it on other models would shift
         ' every following field.
-        If es420(NodeActiu) = bTrue Then
+        If es420(NodeActiu) = True Then
 
             vV4mA_2 = Valors(idxV)
             idxV += 1
@@ -1009,7 +1005,7 @@ Public Class SVA
         UCHist.vHist4 = vHistMaxCC
 
         'Info Val420
-        If es420(NodeActiu) = bTrue Then
+        If es420(NodeActiu) = True Then
             ' Int(vAcReLlaç / 16) is the 4–20 mA source index and (vAcReLlaç And &HC) / 4 is the
             ' refresh index. &H24 = 36 gives refresh 1 and source 2.
             UC420.CMBSel420.Text = UC420.CMBSel420.Items(Int(vAcReLlaç / 16))
@@ -1044,20 +1040,20 @@ Public Class SVA
             If bit2 = False And bit4 = False Then
                 UCTRL1.CMBGDet.Text = UCTRL1.CMBGDet.Items(0)
             End If
-            If bit2 = bTrue And bit4 = False Then
+            If bit2 = True And bit4 = False Then
                 UCTRL1.CMBGDet.Text = UCTRL1.CMBGDet.Items(1)
             End If
-            If bit2 = False And bit4 = bTrue Then
+            If bit2 = False And bit4 = True Then
                 UCTRL1.CMBGDet.Text = UCTRL1.CMBGDet.Items(2)
             End If
 
             If bit16 = False And bit32 = False Then
                 UCTRL1.CMBGRep.Text = UCTRL1.CMBGRep.Items(0)
             End If
-            If bit16 = bTrue And bit32 = False Then
+            If bit16 = True And bit32 = False Then
                 UCTRL1.CMBGRep.Text = UCTRL1.CMBGRep.Items(1)
             End If
-            If bit16 = False And bit32 = bTrue Then
+            If bit16 = False And bit32 = True Then
                 UCTRL1.CMBGRep.Text = UCTRL1.CMBGRep.Items(2)
             End If
 
@@ -1171,20 +1167,20 @@ Public Class SVA
             If bit2 = False And bit4 = False Then
                 UCTRL2.CMBGDet.Text = UCTRL2.CMBGDet.Items(0)
             End If
-            If bit2 = bTrue And bit4 = False Then
+            If bit2 = True And bit4 = False Then
                 UCTRL2.CMBGDet.Text = UCTRL2.CMBGDet.Items(1)
             End If
-            If bit2 = False And bit4 = bTrue Then
+            If bit2 = False And bit4 = True Then
                 UCTRL2.CMBGDet.Text = UCTRL2.CMBGDet.Items(2)
             End If
 
             If bit16 = False And bit32 = False Then
                 UCTRL2.CMBGRep.Text = UCTRL2.CMBGRep.Items(0)
             End If
-            If bit16 = bTrue And bit32 = False Then
+            If bit16 = True And bit32 = False Then
                 UCTRL2.CMBGRep.Text = UCTRL2.CMBGRep.Items(1)
             End If
-            If bit16 = False And bit32 = bTrue Then
+            If bit16 = False And bit32 = True Then
                 UCTRL2.CMBGRep.Text = UCTRL2.CMBGRep.Items(2)
             End If
 
@@ -1295,20 +1291,20 @@ Public Class SVA
             If bit2 = False And bit4 = False Then
                 UCTRL3.CMBGDet.Text = UCTRL3.CMBGDet.Items(0)
             End If
-            If bit2 = bTrue And bit4 = False Then
+            If bit2 = True And bit4 = False Then
                 UCTRL3.CMBGDet.Text = UCTRL3.CMBGDet.Items(1)
             End If
-            If bit2 = False And bit4 = bTrue Then
+            If bit2 = False And bit4 = True Then
                 UCTRL3.CMBGDet.Text = UCTRL3.CMBGDet.Items(2)
             End If
 
             If bit16 = False And bit32 = False Then
                 UCTRL3.CMBGRep.Text = UCTRL3.CMBGRep.Items(0)
             End If
-            If bit16 = bTrue And bit32 = False Then
+            If bit16 = True And bit32 = False Then
                 UCTRL3.CMBGRep.Text = UCTRL3.CMBGRep.Items(1)
             End If
-            If bit16 = False And bit32 = bTrue Then
+            If bit16 = False And bit32 = True Then
                 UCTRL3.CMBGRep.Text = UCTRL3.CMBGRep.Items(2)
             End If
 
@@ -1415,7 +1411,6 @@ Public Class SVA
     ''' contents. Slot 0 is never used because idxV starts at 1.
     ''' </summary>
     Public Sub emplenaValors()
-        Dim bTrue As Boolean = True
 
         ReDim Valors(extreuLongRAM(Model(NodeActiu), Versio(NodeActiu), False))
 
@@ -1430,7 +1425,7 @@ Public Class SVA
         emplenaValorsTB(UCHist.TBHist4.Text, UCMTRL1.UCParam3)
 
         'Info Val420
-        If es420(NodeActiu) = bTrue Then
+        If es420(NodeActiu) = True Then
             If UC420.CMBSel420.SelectedIndex = 0 Then
                 emplenaValorsTB(UC420.TB4mA.Text, UCMTRL1.UCParam1)
                 emplenaValorsTB(UC420.TB20mA.Text, UCMTRL1.UCParam1)
@@ -1497,14 +1492,14 @@ Public Class SVA
         'Sessió webmaster, refresc de pantalla a la part positiva
         Valors(idxV) = Valors(idxV) Or (UCInterf.CMBRefresc.SelectedIndex * 4)
 
-        If es420(NodeActiu) = bTrue Then
+        If es420(NodeActiu) = True Then
             Valors(idxV) = Valors(idxV) Or (UC420.CMBSel420.SelectedIndex * &H10&)
         End If
 
         idxV = idxV + 1
 
         If NumReles(NodeActiu) > 0 Then
-            emplenaValorsTB_TMR(UCTRL1, bTrue)
+            emplenaValorsTB_TMR(UCTRL1, True)
 
             ' First relay configuration byte: bit 0 is CMBMDet, bits 1–2 CMBGDet, bit 3 CMBMRep,
             ' bits 4–5 CMBGRep, bit 6 CMBAlR and bit 7 CMBStR. For indices 1, 2, 0, 1, 0, 1 the
@@ -1558,7 +1553,7 @@ Public Class SVA
         End If
 
         If NumReles(NodeActiu) > 1 Then
-            emplenaValorsTB_TMR(UCTRL2, bTrue)
+            emplenaValorsTB_TMR(UCTRL2, True)
 
 
             Valors(idxV) = 0
@@ -1602,7 +1597,7 @@ Public Class SVA
 
         If NumReles(NodeActiu) > 2 Then
 
-            emplenaValorsTB_TMR(UCTRL3, bTrue)
+            emplenaValorsTB_TMR(UCTRL3, True)
 
 
             Valors(idxV) = 0
@@ -1690,13 +1685,12 @@ Public Class SVA
     End Sub
     Public Sub RecuperaDadesFromDevice(ByVal advice As Boolean)
 
-        Dim bTrue As Boolean = True
         Dim iRetCom As Integer
         Dim nRet As MsgBoxResult
         Dim ua As Integer
 
         ' Cancel returns here before any input is disabled, so nothing needs restoring.
-        If advice = bTrue Then
+        If advice = True Then
             If fSalvat(NodeActiu) = False Then
                 nRet = MsgBox(Idiomes.msg(115) & Chr(13) & Chr(10) & Chr(13) & Chr(10) & Idiomes.msg(116), MsgBoxStyle.YesNoCancel)
                 If nRet = MsgBoxResult.Cancel Then
@@ -1714,7 +1708,7 @@ Public Class SVA
 
         ' Inputs and local menus stay disabled through the retries. Both outcomes re-enable them
         ' below.
-        fPrincipal.desHabilitaControlsEntrada(bTrue)
+        fPrincipal.desHabilitaControlsEntrada(True)
         deshabilitaMenuLocal()
         'Descarrega les dades de l'aparell
         intents = 0
@@ -1764,7 +1758,6 @@ Public Class SVA
     ''' </summary>
     Public Sub sendDadesToDevice()
 
-        Dim bTrue As Boolean = True
         Dim iRetCom As Integer
         Dim ua As Integer
 
@@ -1774,7 +1767,7 @@ Public Class SVA
 
 
             'Mostrem el MsgBox indicant que n'hi ha, que no es vàlid
-            presentaErrorsEdicio(bTrue)
+            presentaErrorsEdicio(True)
             Exit Sub
 
         End If
@@ -1787,7 +1780,7 @@ Public Class SVA
         End If
 
         Me.Cursor = Cursors.WaitCursor
-        fPrincipal.desHabilitaControlsEntrada(bTrue)
+        fPrincipal.desHabilitaControlsEntrada(True)
         deshabilitaMenuLocal()
 
         emplenaValors()
@@ -1833,17 +1826,16 @@ Public Class SVA
     ''' and the tree node unchanged.
     ''' </summary>
     Public Sub saveSpecificFile(ByVal str As String)
-        Dim bTrue As Boolean = True
         Dim channel As String
         If VerificaNewDades() = False Then
             'Mostrem el MsgBox indicant que n'hi ha, que no es vàlid
-            presentaErrorsEdicio(bTrue)
+            presentaErrorsEdicio(True)
 
         Else
             emplenaValors()
             channel = savefile(str)
             If Not channel = vbNullString Then
-                fSalvat(NodeActiu) = bTrue
+                fSalvat(NodeActiu) = True
                 FileName = channel
                 modTreeViewNode(FileName, NodeActiu)
             End If
@@ -1933,7 +1925,6 @@ Public Class SVA
     ''' </summary>
     Sub entraEnEdicio()
 
-        Dim bTrue As Boolean = True
         Dim ua As Integer
 
         MnuModData.Enabled = False
@@ -1944,7 +1935,7 @@ Public Class SVA
         emplenaValors()
         For ua = 0 To TabControl.TabCount - 1
             If (TabControl.TabPages(ua).Name) <> "TPLog" Then
-                TabControl.TabPages(ua).Enabled = bTrue
+                TabControl.TabPages(ua).Enabled = True
             Else
                 TabControl.TabPages(ua).Enabled = False
             End If
@@ -1957,7 +1948,6 @@ Public Class SVA
     ''' </summary>
     Function surtDeEdicio(ByVal aceptat As Boolean) As Boolean
 
-        Dim bTrue As Boolean = True
         Dim ua As Integer
 
         Dim bRet As Boolean
@@ -1965,7 +1955,7 @@ Public Class SVA
         If aceptat = False Then
             AplicaValors(False)
             bRet = UCInfoGral.controlValParametre(1)
-            If es420(NodeActiu) = bTrue Then
+            If es420(NodeActiu) = True Then
 
                 Select Case UC420.CMBSel420.SelectedIndex
                     Case Is = 0 'tensio

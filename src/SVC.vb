@@ -113,18 +113,17 @@ Public Class SVC
     ''' nRele other than 1 to 3 gives False.
     ''' </summary>
     Public Function algunParamActiu(ByVal nRele As Integer) As Boolean
-        Dim retorn As Boolean = True 'Funció retorna algún Param Actiu
         With Me
             Select Case nRele
                 Case 1
-                    If .UCMTRL1.UCParam1.CBMin.Checked = retorn Or .UCMTRL1.UCParam1.CBMax.Checked = retorn Then Return retorn
-                    If .UCMTRL1.UCParam2.CBMax.Checked = retorn Then Return retorn
+                    If .UCMTRL1.UCParam1.CBMin.Checked = True Or .UCMTRL1.UCParam1.CBMax.Checked = True Then Return True
+                    If .UCMTRL1.UCParam2.CBMax.Checked = True Then Return True
                 Case 2
-                    If .UCMTRL2.UCParam1.CBMin.Checked = retorn Or .UCMTRL2.UCParam1.CBMax.Checked = retorn Then Return retorn
-                    If .UCMTRL2.UCParam2.CBMax.Checked = retorn Then Return retorn
+                    If .UCMTRL2.UCParam1.CBMin.Checked = True Or .UCMTRL2.UCParam1.CBMax.Checked = True Then Return True
+                    If .UCMTRL2.UCParam2.CBMax.Checked = True Then Return True
                 Case 3
-                    If .UCMTRL3.UCParam1.CBMin.Checked = retorn Or .UCMTRL3.UCParam1.CBMax.Checked = retorn Then Return retorn
-                    If .UCMTRL3.UCParam2.CBMax.Checked = retorn Then Return retorn
+                    If .UCMTRL3.UCParam1.CBMin.Checked = True Or .UCMTRL3.UCParam1.CBMax.Checked = True Then Return True
+                    If .UCMTRL3.UCParam2.CBMax.Checked = True Then Return True
             End Select
         End With
         Return False
@@ -522,11 +521,10 @@ LogicaExit:
     ''' prenVersio False keeps the version box unchanged, as after a send or a cancelled edit.
     ''' </summary>
     Public Sub AplicaValors(ByVal prenVersio As Boolean)
-        Dim retorn As Boolean = True
 
         LblModel.Text = Model(NodeActiu)
 
-        If prenVersio = retorn Then
+        If prenVersio = True Then
             UCInfoGral.txtVersio.Text = Versio(NodeActiu)
         End If
 
@@ -545,7 +543,7 @@ LogicaExit:
         vHistMaxV_1 = Valors(idxV)
         idxV = idxV + 1
 
-        If es420(NodeActiu) = retorn Then
+        If es420(NodeActiu) = True Then
             vV4mA_2 = Valors(idxV)
             idxV = idxV + 1
             vV4mA_1 = Valors(idxV)
@@ -732,7 +730,7 @@ LogicaExit:
 
             vHistMaxV = AgrupaHexValues(vHistMaxV_2, vHistMaxV_1)
             .UCHist.vHist1 = vHistMaxV
-            If es420(NodeActiu) = retorn Then
+            If es420(NodeActiu) = True Then
                 vV4mA = AgrupaHexValues(vV4mA_2, vV4mA_1)
                 vV20mA = AgrupaHexValues(vV20mA_2, vV20mA_1)
                 vR4mA = AgrupaHexValues(vR4mA_2, vR4mA_1)
@@ -764,11 +762,11 @@ LogicaExit:
                 vDetRetardadaR1 = Not bit1 'Temporitza el relé 1
                 vRepRetardadaR1 = Not bit8
                 If Not bit2 And Not bit4 Then .UCTRL1.CMBGDet.Text = .UCTRL1.CMBGDet.Items(0)
-                If bit2 = retorn And Not bit4 Then .UCTRL1.CMBGDet.Text = .UCTRL1.CMBGDet.Items(1)
-                If Not bit2 And bit4 = retorn Then .UCTRL1.CMBGDet.Text = .UCTRL1.CMBGDet.Items(2)
+                If bit2 = True And Not bit4 Then .UCTRL1.CMBGDet.Text = .UCTRL1.CMBGDet.Items(1)
+                If Not bit2 And bit4 = True Then .UCTRL1.CMBGDet.Text = .UCTRL1.CMBGDet.Items(2)
                 If Not bit16 And Not bit32 Then .UCTRL1.CMBGRep.Text = .UCTRL1.CMBGRep.Items(0)
-                If bit16 = retorn And Not bit32 Then .UCTRL1.CMBGRep.Text = .UCTRL1.CMBGRep.Items(1)
-                If Not bit16 And bit32 = retorn Then .UCTRL1.CMBGRep.Text = .UCTRL1.CMBGRep.Items(2)
+                If bit16 = True And Not bit32 Then .UCTRL1.CMBGRep.Text = .UCTRL1.CMBGRep.Items(1)
+                If Not bit16 And bit32 = True Then .UCTRL1.CMBGRep.Text = .UCTRL1.CMBGRep.Items(2)
 
                 'Temps Reposició individual Relé 1
                 If Not bit64 Then ' False
@@ -841,11 +839,11 @@ LogicaExit:
                 vDetRetardadaR2 = Not bit1 'Temporitza el relé 2
                 vRepRetardadaR2 = Not bit8
                 If Not bit2 And Not bit4 Then .UCTRL2.CMBGDet.Text = .UCTRL2.CMBGDet.Items(0)
-                If bit2 = retorn And Not bit4 Then .UCTRL2.CMBGDet.Text = .UCTRL2.CMBGDet.Items(1)
-                If Not bit2 And bit4 = retorn Then .UCTRL2.CMBGDet.Text = .UCTRL2.CMBGDet.Items(2)
+                If bit2 = True And Not bit4 Then .UCTRL2.CMBGDet.Text = .UCTRL2.CMBGDet.Items(1)
+                If Not bit2 And bit4 = True Then .UCTRL2.CMBGDet.Text = .UCTRL2.CMBGDet.Items(2)
                 If Not bit16 And Not bit32 Then .UCTRL2.CMBGRep.Text = .UCTRL2.CMBGRep.Items(0)
-                If bit16 = retorn And Not bit32 Then .UCTRL2.CMBGRep.Text = .UCTRL2.CMBGRep.Items(1)
-                If Not bit16 And bit32 = retorn Then .UCTRL2.CMBGRep.Text = .UCTRL2.CMBGRep.Items(2)
+                If bit16 = True And Not bit32 Then .UCTRL2.CMBGRep.Text = .UCTRL2.CMBGRep.Items(1)
+                If Not bit16 And bit32 = True Then .UCTRL2.CMBGRep.Text = .UCTRL2.CMBGRep.Items(2)
 
                 'Temps Reposició individual Relé 2
                 If Not bit64 Then  ' False
@@ -915,11 +913,11 @@ LogicaExit:
 
                 vRepRetardadaR3 = Not bit8
                 If Not bit2 And Not bit4 Then .UCTRL3.CMBGDet.Text = .UCTRL3.CMBGDet.Items(0)
-                If bit2 = retorn And Not bit4 Then .UCTRL3.CMBGDet.Text = .UCTRL3.CMBGDet.Items(1)
-                If Not bit2 And bit4 = retorn Then .UCTRL3.CMBGDet.Text = .UCTRL3.CMBGDet.Items(2)
+                If bit2 = True And Not bit4 Then .UCTRL3.CMBGDet.Text = .UCTRL3.CMBGDet.Items(1)
+                If Not bit2 And bit4 = True Then .UCTRL3.CMBGDet.Text = .UCTRL3.CMBGDet.Items(2)
                 If Not bit16 And Not bit32 Then .UCTRL3.CMBGRep.Text = .UCTRL3.CMBGRep.Items(0)
-                If bit16 = retorn And Not bit32 Then .UCTRL3.CMBGRep.Text = .UCTRL3.CMBGRep.Items(1)
-                If Not bit16 And bit32 = retorn Then .UCTRL3.CMBGRep.Text = .UCTRL3.CMBGRep.Items(2)
+                If bit16 = True And Not bit32 Then .UCTRL3.CMBGRep.Text = .UCTRL3.CMBGRep.Items(1)
+                If Not bit16 And bit32 = True Then .UCTRL3.CMBGRep.Text = .UCTRL3.CMBGRep.Items(2)
 
                 'Temps Reposició individual Relé 3
 
@@ -997,7 +995,6 @@ LogicaExit:
     ''' </summary>
     Public Sub emplenaValors()
 
-        Dim resultat As Boolean = True
 
         Dim lng As Integer
 
@@ -1010,7 +1007,7 @@ LogicaExit:
         ' idxV is shared with emplenaValorsTB and emplenaValorsTB_TMR, which place the two-byte
         ' values. The write order here must stay the same as the read order in AplicaValors.
         emplenaValorsTB(Me.UCHist.TBHist1.Text, Me.UCMTRL1.UCParam1)
-        If es420(NodeActiu) = resultat Then
+        If es420(NodeActiu) = True Then
             ' Only the selected quantity takes its 4-20 mA values from the text boxes; the other
             ' pair is written back from the values last read, so both pairs are always present.
             ' Selection 0 sets the flag byte to &HE and selection 1 sets it to &HD; with neither
@@ -1050,7 +1047,7 @@ LogicaExit:
         Valors(idxV) = Valors(idxV) Or Me.UCInterf.CMBRefresc.SelectedIndex * 4
         ' Refresh goes to bits 2-3 and the 4-20 mA selection to bit 4 and up. For example, refresh
         ' 1 and selection 1 give 4 + 16 = 20.
-        If es420(NodeActiu) = resultat Then Valors(idxV) = Valors(idxV) Or Me.UC420.CMBSel420.SelectedIndex * 16
+        If es420(NodeActiu) = True Then Valors(idxV) = Valors(idxV) Or Me.UC420.CMBSel420.SelectedIndex * 16
         idxV = idxV + 1
 
         If NumReles(NodeActiu) > 0 Then

@@ -288,7 +288,6 @@ Public Class SVH
 
     Private Sub SVH_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
 
-        Dim fInici As Boolean = True
         Dim Resposta As MsgBoxResult
         Dim idx As Integer
 
@@ -344,7 +343,7 @@ Public Class SVH
         Call eraseTreeViewNode(idx)
 
         ' Leaves edit mode when modeEdicio is True.
-        If modeEdicio = fInici Then
+        If modeEdicio = True Then
             Call selConfiguracioEdicio(False)
         End If
 
@@ -487,11 +486,9 @@ Public Class SVH
     ''' parameter of the selected source, and relay checks run only up to NumReles.
     ''' </summary>
     Public Function VerificaNewDades() As Boolean
-        Dim chkParam As Boolean
         Dim resultatGral As Boolean
         Dim resultatParam As Boolean
 
-        chkParam = True
         resultatGral = True
         resultatParam = True
 
@@ -502,7 +499,7 @@ Public Class SVH
         If Not resultatParam Then resultatGral = False
 
 
-        If es420(NodeActiu) = chkParam Then
+        If es420(NodeActiu) = True Then
             Select Case Me.UC420.CMBSel420.SelectedIndex
                 Case 0
                     resultatParam = UC420.controlValParametre(UCMTRL1.UCParam1, 0)
@@ -556,14 +553,12 @@ Public Class SVH
 
     End Sub
     Public Sub AplicaValors(ByVal prenVersio As Boolean)
-        Dim chkParam As Boolean
-        chkParam = True
 
         Me.LblModel.Text = Model(NodeActiu)
 
         ' The version box takes Versio only when prenVersio is True. After a send or a cancelled
         ' edit it keeps what is shown.
-        If prenVersio = chkParam Then
+        If prenVersio = True Then
             Me.UCInfoGral.txtVersio.Text = Versio(NodeActiu)
         End If
 
@@ -593,7 +588,7 @@ Public Class SVH
 
         ' The 4-20 mA block exists only on 4-20 mA models, and relay blocks only up to NumReles.
         ' These flags must therefore be the same when emplenaValors writes the buffer.
-        If es420(NodeActiu) = chkParam Then
+        If es420(NodeActiu) = True Then
             Me.vV4mA_2 = CByte(Valors(idxV))
             idxV = idxV + 1
             Me.vV4mA_1 = CByte(Valors(idxV))
@@ -912,7 +907,7 @@ Public Class SVH
         vHistMaxCC = AgrupaHexValues(vHistMaxCC_2, vHistMaxCC_1)
         Me.UCHist.vHist4 = vHistMaxCC
 
-        If es420(NodeActiu) = chkParam Then
+        If es420(NodeActiu) = True Then
             ' Int(vAcReLlaç / 16) picks the source: 0 voltage, 1 frequency, 2 current, as in the
             ' Select below.
             Me.UC420.CMBSel420.Text = CStr(Me.UC420.CMBSel420.Items(Int(vAcReLlaç / 16)))
@@ -1252,8 +1247,6 @@ Public Class SVH
 
     End Sub
     Public Sub emplenaValors()
-        Dim chkParam As Boolean
-        chkParam = True
 
         ' ReDim without Preserve clears the buffer. Its length comes from extreuLongRAM, the same
         ' length sendDadesToDevice sends. Writing starts at index 1, so index 0 is never filled.
@@ -1276,7 +1269,7 @@ Public Class SVH
         ' All three 4-20 mA pairs are always written, whatever the selection, so the block keeps
         ' its size. Only the pair of the selected source comes from the text boxes; the others are
         ' rebuilt from the values last read.
-        If es420(NodeActiu) = chkParam Then
+        If es420(NodeActiu) = True Then
             If Me.UC420.CMBSel420.SelectedIndex = 0 Then
                 Call emplenaValorsTB(UC420.TB4mA.Text, UCMTRL1.UCParam1)
                 Call emplenaValorsTB(UC420.TB20mA.Text, UCMTRL1.UCParam1)
@@ -1326,7 +1319,7 @@ Public Class SVH
         Valors(idxV) = CInt(0)
         Valors(idxV) = Valors(idxV) Or Me.UCInterf.CMBRefresc.SelectedIndex * 4
 
-        If es420(NodeActiu) = chkParam Then
+        If es420(NodeActiu) = True Then
             Valors(idxV) = Valors(idxV) Or Me.UC420.CMBSel420.SelectedIndex * 16
         End If
 
@@ -1562,9 +1555,8 @@ Public Class SVH
     Public Sub RecuperaDadesFromDevice(ByVal advice As Boolean)
         Dim Resposta As MsgBoxResult
         Dim nomFitxer As String
-        Dim fPendentRecuperar As Boolean = True
 
-        If advice = fPendentRecuperar Then
+        If advice = True Then
             If Not fSalvat(NodeActiu) Then
                 Resposta = MsgBox(msg(115) & vbCrLf & vbCrLf & msg(116), MsgBoxStyle.YesNoCancel)
                 If (Resposta = MsgBoxResult.Cancel) Then Exit Sub
@@ -1717,7 +1709,6 @@ Public Class SVH
     End Sub
     Public Sub LoadInstancia()
 
-        Dim fInici As Boolean = True
         Dim x As Integer
 
         Me.UCInfoGral.carregaUserControl()
@@ -1749,7 +1740,7 @@ Public Class SVH
 
         Call selExtremsSegonsGama()
 
-        If vMFuncionament = "MF_OFFLINE" Or fromLoad = fInici Then
+        If vMFuncionament = "MF_OFFLINE" Or fromLoad = True Then
             MnuComm.Enabled = False
         Else
             If fPresent(NodeActiu) = estats.smOnLine Then
@@ -1815,7 +1806,6 @@ Public Class SVH
     ''' and the form stays in edit mode.
     ''' </summary>
     Public Function surtDeEdicio(ByVal aceptat As Boolean) As Boolean
-        Dim chkParam As Boolean = True
         Dim x As Integer
 
         If Not aceptat Then
@@ -1824,7 +1814,7 @@ Public Class SVH
             'Càrrega d'errors es fa dins la funció ControlValParametres
             Call UCInfoGral.controlValParametre(1)
 
-            If es420(NodeActiu) = chkParam Then
+            If es420(NodeActiu) = True Then
                 Select Case Me.UC420.CMBSel420.SelectedIndex
                     Case 0
                         Call UC420.controlValParametre(UCMTRL1.UCParam1, 0)
@@ -1941,7 +1931,6 @@ Public Class SVH
 
     End Sub
     Private Sub TabControl_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TabControl.SelectedIndexChanged
-        Dim fInici As Boolean = True
         With TabControl
             If .SelectedIndex = -1 Then
                 Exit Sub

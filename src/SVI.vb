@@ -148,7 +148,6 @@ Public Class SVI
     End Sub
 
     Private Sub SVI_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
-        Dim ExitDir As Boolean = True
         Dim resposta As MsgBoxResult
         If UCLog.saved = False Then
             resposta = MsgBox(Idiomes.msg(149) & vbCrLf & Idiomes.msg(116), MsgBoxStyle.YesNoCancel, Idiomes.msg(114))
@@ -191,9 +190,8 @@ Public Class SVI
         Dim tmpNode As Integer = modConstants.NodeActiu
         remFormulari()
         eraseTreeViewNode(tmpNode)
-        ' ExitDir is always True here, so this ends the configuration edit mode only while
-        ' modeEdicio is True.
-        If modeEdicio = ExitDir Then selConfiguracioEdicio(False)
+        ' This ends the configuration edit mode only while modeEdicio is True.
+        If modeEdicio = True Then selConfiguracioEdicio(False)
     End Sub
 
     Public Sub selExtremsSegonsGama()

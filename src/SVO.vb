@@ -261,46 +261,45 @@ Public Class SVO
     ''' relay number other than 1–3 returns False.
     ''' </summary>
     Public Function algunParamActiu(ByVal nRele As Integer) As Boolean
-        Dim actiu As Boolean = True
         Dim algunActiu As Boolean
         Select Case nRele
             Case 1
-                If UCMTRL1.UCParam1.CBMin.Checked = actiu Or UCMTRL1.UCParam1.CBMax.Checked = actiu Then
+                If UCMTRL1.UCParam1.CBMin.Checked = True Or UCMTRL1.UCParam1.CBMax.Checked = True Then
                     algunActiu = True
                 End If
-                If UCMTRL1.UCParam2.CBMin.Checked = actiu Or UCMTRL1.UCParam2.CBMax.Checked = actiu Then
+                If UCMTRL1.UCParam2.CBMin.Checked = True Or UCMTRL1.UCParam2.CBMax.Checked = True Then
                     algunActiu = True
                 End If
-                If UCMTRL1.UCParam3.CBMax.Checked = actiu Then
+                If UCMTRL1.UCParam3.CBMax.Checked = True Then
                     algunActiu = True
                 End If
-                If UCMTRL1.UCParamCB.CBAct.Checked = actiu Then
+                If UCMTRL1.UCParamCB.CBAct.Checked = True Then
                     algunActiu = True
                 End If
             Case 2
-                If UCMTRL2.UCParam1.CBMin.Checked = actiu Or UCMTRL2.UCParam1.CBMax.Checked = actiu Then
+                If UCMTRL2.UCParam1.CBMin.Checked = True Or UCMTRL2.UCParam1.CBMax.Checked = True Then
                     algunActiu = True
                 End If
-                If UCMTRL2.UCParam2.CBMin.Checked = actiu Or UCMTRL2.UCParam2.CBMax.Checked = actiu Then
+                If UCMTRL2.UCParam2.CBMin.Checked = True Or UCMTRL2.UCParam2.CBMax.Checked = True Then
                     algunActiu = True
                 End If
-                If UCMTRL2.UCParam3.CBMax.Checked = actiu Then
+                If UCMTRL2.UCParam3.CBMax.Checked = True Then
                     algunActiu = True
                 End If
-                If UCMTRL2.UCParamCB.CBAct.Checked = actiu Then
+                If UCMTRL2.UCParamCB.CBAct.Checked = True Then
                     algunActiu = True
                 End If
             Case 3
-                If UCMTRL3.UCParam1.CBMin.Checked = actiu Or UCMTRL3.UCParam1.CBMax.Checked = actiu Then
+                If UCMTRL3.UCParam1.CBMin.Checked = True Or UCMTRL3.UCParam1.CBMax.Checked = True Then
                     algunActiu = True
                 End If
-                If UCMTRL3.UCParam2.CBMin.Checked = actiu Or UCMTRL3.UCParam2.CBMax.Checked = actiu Then
+                If UCMTRL3.UCParam2.CBMin.Checked = True Or UCMTRL3.UCParam2.CBMax.Checked = True Then
                     algunActiu = True
                 End If
-                If UCMTRL3.UCParam3.CBMax.Checked = actiu Then
+                If UCMTRL3.UCParam3.CBMax.Checked = True Then
                     algunActiu = True
                 End If
-                If UCMTRL3.UCParamCB.CBAct.Checked = actiu Then
+                If UCMTRL3.UCParamCB.CBAct.Checked = True Then
                     algunActiu = True
                 End If
         End Select
@@ -700,7 +699,6 @@ Public Class SVO
     Public Function VerificaNewDades() As Boolean
         Dim NewDadesOK As Boolean = True
         Dim NewParametreOK As Boolean = True
-        Dim ParamOK As Boolean = True
 
         ' Cleared before the checks run, so it reflects only this validation pass.
         StrDescrErrors = ""
@@ -710,7 +708,7 @@ Public Class SVO
             NewDadesOK = False
         End If
 
-        If es420(NodeActiu) = ParamOK Then
+        If es420(NodeActiu) = True Then
             Select Case UC420.CMBSel420.SelectedIndex
                 Case 0, 1, 2
                     NewParametreOK = UC420.controlValParametre(UCMTRL1.UCParam1, 0)
@@ -1619,7 +1617,6 @@ Public Class SVO
     ''' to zero, and index 0 is never used because writing starts at 1.
     ''' </summary>
     Public Sub emplenaValors()
-        Dim bRelePresent As Boolean = True
         ' The same extreuLongRAM length is passed to EnviaDades, so the buffer size and the amount
         ' sent agree.
         ReDim Valors(extreuLongRAM(Model(NodeActiu), Versio(NodeActiu), False))
@@ -1629,7 +1626,7 @@ Public Class SVO
         emplenaValorsTB(UCHist.TBHist2.Text, UCMTRL1.UCParam2)
         emplenaValorsTB(UCHist.TBHist3.Text, UCMTRL1.UCParam3)
 
-        If es420(NodeActiu) = bRelePresent Then
+        If es420(NodeActiu) = True Then
 
             ' Only the pair for the selected quantity takes the typed 4/20 mA texts. The other
             ' pairs are turned back into display text and encoded again, so they are written with
@@ -1689,7 +1686,7 @@ Public Class SVO
         Valors(idxV) = 0
         Valors(idxV) = Valors(idxV) Or UCInterf.CMBRefresc.SelectedIndex * 4
         ' Without the 4–20 mA option the selection bits stay zero.
-        If es420(NodeActiu) = bRelePresent Then
+        If es420(NodeActiu) = True Then
             Valors(idxV) = Valors(idxV) Or UC420.CMBSel420.SelectedIndex * 16
         End If
 
@@ -2091,7 +2088,6 @@ Public Class SVO
 
         Dim i As Integer
         Dim nPestanyes As Integer
-        Dim modelCEC As Boolean = True
 
         UCInfoGral.carregaUserControl()
         carregaTabPageGeneralGral(UCInfoGral, UCInterf, UC420, True, UCHist, False, Nothing)
@@ -2116,7 +2112,7 @@ Public Class SVO
         selExtremsSegonsGama()
 
         ' Device communication is unavailable offline or when the form was opened from a load.
-        If vMFuncionament = "MF_OFFLINE" Or fromLoad = modelCEC Then
+        If vMFuncionament = "MF_OFFLINE" Or fromLoad = True Then
             MnuComm.Enabled = False
         End If
 
@@ -2218,7 +2214,6 @@ Public Class SVO
 
         Dim i As Integer
         Dim nPestanyes As Integer
-        Dim ModelCEC_W As Boolean = True
 
         If aceptat = False Then
             AplicaValors(False)
@@ -2226,7 +2221,7 @@ Public Class SVO
             ' These results are ignored. The checks only run against the restored values.
             UCInfoGral.controlValParametre(1)
 
-            If es420(NodeActiu) = ModelCEC_W Then
+            If es420(NodeActiu) = True Then
                 Select Case UC420.CMBSel420.SelectedIndex
                     Case 0, 1, 2
                         UC420.controlValParametre(UCMTRL1.UCParam1, 0)

@@ -330,64 +330,63 @@ Public Class SVP
     ''' bit 0 of the second configuration byte when this is False.
     ''' </summary>
     Function algunParamActiu(ByVal nRele As Integer) As Boolean
-        Dim veri As Boolean = True
         Dim retValue As Boolean ' Variable a retornar
         Select Case nRele
             Case 1
-                If UCMTRL1.UCParam1.CBMin.Checked = veri Or UCMTRL1.UCParam1.CBMax.Checked = veri Then
+                If UCMTRL1.UCParam1.CBMin.Checked = True Or UCMTRL1.UCParam1.CBMax.Checked = True Then
                     retValue = True
                 End If
-                If UCMTRL1.UCParam2.CBMin.Checked = veri Or UCMTRL1.UCParam2.CBMax.Checked = veri Then
+                If UCMTRL1.UCParam2.CBMin.Checked = True Or UCMTRL1.UCParam2.CBMax.Checked = True Then
                     retValue = True
                 End If
-                If UCMTRL1.UCParam3.CBMin.Checked = veri Or UCMTRL1.UCParam3.CBMax.Checked = veri Then
+                If UCMTRL1.UCParam3.CBMin.Checked = True Or UCMTRL1.UCParam3.CBMax.Checked = True Then
                     retValue = True
                 End If
-                If UCMTRL1.UCParam4.CBMax.Checked = veri Then
+                If UCMTRL1.UCParam4.CBMax.Checked = True Then
                     retValue = True
                 End If
-                If UCMTRL1.UCParam5.CBMax.Checked = veri Then
+                If UCMTRL1.UCParam5.CBMax.Checked = True Then
                     retValue = True
                 End If
-                If UCMTRL1.UCParamCB.CBAct.Checked = veri Then
+                If UCMTRL1.UCParamCB.CBAct.Checked = True Then
                     retValue = True
                 End If
             Case 2
-                If UCMTRL2.UCParam1.CBMin.Checked = veri Or UCMTRL2.UCParam1.CBMax.Checked = veri Then
+                If UCMTRL2.UCParam1.CBMin.Checked = True Or UCMTRL2.UCParam1.CBMax.Checked = True Then
                     retValue = True
                 End If
-                If UCMTRL2.UCParam2.CBMin.Checked = veri Or UCMTRL2.UCParam2.CBMax.Checked = veri Then
+                If UCMTRL2.UCParam2.CBMin.Checked = True Or UCMTRL2.UCParam2.CBMax.Checked = True Then
                     retValue = True
                 End If
-                If UCMTRL2.UCParam3.CBMin.Checked = veri Or UCMTRL2.UCParam3.CBMax.Checked = veri Then
+                If UCMTRL2.UCParam3.CBMin.Checked = True Or UCMTRL2.UCParam3.CBMax.Checked = True Then
                     retValue = True
                 End If
-                If UCMTRL2.UCParam4.CBMax.Checked = veri Then
+                If UCMTRL2.UCParam4.CBMax.Checked = True Then
                     retValue = True
                 End If
-                If UCMTRL2.UCParam5.CBMax.Checked = veri Then
+                If UCMTRL2.UCParam5.CBMax.Checked = True Then
                     retValue = True
                 End If
-                If UCMTRL2.UCParamCB.CBAct.Checked = veri Then
+                If UCMTRL2.UCParamCB.CBAct.Checked = True Then
                     retValue = True
                 End If
             Case 3
-                If UCMTRL3.UCParam1.CBMin.Checked = veri Or UCMTRL3.UCParam1.CBMax.Checked = veri Then
+                If UCMTRL3.UCParam1.CBMin.Checked = True Or UCMTRL3.UCParam1.CBMax.Checked = True Then
                     retValue = True
                 End If
-                If UCMTRL3.UCParam2.CBMin.Checked = veri Or UCMTRL3.UCParam2.CBMax.Checked = veri Then
+                If UCMTRL3.UCParam2.CBMin.Checked = True Or UCMTRL3.UCParam2.CBMax.Checked = True Then
                     retValue = True
                 End If
-                If UCMTRL3.UCParam3.CBMin.Checked = veri Or UCMTRL3.UCParam3.CBMax.Checked = veri Then
+                If UCMTRL3.UCParam3.CBMin.Checked = True Or UCMTRL3.UCParam3.CBMax.Checked = True Then
                     retValue = True
                 End If
-                If UCMTRL3.UCParam4.CBMax.Checked = veri Then
+                If UCMTRL3.UCParam4.CBMax.Checked = True Then
                     retValue = True
                 End If
-                If UCMTRL3.UCParam5.CBMax.Checked = veri Then
+                If UCMTRL3.UCParam5.CBMax.Checked = True Then
                     retValue = True
                 End If
-                If UCMTRL3.UCParamCB.CBAct.Checked = veri Then
+                If UCMTRL3.UCParamCB.CBAct.Checked = True Then
                     retValue = True
                 End If
         End Select
@@ -875,7 +874,6 @@ Public Class SVP
 	''' text to StrDescrErrors, which is cleared first. Returns False if any check failed.
 	''' </summary>
 	Public Function VerificaNewDades() As Boolean
-		Dim hiHaError As Boolean = True
 		Dim noHiHaError As Boolean = True
 		Dim paramNoError As Boolean = True
 		modConstants.StrDescrErrors = ""
@@ -887,7 +885,7 @@ Public Class SVP
 			noHiHaError = False
 		End If
 		' Control de la variable de la pestanya GENERAL de la targeta 420
-		If modConstants.es420(NodeActiu) = hiHaError Then
+		If modConstants.es420(NodeActiu) = True Then
 			' Same index mapping as the Select in AplicaValors. Indices outside 0 to 8 skip this
 			' check.
 			Select Case UC420.CMBSel420.SelectedIndex
@@ -973,12 +971,11 @@ Public Class SVP
 	''' CByte throws OverflowException on a value outside 0 to 255.
 	''' </summary>
 	Public Sub AplicaValors(ByVal prenVersio As Boolean)
-		Dim hiHaError As Boolean = True
 		
 		' Aplicació i carrega de dades de la informació de base del formulari -> aparell (General)
 		LblModel.Text = modConstants.Model(modConstants.NodeActiu)
 		' Si actualitza dispositiu presentem la versió real de l'EPROM
-		If prenVersio = hiHaError Then
+		If prenVersio = True Then
 			' Only True takes the version from modConstants.Versio. The calls after a send and
 			' after a cancelled edit pass False and keep the version already shown.
 			UCInfoGral.txtVersio.Text = modConstants.Versio(modConstants.NodeActiu)
@@ -989,7 +986,7 @@ Public Class SVP
 		' Inicialitzem l'index que ens indicarà a quina posició ens trobem del vector
 		modConstants.idxV = 1
 		' BLOC DE VARIABLES PER A LA IMPLEMENTACIO DE LA TARGETA 420 4-20mA
-		If modConstants.es420(NodeActiu) = hiHaError Then
+		If modConstants.es420(NodeActiu) = True Then
 			' Cessió de variables del Vector temporal de descodificació a les variables Globals
 			vVFF4mA_2 = CByte(modConstants.Valors(modConstants.idxV))
 			modConstants.idxV = modConstants.idxV + 1
@@ -1412,7 +1409,7 @@ Public Class SVP
 		' ESTEM IMPLEMENTANT LA TARGETA 420 ?
 		' SI -> LECTURA DEL TEXT A ASIGNAR SEGONS EL CORRESPONENT
 		Dim floatTemp As Double
-		If modConstants.es420(NodeActiu) = hiHaError Then
+		If modConstants.es420(NodeActiu) = True Then
 			' The high nibble of vAcReLlaç is the 420 selection. For example, 84 gives Int(84 /
 			' 16) = 5, which loads the VFN pair below.
 			UC420.CMBSel420.Text = CStr(UC420.CMBSel420.Items(Int(vAcReLlaç / 16)))
@@ -1453,12 +1450,12 @@ Public Class SVP
 			' Bits 1 and 2 hold the detection gate index 0 to 2. If both are set, none of these
 			' three lines matches and CMBGDet keeps its previous text. The reset gate in bits 4
 			' and 5 works the same way.
-			If bit2 = hiHaError And bit4 = False Then UCTRL1.CMBGDet.Text = CStr(UCTRL1.CMBGDet.Items(1))
-			If bit2 = False And bit4 = hiHaError Then UCTRL1.CMBGDet.Text = CStr(UCTRL1.CMBGDet.Items(2))
+			If bit2 = True And bit4 = False Then UCTRL1.CMBGDet.Text = CStr(UCTRL1.CMBGDet.Items(1))
+			If bit2 = False And bit4 = True Then UCTRL1.CMBGDet.Text = CStr(UCTRL1.CMBGDet.Items(2))
 			' Assignacio de les comportes de repos.
 			If bit16 = False And bit32 = False Then UCTRL1.CMBGRep.Text = CStr(UCTRL1.CMBGRep.Items(0))
-			If bit16 = hiHaError And bit32 = False Then UCTRL1.CMBGRep.Text = CStr(UCTRL1.CMBGRep.Items(1))
-			If bit16 = False And bit32 = hiHaError Then UCTRL1.CMBGRep.Text = CStr(UCTRL1.CMBGRep.Items(2))
+			If bit16 = True And bit32 = False Then UCTRL1.CMBGRep.Text = CStr(UCTRL1.CMBGRep.Items(1))
+			If bit16 = False And bit32 = True Then UCTRL1.CMBGRep.Text = CStr(UCTRL1.CMBGRep.Items(2))
 			' Assignació del càlcul del SEQ
 			If bit64 = False Then
 				UCMTRL1.UcStR.CMBAlR.Text = CStr(UCMTRL1.UcStR.CMBAlR.Items(0))
@@ -1622,12 +1619,12 @@ Public Class SVP
 			vRepRetardadaR2 = Not bit8
 			' Assignacio de les comportes de Deteccio
 			If bit2 = False And bit4 = False Then UCTRL2.CMBGDet.Text = CStr(UCTRL2.CMBGDet.Items(0))
-			If bit2 = hiHaError And bit4 = False Then UCTRL2.CMBGDet.Text = CStr(UCTRL2.CMBGDet.Items(1))
-			If bit2 = False And bit4 = hiHaError Then UCTRL2.CMBGDet.Text = CStr(UCTRL2.CMBGDet.Items(2))
+			If bit2 = True And bit4 = False Then UCTRL2.CMBGDet.Text = CStr(UCTRL2.CMBGDet.Items(1))
+			If bit2 = False And bit4 = True Then UCTRL2.CMBGDet.Text = CStr(UCTRL2.CMBGDet.Items(2))
 			' Assignacio de les comportes de repos.
 			If bit16 = False And bit32 = False Then UCTRL2.CMBGRep.Text = CStr(UCTRL2.CMBGRep.Items(0))
-			If bit16 = hiHaError And bit32 = False Then UCTRL2.CMBGRep.Text = CStr(UCTRL2.CMBGRep.Items(1))
-			If bit16 = False And bit32 = hiHaError Then UCTRL2.CMBGRep.Text = CStr(UCTRL2.CMBGRep.Items(2))
+			If bit16 = True And bit32 = False Then UCTRL2.CMBGRep.Text = CStr(UCTRL2.CMBGRep.Items(1))
+			If bit16 = False And bit32 = True Then UCTRL2.CMBGRep.Text = CStr(UCTRL2.CMBGRep.Items(2))
 			' Assignació del càlcul del SEQ
 			If bit64 = False Then
 				UCMTRL2.UcStR.CMBAlR.Text = CStr(UCMTRL2.UcStR.CMBAlR.Items(0))
@@ -1782,12 +1779,12 @@ Public Class SVP
 			vRepRetardadaR3 = Not bit8
 			' Assignacio de les comportes de Deteccio
 			If bit2 = False And bit4 = False Then UCTRL3.CMBGDet.Text = CStr(UCTRL3.CMBGDet.Items(0))
-			If bit2 = hiHaError And bit4 = False Then UCTRL3.CMBGDet.Text = CStr(UCTRL3.CMBGDet.Items(1))
-			If bit2 = False And bit4 = hiHaError Then UCTRL3.CMBGDet.Text = CStr(UCTRL3.CMBGDet.Items(2))
+			If bit2 = True And bit4 = False Then UCTRL3.CMBGDet.Text = CStr(UCTRL3.CMBGDet.Items(1))
+			If bit2 = False And bit4 = True Then UCTRL3.CMBGDet.Text = CStr(UCTRL3.CMBGDet.Items(2))
 			' Assignacio de les comportes de repos.
 			If bit16 = False And bit32 = False Then UCTRL3.CMBGRep.Text = CStr(UCTRL3.CMBGRep.Items(0))
-			If bit16 = hiHaError And bit32 = False Then UCTRL3.CMBGRep.Text = CStr(UCTRL3.CMBGRep.Items(1))
-			If bit16 = False And bit32 = hiHaError Then UCTRL3.CMBGRep.Text = CStr(UCTRL3.CMBGRep.Items(2))
+			If bit16 = True And bit32 = False Then UCTRL3.CMBGRep.Text = CStr(UCTRL3.CMBGRep.Items(1))
+			If bit16 = False And bit32 = True Then UCTRL3.CMBGRep.Text = CStr(UCTRL3.CMBGRep.Items(2))
 			' Assignació del càlcul del SEQ
 			If bit64 = False Then
 				UCMTRL3.UcStR.CMBAlR.Text = CStr(UCMTRL3.UcStR.CMBAlR.Items(0))
@@ -1947,7 +1944,6 @@ Public Class SVP
 	''' entraEnEdicio calls it on values that AplicaValors has just decoded.
 	''' </summary>
 	Public Sub emplenaValors()
-		Dim hiHaError As Boolean = True
 		' PREVI AL ENVIAMENT DE DADES AL DISPOSITIU
 		' Dimensionem el vector de dades en funcio del numero de variables utilitzades
 		ReDim Valors(General.extreuLongRAM(modConstants.Model(modConstants.NodeActiu), modConstants.Versio(modConstants.NodeActiu), False))
@@ -1958,7 +1954,7 @@ Public Class SVP
 		' boxes. The other pairs are written back from the values last read into the vVFF4mA to
 		' vF20mA fields. The pairs go out as VFF, VFN, DFF, DFN and then frequency, the same order
 		' AplicaValors reads them.
-		If modConstants.es420(NodeActiu) = hiHaError Then
+		If modConstants.es420(NodeActiu) = True Then
 			If UC420.CMBSel420.SelectedIndex <= 2 Then ' I Curr
 				Call General.emplenaValorsTB(UC420.TB4mA.Text, UCMTRL1.UCParam1)
 				Call General.emplenaValorsTB(UC420.TB20mA.Text, UCMTRL1.UCParam1)
@@ -2028,7 +2024,7 @@ Public Class SVP
 		' high nibble stays 0.
 		modConstants.Valors(idxV) = modConstants.Valors(idxV) Or (UCInterf.CMBRefresc.SelectedIndex * &H4S)
 		' Nomes per als aparells amb 420
-		If modConstants.es420(NodeActiu) = hiHaError Then modConstants.Valors(idxV) = modConstants.Valors(idxV) Or (UC420.CMBSel420.SelectedIndex * MASC_MIN_FREQ)
+		If modConstants.es420(NodeActiu) = True Then modConstants.Valors(idxV) = modConstants.Valors(idxV) Or (UC420.CMBSel420.SelectedIndex * MASC_MIN_FREQ)
 		
 		idxV = idxV + 1
 		' Cessió de la variable Magnitud Variable al formulari
@@ -2038,7 +2034,7 @@ Public Class SVP
 		If modConstants.NumReles(NodeActiu) > 0 Then
 			' Called first, at the position where AplicaValors reads the four time bytes, which
 			' come before the three configuration bytes.
-			Call General.emplenaValorsTB_TMR(UCTRL1, hiHaError)
+			Call General.emplenaValorsTB_TMR(UCTRL1, True)
 			
 			' Posicionament dels bits en funcio del mode de treball
 			modConstants.Valors(idxV) = 0
@@ -2118,7 +2114,7 @@ Public Class SVP
 		End If
 		' CONTROL DE LES VARIABLES DE CONFIGURACIO PER AL RELE 2
 		If modConstants.NumReles(NodeActiu) > 1 Then
-			Call General.emplenaValorsTB_TMR(UCTRL2, hiHaError)
+			Call General.emplenaValorsTB_TMR(UCTRL2, True)
 			' Same layout as relay 1. The relay blocks are contiguous, so this block starts right
 			' after relay 1's last value.
 			modConstants.Valors(idxV) = 0
@@ -2177,7 +2173,7 @@ Public Class SVP
 		End If
 		' CONTROL DE LES VARIABLES DE CONFIGURACIO PER AL RELE 3
 		If modConstants.NumReles(NodeActiu) > 2 Then
-			Call General.emplenaValorsTB_TMR(UCTRL3, hiHaError)
+			Call General.emplenaValorsTB_TMR(UCTRL3, True)
 			
 			modConstants.Valors(idxV) = 0
 			modConstants.Valors(idxV) = modConstants.Valors(idxV) Or UCTRL3.CMBMDet.SelectedIndex
@@ -2476,7 +2472,6 @@ Public Class SVP
 	''' filled before AplicaValors selects an entry in it.
 	''' </summary>
 	Public Sub LoadInstancia()
-		Dim hiHaError As Boolean = True
 		
 		' Carrega el marc amb informació general de l'aparell.
 		UCInfoGral.carregaUserControl()
@@ -2507,7 +2502,7 @@ Public Class SVP
 		'---------------------------------------------------------------------------------------------
         selExtremsSegonsGama()
 		' Communications stay disabled when offline or when the form comes from a file load.
-		If modConstants.vMFuncionament = "MF_OFFLINE" Or modConstants.fromLoad = hiHaError Then
+		If modConstants.vMFuncionament = "MF_OFFLINE" Or modConstants.fromLoad = True Then
 			MnuComm.Enabled = False
 		End If
 		
@@ -2523,33 +2518,33 @@ Public Class SVP
 			UCDisplay.TBVal06.Location = New System.Drawing.Point(360, 0)
 			UCDisplay.TBVal06.Size = New System.Drawing.Size(56, 30)
 			
-			UCDisplay.TBRL1V2N.Visible = hiHaError
+			UCDisplay.TBRL1V2N.Visible = True
 			UCDisplay.TBRL1V2N.Size = New System.Drawing.Size(56, 40)
-			UCDisplay.TBRL1V1N.Visible = hiHaError
+			UCDisplay.TBRL1V1N.Visible = True
 			UCDisplay.TBRL1V1N.Size = New System.Drawing.Size(56, 40)
-			UCDisplay.TBRL1V3N.Visible = hiHaError
+			UCDisplay.TBRL1V3N.Visible = True
 			UCDisplay.TBRL1V3N.Size = New System.Drawing.Size(56, 40)
 			
 			UCDisplay.LblMag05.Size = New System.Drawing.Size(110, 28)
 			UCDisplay.TBVal05.Location = New System.Drawing.Point(360, 0)
 			UCDisplay.TBVal05.Size = New System.Drawing.Size(56, 30)
 			
-			UCDisplay.TBRL2V2N.Visible = hiHaError
+			UCDisplay.TBRL2V2N.Visible = True
 			UCDisplay.TBRL2V2N.Size = New System.Drawing.Size(56, 40)
-			UCDisplay.TBRL2V1N.Visible = hiHaError
+			UCDisplay.TBRL2V1N.Visible = True
 			UCDisplay.TBRL2V1N.Size = New System.Drawing.Size(56, 40)
-			UCDisplay.TBRL2V3N.Visible = hiHaError
+			UCDisplay.TBRL2V3N.Visible = True
 			UCDisplay.TBRL2V3N.Size = New System.Drawing.Size(56, 40)
 			
 			UCDisplay.LblMag04.Size = New System.Drawing.Size(110, 28)
 			UCDisplay.TBVal04.Location = New System.Drawing.Point(360, 0)
 			UCDisplay.TBVal04.Size = New System.Drawing.Size(56, 30)
 			
-			UCDisplay.TBRL3V2N.Visible = hiHaError
+			UCDisplay.TBRL3V2N.Visible = True
 			UCDisplay.TBRL3V2N.Size = New System.Drawing.Size(56, 40)
-			UCDisplay.TBRL3V1N.Visible = hiHaError
+			UCDisplay.TBRL3V1N.Visible = True
 			UCDisplay.TBRL3V1N.Size = New System.Drawing.Size(56, 40)
-			UCDisplay.TBRL3V3N.Visible = hiHaError
+			UCDisplay.TBRL3V3N.Visible = True
 			UCDisplay.TBRL3V3N.Size = New System.Drawing.Size(56, 40)
 		End If
 		
@@ -2606,7 +2601,6 @@ Public Class SVP
 	''' Returns False only when accepting invalid data; the form then stays in edit mode.
 	''' </summary>
 	Public Function surtDeEdicio(ByVal aceptat As Boolean) As Boolean
-		Dim hiHaError As Boolean = True
 		Dim longTabControl As Integer
 		Dim i As Integer
 		
@@ -2618,7 +2612,7 @@ Public Class SVP
 			' Control a la pestanya General de la variable General de interes "NODE"
 			Call UCInfoGral.controlValParametre(1)
 			' Control de la variable de la pestanya GENERAL de la targeta 420
-			If modConstants.es420(NodeActiu) = hiHaError Then
+			If modConstants.es420(NodeActiu) = True Then
 				Select Case UC420.CMBSel420.SelectedIndex
 					Case 0, 1, 2 'VFF -> Icurr
 						Call UC420.controlValParametre(UCMTRL1.UCParam1, 0)

@@ -85,12 +85,11 @@ Module modCtrlSize
     End Sub
 
     Sub adaptaSizeScreenCtrlPare(ByVal ctrl As Control, ByVal ctrlPropi As Boolean, ByVal ctrlIntern As Boolean)
-        Dim ok As Boolean = True
         Dim s As Integer
 
-        If ctrlPropi = ok Then adaptaSizeCtrlGral(ctrl)
+        If ctrlPropi = True Then adaptaSizeCtrlGral(ctrl)
 
-        If ctrlIntern = ok Then
+        If ctrlIntern = True Then
             ' Depth sets the summary's indentation and must be restored after the children, or
             ' sibling lines indent wrongly.
             nIterRcs += 1

@@ -227,11 +227,10 @@ Public Class uC420
 
     Public Function controlValParametre(ByVal ord As Integer) As Boolean
 
-        Dim salida As Boolean = True
         Dim ok As Boolean = True
 
         ' A True result from controlNewDades is treated as an entry out of range.
-        If controlNewDades("", TB4mA, LblExtInf.Text, LblExtSup.Text, nDec) = salida Then
+        If controlNewDades("", TB4mA, LblExtInf.Text, LblExtSup.Text, nDec) = True Then
             ' An out-of-range box that ord does not cover keeps its current colours and does not
             ' change the result. A box in range is always reset to normal colours.
             If ord = 1 Or ord = 0 Then
@@ -244,7 +243,7 @@ Public Class uC420
             TB4mA.ForeColor = System.Drawing.SystemColors.WindowText
         End If
 
-        If controlNewDades("", TB20mA, LblExtInf.Text, LblExtSup.Text, nDec) = salida Then
+        If controlNewDades("", TB20mA, LblExtInf.Text, LblExtSup.Text, nDec) = True Then
             If ord = 2 Or ord = 0 Then
                 TB20mA.BackColor = System.Drawing.Color.Red
                 TB20mA.ForeColor = Color.White
@@ -263,12 +262,11 @@ Public Class uC420
 
     Public Function controlValParametre(ByVal ucP As uCParam, ByVal ord As Integer) As Boolean
 
-        Dim salida As Boolean = True
         Dim ok As Boolean = True
 
         ' The limits are ucP.vMin and ucP.vMax divided by General.exp10(ucP.nDec). The first
         ' argument joins the parameter title with the 4mA caption, for example "Title(4mA)".
-        If controlNewDades(ucP.LblTitol.Text & "(" & Lbl4mA.Text & ")", TB4mA, ucP.vMin / General.exp10(ucP.nDec), ucP.vMax / General.exp10(ucP.nDec), ucP.nDec) = salida Then
+        If controlNewDades(ucP.LblTitol.Text & "(" & Lbl4mA.Text & ")", TB4mA, ucP.vMin / General.exp10(ucP.nDec), ucP.vMax / General.exp10(ucP.nDec), ucP.nDec) = True Then
             If ord = 1 Or ord = 0 Then
                 TB4mA.BackColor = System.Drawing.Color.Red
                 TB4mA.ForeColor = Color.White
@@ -280,7 +278,7 @@ Public Class uC420
         End If
 
         ' Same check for the 20 mA box, with the 20mA caption in the first argument.
-        If controlNewDades(ucP.LblTitol.Text & "(" & Lbl20mA.Text & ")", TB20mA, ucP.vMin / General.exp10(ucP.nDec), ucP.vMax / General.exp10(ucP.nDec), ucP.nDec) = salida Then
+        If controlNewDades(ucP.LblTitol.Text & "(" & Lbl20mA.Text & ")", TB20mA, ucP.vMin / General.exp10(ucP.nDec), ucP.vMax / General.exp10(ucP.nDec), ucP.nDec) = True Then
             If ord = 2 Or ord = 0 Then
                 TB20mA.BackColor = System.Drawing.Color.Red
                 TB20mA.ForeColor = Color.White

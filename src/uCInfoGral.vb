@@ -410,13 +410,12 @@ Public Class uCInfoGral
     ''' and the result stays True.
     ''' </summary>
     Public Function controlValParametre(ByVal ord As Integer) As Boolean ' Fitxa Pag. 88
-        Dim sig As Boolean = True
         controlValParametre = True
         ' The node bounds are 1 to 31. Red also needs nNodeRepetit to return True. If
         ' controlNewDades rejects the node but nNodeRepetit does not, the box keeps its current
         ' colours.
-        If controlNewDades(etNode.Text, txtNode, "1", "31", 0) = sig Then
-            If nNodeRepetit(Me.etNode.Text, Me.txtNode) = sig Then ' Fitxa Pag. 91
+        If controlNewDades(etNode.Text, txtNode, "1", "31", 0) = True Then
+            If nNodeRepetit(Me.etNode.Text, Me.txtNode) = True Then ' Fitxa Pag. 91
                 If ord = 1 Or ord = 0 Then
                     Me.txtNode.BackColor = Color.Red
                     Me.txtNode.ForeColor = Color.White
@@ -434,7 +433,7 @@ Public Class uCInfoGral
                 ' SAA fields are checked only when esGama is above 1, the same test that shows
                 ' them in carregaUserControl.
                 If esGama(NodeActiu) > 1 Then
-                    If controlNewDades(LblInf1.Text, TBInf1, "1", "9999", 0) = sig Then
+                    If controlNewDades(LblInf1.Text, TBInf1, "1", "9999", 0) = True Then
                         If ord = 2 Or ord = 0 Then
                             Me.TBInf1.BackColor = Color.Red
                             Me.TBInf1.ForeColor = Color.White
@@ -444,7 +443,7 @@ Public Class uCInfoGral
                         Me.TBInf1.BackColor = SystemColors.Window
                         Me.TBInf1.ForeColor = SystemColors.WindowText
                     End If
-                    If controlNewDades(LblInf2.Text, TBInf2, "0", "9999", 2) = sig Then
+                    If controlNewDades(LblInf2.Text, TBInf2, "0", "9999", 2) = True Then
                         If ord = 3 Or ord = 0 Then
                             Me.TBInf2.BackColor = Color.Red
                             Me.TBInf2.ForeColor = Color.White
@@ -456,7 +455,7 @@ Public Class uCInfoGral
                     End If
                 End If
             Case "SAC", "SAD"
-                If controlNewDades(LblInf1.Text, TBInf1, "1", "9999", 0) = sig Then
+                If controlNewDades(LblInf1.Text, TBInf1, "1", "9999", 0) = True Then
                     If ord = 2 Or ord = 0 Then
                         Me.TBInf1.BackColor = Color.Red
                         Me.TBInf1.ForeColor = Color.White
@@ -466,7 +465,7 @@ Public Class uCInfoGral
                     Me.TBInf1.BackColor = SystemColors.Window
                     Me.TBInf1.ForeColor = SystemColors.WindowText
                 End If
-                If controlNewDades(LblInf2.Text, TBInf2, "0", "9999", 2) = sig Then
+                If controlNewDades(LblInf2.Text, TBInf2, "0", "9999", 2) = True Then
                     If ord = 3 Or ord = 0 Then
                         Me.TBInf2.BackColor = Color.Red
                         Me.TBInf2.ForeColor = Color.White
@@ -477,7 +476,7 @@ Public Class uCInfoGral
                     Me.TBInf2.ForeColor = SystemColors.WindowText
                 End If
             Case "SAJ"
-                If controlNewDades(LblInf1.Text, TBInf1, "1", "9999", 0) = sig Then
+                If controlNewDades(LblInf1.Text, TBInf1, "1", "9999", 0) = True Then
                     If ord = 2 Or ord = 0 Then
                         Me.TBInf1.BackColor = Color.Red
                         Me.TBInf1.ForeColor = Color.White
@@ -487,7 +486,7 @@ Public Class uCInfoGral
                     Me.TBInf1.BackColor = SystemColors.Window
                     Me.TBInf1.ForeColor = SystemColors.WindowText
                 End If
-                If controlNewDades(LblInf2.Text, TBInf2, "0", "9999", 2) = sig Then
+                If controlNewDades(LblInf2.Text, TBInf2, "0", "9999", 2) = True Then
                     If ord = 3 Or ord = 0 Then
                         Me.TBInf2.BackColor = Color.Red
                         Me.TBInf2.ForeColor = Color.White
@@ -499,7 +498,7 @@ Public Class uCInfoGral
                 End If
                 ' TBInf3 is checked only for SAJ, the only type for which carregaUserControl shows
                 ' it.
-                If controlNewDades(LblInf3.Text, TBInf3, "0", "9999", 0) = sig Then
+                If controlNewDades(LblInf3.Text, TBInf3, "0", "9999", 0) = True Then
                     If ord = 4 Or ord = 0 Then
                         Me.TBInf3.BackColor = Color.Red
                         Me.TBInf3.ForeColor = Color.White
@@ -512,7 +511,7 @@ Public Class uCInfoGral
             Case "SNI"
                 ' The SNI upper bound is passed as the Integer 80, while every other bound here is
                 ' a string.
-                If controlNewDades(LblInf1.Text, TBInf1, "1", 80, 0) = sig Then
+                If controlNewDades(LblInf1.Text, TBInf1, "1", 80, 0) = True Then
                     If ord = 2 Or ord = 0 Then
                         Me.TBInf1.BackColor = Color.Red
                         Me.TBInf1.ForeColor = Color.White
@@ -522,7 +521,7 @@ Public Class uCInfoGral
                     Me.TBInf1.BackColor = SystemColors.Window
                     Me.TBInf1.ForeColor = SystemColors.WindowText
                 End If
-                If controlNewDades(LblInf2.Text, TBInf2, "1", "9999", 0) = sig Then
+                If controlNewDades(LblInf2.Text, TBInf2, "1", "9999", 0) = True Then
                     If ord = 3 Or ord = 0 Then
                         Me.TBInf2.BackColor = Color.Red
                         Me.TBInf2.ForeColor = Color.White

@@ -191,13 +191,12 @@ Public Class uCParam
     ''' is always reset to normal colours.
     ''' </summary>
     Public Function controlValParametre(ByVal ord As Integer) As Boolean
-        Dim trovat As Boolean = True
         Dim trobat As Boolean = True 'control resultat final (false si s'ha trovat un valor incorrecte)
-        ' trovat is always True here, so the min checks run only when paramMxMn is set.
-        If paramMxMn = trovat Then  'Cap a doble control de mxmn
+        ' The min checks run only when paramMxMn is set.
+        If paramMxMn = True Then  'Cap a doble control de mxmn
             ' vMin is divided by 10^nDec so it is compared in the same units as the displayed
             ' text.
-            If General.controlNewDades(Me.LblTitol.Text & "-" & Idiomes.msg(222) & "-" & Idiomes.msg(211), Me.TBMinDet, CStr(Me.vMin / General.exp10(Me.nDec)), Me.TBMinRep.Text, Me.nDec) = trovat Then
+            If General.controlNewDades(Me.LblTitol.Text & "-" & Idiomes.msg(222) & "-" & Idiomes.msg(211), Me.TBMinDet, CStr(Me.vMin / General.exp10(Me.nDec)), Me.TBMinRep.Text, Me.nDec) = True Then
                 If (ord = 1 Or ord = 0) Then
                     Me.TBMinDet.BackColor = Color.Red
                     Me.TBMinDet.ForeColor = Color.White
@@ -207,7 +206,7 @@ Public Class uCParam
                 Me.TBMinDet.BackColor = SystemColors.Window
                 Me.TBMinDet.ForeColor = SystemColors.WindowText
             End If
-            If General.controlNewDades(Me.LblTitol.Text & "-" & Idiomes.msg(223) & "-" & Idiomes.msg(211), Me.TBMinRep, Me.TBMinDet.Text, Me.TBMaxRep.Text, Me.nDec) = trovat Then
+            If General.controlNewDades(Me.LblTitol.Text & "-" & Idiomes.msg(223) & "-" & Idiomes.msg(211), Me.TBMinRep, Me.TBMinDet.Text, Me.TBMaxRep.Text, Me.nDec) = True Then
                 If (ord = 2 Or ord = 0) Then
                     Me.TBMinRep.BackColor = Color.Red
                     Me.TBMinRep.ForeColor = Color.White
@@ -218,7 +217,7 @@ Public Class uCParam
                 Me.TBMinRep.ForeColor = SystemColors.WindowText
             End If
         End If
-        If General.controlNewDades(Me.LblTitol.Text & "-" & Idiomes.msg(222) & "-" & Idiomes.msg(212), Me.TBMaxDet, Me.TBMaxRep.Text, CStr((Me.vMax) / General.exp10(Me.nDec)), Me.nDec) = trovat Then
+        If General.controlNewDades(Me.LblTitol.Text & "-" & Idiomes.msg(222) & "-" & Idiomes.msg(212), Me.TBMaxDet, Me.TBMaxRep.Text, CStr((Me.vMax) / General.exp10(Me.nDec)), Me.nDec) = True Then
             If (ord = 4 Or ord = 0) Then
                 Me.TBMaxDet.BackColor = Color.Red
                 Me.TBMaxDet.ForeColor = Color.White
@@ -228,8 +227,8 @@ Public Class uCParam
             Me.TBMaxDet.BackColor = SystemColors.Window
             Me.TBMaxDet.ForeColor = SystemColors.WindowText
         End If
-        If paramMxMn = trovat Then  'Cap a doble control de mxmn
-            If General.controlNewDades(Me.LblTitol.Text & "-" & Idiomes.msg(223) & "-" & Idiomes.msg(212), Me.TBMaxRep, Me.TBMinRep.Text, Me.TBMaxDet.Text, Me.nDec) = trovat Then
+        If paramMxMn = True Then  'Cap a doble control de mxmn
+            If General.controlNewDades(Me.LblTitol.Text & "-" & Idiomes.msg(223) & "-" & Idiomes.msg(212), Me.TBMaxRep, Me.TBMinRep.Text, Me.TBMaxDet.Text, Me.nDec) = True Then
                 If (ord = 3 Or ord = 0) Then
                     Me.TBMaxRep.BackColor = Color.Red
                     Me.TBMaxRep.ForeColor = Color.White
@@ -242,7 +241,7 @@ Public Class uCParam
         Else
             ' With the min boxes hidden, MaxRep has no MinRep neighbour, so its lower bound falls
             ' back to vMin.
-            If General.controlNewDades(Me.LblTitol.Text & "-" & Idiomes.msg(223) & "-" & Idiomes.msg(212), Me.TBMaxRep, CStr((Me.vMin) / General.exp10(Me.nDec)), Me.TBMaxDet.Text, Me.nDec) = trovat Then
+            If General.controlNewDades(Me.LblTitol.Text & "-" & Idiomes.msg(223) & "-" & Idiomes.msg(212), Me.TBMaxRep, CStr((Me.vMin) / General.exp10(Me.nDec)), Me.TBMaxDet.Text, Me.nDec) = True Then
                 If (ord = 3 Or ord = 0) Then
                     Me.TBMaxRep.BackColor = Color.Red
                     Me.TBMaxRep.ForeColor = Color.White
