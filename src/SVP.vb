@@ -2024,7 +2024,7 @@ Public Class SVP
 		' high nibble stays 0.
 		modConstants.Valors(idxV) = modConstants.Valors(idxV) Or (UCInterf.CMBRefresc.SelectedIndex * &H4S)
 		' Nomes per als aparells amb 420
-		If modConstants.es420(NodeActiu) = True Then modConstants.Valors(idxV) = modConstants.Valors(idxV) Or (UC420.CMBSel420.SelectedIndex * MASC_MIN_FREQ)
+		If modConstants.es420(NodeActiu) = True Then modConstants.Valors(idxV) = modConstants.Valors(idxV) Or (UC420.CMBSel420.SelectedIndex * 16)
 		
 		idxV = idxV + 1
 		' Cessió de la variable Magnitud Variable al formulari
@@ -2047,7 +2047,7 @@ Public Class SVP
 			' Posicionament dels bits en funcio del mode de repos
 			modConstants.Valors(idxV) = modConstants.Valors(idxV) Or (UCTRL1.CMBMRep.SelectedIndex * &H8S)
 			' Posicionament dels bits en funcio de la comporta de repos
-			modConstants.Valors(idxV) = modConstants.Valors(idxV) Or (UCTRL1.CMBGRep.SelectedIndex * MASC_MIN_FREQ)
+			modConstants.Valors(idxV) = modConstants.Valors(idxV) Or (UCTRL1.CMBGRep.SelectedIndex * 16)
 			
 			' Posicionament  bits per accedir a AL-R i ST-R
 			modConstants.Valors(idxV) = modConstants.Valors(idxV) Or (UCMTRL1.UcStR.CMBAlR.SelectedIndex * MASC_MAX_DESEQ_FN)
@@ -2121,7 +2121,7 @@ Public Class SVP
 			modConstants.Valors(idxV) = modConstants.Valors(idxV) Or UCTRL2.CMBMDet.SelectedIndex
 			modConstants.Valors(idxV) = modConstants.Valors(idxV) Or (UCTRL2.CMBGDet.SelectedIndex * &H2S)
 			modConstants.Valors(idxV) = modConstants.Valors(idxV) Or (UCTRL2.CMBMRep.SelectedIndex * &H8S)
-			modConstants.Valors(idxV) = modConstants.Valors(idxV) Or (UCTRL2.CMBGRep.SelectedIndex * MASC_MIN_FREQ)
+			modConstants.Valors(idxV) = modConstants.Valors(idxV) Or (UCTRL2.CMBGRep.SelectedIndex * 16)
 			
 			modConstants.Valors(idxV) = modConstants.Valors(idxV) Or (UCMTRL2.UcStR.CMBAlR.SelectedIndex * MASC_MAX_DESEQ_FN)
 			modConstants.Valors(idxV) = modConstants.Valors(idxV) Or (UCMTRL2.UcStR.CMBStR.SelectedIndex * MASC_MAX_TENSIO_FN)
@@ -2179,7 +2179,7 @@ Public Class SVP
 			modConstants.Valors(idxV) = modConstants.Valors(idxV) Or UCTRL3.CMBMDet.SelectedIndex
 			modConstants.Valors(idxV) = modConstants.Valors(idxV) Or (UCTRL3.CMBGDet.SelectedIndex * &H2S)
 			modConstants.Valors(idxV) = modConstants.Valors(idxV) Or (UCTRL3.CMBMRep.SelectedIndex * &H8S)
-			modConstants.Valors(idxV) = modConstants.Valors(idxV) Or (UCTRL3.CMBGRep.SelectedIndex * MASC_MIN_FREQ)
+			modConstants.Valors(idxV) = modConstants.Valors(idxV) Or (UCTRL3.CMBGRep.SelectedIndex * 16)
 			modConstants.Valors(idxV) = modConstants.Valors(idxV) Or (UCMTRL3.UcStR.CMBAlR.SelectedIndex * MASC_MAX_DESEQ_FN)
 			modConstants.Valors(idxV) = modConstants.Valors(idxV) Or (UCMTRL3.UcStR.CMBStR.SelectedIndex * MASC_MAX_TENSIO_FN)
 			idxV = idxV + 1
