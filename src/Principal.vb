@@ -50,29 +50,29 @@ Public Class Principal
     ''' </summary>
     Public Sub canviantTextLog(ByRef str As String, ByVal mLog As Boolean)
         'ADVERTENCIA: substituir en tots els formularis
-        Dim posEJ As Integer = CType(InStr(str, ">"), Integer)
-        Dim posEsp As Integer = CType(InStr(str, " "), Integer)
+        Dim posEJ As Integer = InStr(str, ">")
+        Dim posEsp As Integer = InStr(str, " ")
         If mLog = False Then 'Si s'atura Polling
             ' With polling off, everything from the first ">" on is dropped and trailing blanks
             ' are trimmed. Both "Log > > >" and "Log> > > " go back to "Log".
             If posEJ <> 0 Then
-                str = Trim(CType(str.Substring(0, posEJ - 1), String))
+                str = Trim(str.Substring(0, posEJ - 1))
             End If
         Else 'Si s'activa Polling
             If posEJ = 0 Then
-                str = CType(str + " > > >", String)
+                str = str + " > > >"
             Else
                 ' With polling on the text cycles on each call. "Log" becomes "Log > > >". That
                 ' ends in ">" and becomes "Log> > > " (cut at the first space). That no longer
                 ' ends in ">", so it becomes "Log > > >" again.
-                If CType(str.Substring(str.Length - 1), String) = ">" Then  'Si la tercera 
+                If str.Substring(str.Length - 1) = ">" Then  'Si la tercera 
                     ' The cut at the first space assumes the label before the markers has no space
                     ' of its own. A label with a space loses everything after it.
-                    str = CType(str.Substring(0, posEsp - 1), String)       'lletra és EJ
-                    str = CType(str + "> > > ", String)
+                    str = str.Substring(0, posEsp - 1)       'lletra és EJ
+                    str = str + "> > > "
                 Else
-                    str = CType(str.Substring(0, posEJ - 1), String)
-                    str = CType(str + " > > >", String)
+                    str = str.Substring(0, posEJ - 1)
+                    str = str + " > > >"
                 End If
             End If
         End If
@@ -313,19 +313,19 @@ Public Class Principal
                 If comptErrors <> 0 Then
                     ' msg(153) heads a single failure, msg(154) several.
                     If comptErrors = 1 Then
-                        statusBarText = CType(msg(153) + vbCrLf + vbCrLf + statusBarText, String)
+                        statusBarText = msg(153) + vbCrLf + vbCrLf + statusBarText
                     Else
-                        statusBarText = CType(msg(154) + vbCrLf + vbCrLf + statusBarText, String)
+                        statusBarText = msg(154) + vbCrLf + vbCrLf + statusBarText
                     End If
                     statusBarText += msg(141) + "1.6.1" + vbCrLf + vbCrLf + msg(138)
                 Else
-                    statusBarText = CType(msg(101), String)
+                    statusBarText = msg(101)
                 End If
                 MsgBox(statusBarText)
                 intents = 0
             End If
         Else
-            MsgBox(CType(msg(126), String))
+            MsgBox(msg(126))
             stopSearching = False
             intents = 0
         End If
@@ -487,7 +487,7 @@ Public Class Principal
 
 
         'Fem la posada al dia de les variables convertides a integer
-        Gama(NodeActiu) = CType(Model(NodeActiu).Substring(9), String)
+        Gama(NodeActiu) = Model(NodeActiu).Substring(9)
         'Comprobació del número de reles de las dispositius
         NumReles(NodeActiu) = CType(Model(NodeActiu).Substring(4, 1), Integer)
         fromLoad = False
@@ -574,35 +574,35 @@ Public Class Principal
                 ' TipusDevice(NodeActiu) picks the per-model form array. A model not listed here
                 ' does nothing.
                 model = TipusDevice(NodeActiu)
-                Select Case CType(model, String)
+                Select Case model
                     Case = "SNI"
-                        recuperarFitxer("SNI", CType(Inici.fSNI(NodeActiu).LblModel.Text, String))
+                        recuperarFitxer("SNI", Inici.fSNI(NodeActiu).LblModel.Text)
                     Case = "SVA"
-                        recuperarFitxer("SVA", CType(Inici.fSVA(NodeActiu).LblModel.Text, String))
+                        recuperarFitxer("SVA", Inici.fSVA(NodeActiu).LblModel.Text)
                     Case = "SVC"
-                        recuperarFitxer("SVC", CType(Inici.fSVC(NodeActiu).LblModel.Text, String))
+                        recuperarFitxer("SVC", Inici.fSVC(NodeActiu).LblModel.Text)
                     Case = "SVO"
-                        recuperarFitxer("SVO", CType(Inici.fSVO(NodeActiu).LblModel.Text, String))
+                        recuperarFitxer("SVO", Inici.fSVO(NodeActiu).LblModel.Text)
                     Case = "SVP"
-                        recuperarFitxer("SVP", CType(Inici.fSVP(NodeActiu).LblModel.Text, String))
+                        recuperarFitxer("SVP", Inici.fSVP(NodeActiu).LblModel.Text)
                     Case = "SVH"
-                        recuperarFitxer("SVH", CType(Inici.fSVH(NodeActiu).LblModel.Text, String))
+                        recuperarFitxer("SVH", Inici.fSVH(NodeActiu).LblModel.Text)
                     Case = "SVI"
-                        recuperarFitxer("SVI", CType(Inici.fSVI(NodeActiu).LblModel.Text, String))
+                        recuperarFitxer("SVI", Inici.fSVI(NodeActiu).LblModel.Text)
                     Case = "SAA"
-                        recuperarFitxer("SAA", CType(Inici.fSAA(NodeActiu).LblModel.Text, String))
+                        recuperarFitxer("SAA", Inici.fSAA(NodeActiu).LblModel.Text)
                     Case = "SAB"
-                        recuperarFitxer("SAB", CType(Inici.fSAB(NodeActiu).LblModel.Text, String))
+                        recuperarFitxer("SAB", Inici.fSAB(NodeActiu).LblModel.Text)
                     Case = "SAC"
-                        recuperarFitxer("SAC", CType(Inici.fSAC(NodeActiu).LblModel.Text, String))
+                        recuperarFitxer("SAC", Inici.fSAC(NodeActiu).LblModel.Text)
                     Case = "SAD"
-                        recuperarFitxer("SAD", CType(Inici.fSAD(NodeActiu).LblModel.Text, String))
+                        recuperarFitxer("SAD", Inici.fSAD(NodeActiu).LblModel.Text)
                     Case = "SAJ"
-                        recuperarFitxer("SAJ", CType(Inici.fSAJ(NodeActiu).LblModel.Text, String))
+                        recuperarFitxer("SAJ", Inici.fSAJ(NodeActiu).LblModel.Text)
                     Case = "SHA"
-                        recuperarFitxer("SHA", CType(Inici.fSHA(NodeActiu).LblModel.Text, String))
+                        recuperarFitxer("SHA", Inici.fSHA(NodeActiu).LblModel.Text)
                     Case = "SHG"
-                        recuperarFitxer("SHG", CType(Inici.fSHG(NodeActiu).LblModel.Text, String))
+                        recuperarFitxer("SHG", Inici.fSHG(NodeActiu).LblModel.Text)
                 End Select
             Case 1, 2    'Desar, Desar Com ...
                 If posTool = 2 Then
@@ -612,7 +612,7 @@ Public Class Principal
                 End If
                 model = TipusDevice(NodeActiu)
                 'Booleana per controlar el mecanisme de posada al dia del nom 'filename' únicament a la gàcio
-                Select Case CType(model, String)
+                Select Case model
                     Case = "SNI"
                         If posTool = 1 Then
                             fitxer = Inici.fSNI(NodeActiu).FileName
@@ -686,7 +686,7 @@ Public Class Principal
                 End Select
             Case 4   'Tencar  'Desplegable
                 model = TipusDevice(NodeActiu)
-                Select Case CType(model, String)
+                Select Case model
                     Case = "SNI"
                         Inici.fSNI(NodeActiu).tanca()
                     Case = "SVA"
@@ -718,7 +718,7 @@ Public Class Principal
                 End Select
             Case 6  'carrega de la taula    'Desplegable
                 model = TipusDevice(NodeActiu)
-                Select Case CType(model, String)
+                Select Case model
                     Case = "SNI"
                         Inici.fSNI(NodeActiu).RecuperaDadesFromDevice(True)
                     Case = "SVA"
@@ -751,7 +751,7 @@ Public Class Principal
 
             Case 7  'carrega a la taula   'Desplegable
                 model = TipusDevice(NodeActiu)
-                Select Case CType(model, String)
+                Select Case model
                     Case = "SNI"
                         Inici.fSNI(NodeActiu).sendDadesToDevice()
                     Case = "SVA"
@@ -783,7 +783,7 @@ Public Class Principal
                 End Select
             Case 9    'Log
                 model = TipusDevice(NodeActiu)
-                Select Case CType(model, String)
+                Select Case model
                     Case = "SNI"
                         ' Clearing the selection first means the next line always changes
                         ' SelectedIndex. The tab control's change handling then runs even if the
@@ -1047,11 +1047,11 @@ Public Class Principal
             End If
 
             If alarmOffline = True Then
-                MsgBox(CType(msg(127), String))
+                MsgBox(msg(127))
             End If
 
             If alarmPort = True Then
-                MsgBox(CType(msg(131), String) + CType(idxComm, String) + vbCrLf + msg(132))
+                MsgBox(msg(131) + CType(idxComm, String) + vbCrLf + msg(132))
             End If
         End If
 
@@ -1121,7 +1121,7 @@ Public Class Principal
         'per evitar el lliscament d'un formulari a un altre
 
         model = TipusDevice(NodeActiu)
-        Select Case CType(model, String)
+        Select Case model
             Case = "SNI"
                 Inici.fSNI(NodeActiu).deshabilitaMenuLocal()
                 Inici.fSNI(NodeActiu).log()
@@ -1280,7 +1280,7 @@ Public Class Principal
 
         model = TipusDevice(NodeActiu)
 
-        Select Case CType(model, String)
+        Select Case model
             Case = "SNI"
                 canviantTextLog(Inici.fSNI(NodeActiu).TPLog.Text, modePooling)
             Case = "SVA"
