@@ -104,8 +104,8 @@ Public Class FormOpcions
         ' GuardaConfig only runs at the end, after every check has passed.
         If Me.CBOffline.Checked <> True AndAlso Me.RBMFRS485.Checked = True Then
             If IsNumeric(Me.txtBNDispositius.Text) = True Then
-                ' 31 is the largest number of devices allowed on the RS-485 network.
-                If CType(Me.txtBNDispositius.Text, Double) > 31 Then
+                ' N_MAX_DEVICES is the largest number of devices allowed on the RS-485 network.
+                If CType(Me.txtBNDispositius.Text, Double) > N_MAX_DEVICES Then
                     MsgBox(msg(109))
                     Me.TabControl.TabPages.Item(0).Select()
                     Me.TabControl.TabPages.Item(0).Focus()
