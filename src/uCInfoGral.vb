@@ -411,16 +411,13 @@ Public Class uCInfoGral
     ''' </summary>
     Public Function controlValParametre(ByVal ord As Integer) As Boolean ' Fitxa Pag. 88
         controlValParametre = True
-        ' The node bounds are 1 to 31. Red also needs nNodeRepetit to return True. If
-        ' controlNewDades rejects the node but nNodeRepetit does not, the box keeps its current
-        ' colours.
-        If controlNewDades(etNode.Text, txtNode, "1", "31", 0) = True Then
-            If nNodeRepetit(Me.etNode.Text, Me.txtNode) = True Then ' Fitxa Pag. 91
-                If ord = 1 Or ord = 0 Then
-                    Me.txtNode.BackColor = Color.Red
-                    Me.txtNode.ForeColor = Color.White
-                    controlValParametre = False
-                End If
+        ' The node bounds are 1 to 31. A node inside them is then checked against the other
+        ' slots by nNodeRepetit, and either fault turns the box red.
+        If controlNewDades(etNode.Text, txtNode, "1", "31", 0) = True OrElse nNodeRepetit(Me.etNode.Text, Me.txtNode) = True Then ' Fitxa Pag. 91
+            If ord = 1 Or ord = 0 Then
+                Me.txtNode.BackColor = Color.Red
+                Me.txtNode.ForeColor = Color.White
+                controlValParametre = False
             End If
         Else
             Me.txtNode.BackColor = SystemColors.Window

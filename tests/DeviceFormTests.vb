@@ -121,4 +121,25 @@ Public Class DeviceFormTests
             TancaTot()
         End Try
     End Sub
+
+    ' A relay whose address can be set, opened from a file: an address past 31 is refused on OK.
+    <Fact>
+    Public Sub NodeOutOfRangeIsRefused()
+        Arrenca()
+        Dim fitxer As String = IO.Path.Combine(IO.Path.GetTempPath(), "adreca.dgt")
+        IO.File.WriteAllText(fitxer, IO.File.ReadAllText(pathConfig.Replace("\", "/") & "SVA93A0vv230_Prg0.dgt").Replace("SVA93A000230", "SVA93A800230"))
+        Try
+            Comença(Sub() fPrincipal.MnuObrirSVA.PerformClick())
+            TriaFitxer(fPrincipal.OpenFileDialog, fitxer)
+            Missatge(DialogResult.No)
+            Dim f As SVA = Dialeg(Of SVA)()
+            Dim abans As String = Fes(Function() f.UCInfoGral.txtNode.Text)
+            Dim errors As String = Nothing
+            Assert.Equal(abans, Refusa(f.UCInfoGral.txtNode, "40", errors))
+            Assert.Contains("40" & msg(112), errors)
+        Finally
+            TancaTot()
+            IO.File.Delete(fitxer)
+        End Try
+    End Sub
 End Class
