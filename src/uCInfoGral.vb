@@ -449,6 +449,9 @@ Public Class uCInfoGral
                     Else
                         Me.TBInf2.BackColor = SystemColors.Window
                         Me.TBInf2.ForeColor = SystemColors.WindowText
+                        ' The offset keeps a sign in front, as AplicaValors shows it, since every reader takes
+                        ' its first character as the sign.
+                        If Not (Me.TBInf2.Text.StartsWith("+") Or Me.TBInf2.Text.StartsWith("-")) Then Me.TBInf2.Text = "+" & Me.TBInf2.Text
                     End If
                 End If
             Case "SAC", "SAD"
@@ -471,6 +474,7 @@ Public Class uCInfoGral
                 Else
                     Me.TBInf2.BackColor = SystemColors.Window
                     Me.TBInf2.ForeColor = SystemColors.WindowText
+                    If Not (Me.TBInf2.Text.StartsWith("+") Or Me.TBInf2.Text.StartsWith("-")) Then Me.TBInf2.Text = "+" & Me.TBInf2.Text
                 End If
             Case "SAJ"
                 If controlNewDades(LblInf1.Text, TBInf1, "1", "9999", 0) = True Then
@@ -492,6 +496,7 @@ Public Class uCInfoGral
                 Else
                     Me.TBInf2.BackColor = SystemColors.Window
                     Me.TBInf2.ForeColor = SystemColors.WindowText
+                    If Not (Me.TBInf2.Text.StartsWith("+") Or Me.TBInf2.Text.StartsWith("-")) Then Me.TBInf2.Text = "+" & Me.TBInf2.Text
                 End If
                 ' TBInf3 is checked only for SAJ, the only type for which carregaUserControl shows
                 ' it.

@@ -142,4 +142,34 @@ Public Class DeviceFormTests
             IO.File.Delete(fitxer)
         End Try
     End Sub
+
+    ' SAC's offset typed without a sign is saved as the same offset typed with "+".
+    <Fact>
+    Public Sub SacSavesAnOffsetTypedWithoutSign()
+        Arrenca()
+        Dim bus As Process = Nothing
+        Dim fitxers() As String = {IO.Path.Combine(IO.Path.GetTempPath(), "amb.dgt"), IO.Path.Combine(IO.Path.GetTempPath(), "sense.dgt")}
+        Try
+            Dim f As SAC = BuscaRele(Of SAC)("SAC93A0vvV10_Prg0.dgt", 10, bus)
+            For i As Integer = 0 To 1
+                Dim offset As String = {"+5,00", "5,00"}(i)
+                Fes(Sub()
+                        f.MnuModData.PerformClick()
+                        f.UCInfoGral.TBInf2.Text = offset
+                        f.MnuAplicaCanvis.PerformClick()
+                    End Sub)
+                Clica(fPrincipal.ToolBarDev, fPrincipal.TBSaveFileAs)
+                TriaFitxer(fPrincipal.SaveFileDialog, fitxers(i))
+                Missatge(DialogResult.No)
+                Espera(Function() IO.File.Exists(fitxers(i)))
+            Next
+            Assert.Equal(IO.File.ReadAllLines(fitxers(0)), IO.File.ReadAllLines(fitxers(1)))
+        Finally
+            TancaTot()
+            bus.Kill()
+            For Each fitxer As String In fitxers
+                IO.File.Delete(fitxer)
+            Next
+        End Try
+    End Sub
 End Class
