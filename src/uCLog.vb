@@ -1953,8 +1953,15 @@ Obrir_fitxer_log:
 
         Else
 
-            ' No dialog on this path: the lines go to the end of the file chosen earlier.
-            FileOpen(1, logFile, OpenMode.Append)
+            ' No dialog on this path: the lines go to the end of the file chosen earlier. A file
+            ' that can no longer be opened is reported, and the next Save asks for one again.
+            Try
+                FileOpen(1, logFile, OpenMode.Append)
+            Catch ex As Exception
+                MsgBox("Error al gravar el fitxer " + logFile + "!" + vbCrLf + ex.Message)
+                logFile = Nothing
+                Exit Sub
+            End Try
 
         End If
 
@@ -1966,18 +1973,25 @@ Obrir_fitxer_log:
             ' La propietat d'una ListBox que ens indica el nombre d'ele-
             ' ments és Count(), que retorna el nombre d'elements.
 
-            PrintLine(1, "")
+            ' A write that fails is reported and leaves the list unsaved; file number 1 is released
+            ' either way.
+            Try
+                PrintLine(1, "")
 
-            ' An empty line is written before the list, so separate saves to one file are split by
-            ' a blank line. The whole list is written each time, not only the lines added since
-            ' the last save.
-            For i = 0 To LBLog.Items.Count - 1
+                ' An empty line is written before the list, so separate saves to one file are split
+                ' by a blank line. The whole list is written each time, not only the lines added
+                ' since the last save.
+                For i = 0 To LBLog.Items.Count - 1
 
-                PrintLine(1, LBLog.Items.Item(i))
+                    PrintLine(1, LBLog.Items.Item(i))
 
-            Next
-
-            FileClose(1)
+                Next
+            Catch ex As Exception
+                MsgBox("Error al gravar el fitxer " + logFile + "!" + vbCrLf + ex.Message)
+                Exit Sub
+            Finally
+                FileClose(1)
+            End Try
 
             ' Marks the list as saved, so Start and Clear stop asking for confirmation. Both save
             ' buttons stay disabled until a pause or a stop enables them again.

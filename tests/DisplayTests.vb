@@ -108,4 +108,42 @@ Public Class DisplayTests
             bus.Kill()
         End Try
     End Sub
+
+    ' A log saved to a file whose folder is then gone: the next Save says so and leaves the log unsaved.
+    <Fact>
+    Public Sub LogSaveToAGoneFolderIsReported()
+        Arrenca()
+        Dim bus As Process = Nothing
+        Dim carpeta As String = IO.Path.Combine(IO.Path.GetTempPath(), "registre")
+        IO.Directory.CreateDirectory(carpeta)
+        Try
+            Dim f As SVA = LogSva(bus)
+            Fes(Sub()
+                    f.UCDisplay.BtnPooling.PerformClick()
+                    f.UCDisplay.CBAdd2LogVal01.Checked = True
+                    f.UCLog.BtnStart.PerformClick()
+                    f.UCLog.BtnStop.PerformClick()
+                End Sub)
+            Comença(Sub() f.UCLog.BtnSave.PerformClick())
+            TriaFitxer(f.UCLog.SaveFileDialog, IO.Path.Combine(carpeta, "registre.txt"))
+            Missatge(DialogResult.No)
+            Espera(Function() f.UCLog.saved)
+            IO.Directory.Delete(carpeta, True)
+            Fes(Sub()
+                    f.UCLog.BtnStart.PerformClick()
+                    f.UCLog.BtnStop.PerformClick()
+                End Sub)
+            Comença(Sub() f.UCLog.BtnSave.PerformClick())
+            Assert.Contains("registre.txt", Missatge())
+            Assert.False(Fes(Function() f.UCLog.saved))
+            Fes(Sub()
+                    f.UCDisplay.BtnPooling.PerformClick()
+                    f.UCLog.saved = True
+                End Sub)
+            Espera(Function() fPrincipal.ArbreDevices.Enabled)
+        Finally
+            TancaTot()
+            bus.Kill()
+        End Try
+    End Sub
 End Class
