@@ -119,13 +119,9 @@ Partial Module General
                 ct1 = 16384
 
                 Select Case Trim(Gama(NodeActiu)).ToUpper
-                    Case "2MA"
-                    Case "A02"
-                    Case "A20"
-                    Case "A25"
+                    Case "2MA", "A02", "A20", "A25"
                         ct2 = 3200
-                    Case "1A"
-                    Case "5A"
+                    Case "1A", "5A"
                         ct2 = 4096
                     Case "10A"
                         ct2 = 1024
@@ -139,13 +135,9 @@ Partial Module General
                 ct1 = 16384
 
                 Select Case Trim(Gama(NodeActiu)).ToUpper
-                    Case "2MA"
-                    Case "A02"
-                    Case "A20"
-                    Case "A25"
+                    Case "2MA", "A02", "A20", "A25"
                         ct2 = 4096
-                    Case "1A"
-                    Case "5A"
+                    Case "1A", "5A"
                         ct2 = 4096
                     Case "10A"
                         ct2 = 4096
@@ -158,11 +150,9 @@ Partial Module General
             Case "IDC"
                 ct1 = 16384
                 Select Case Trim(Gama(NodeActiu)).ToUpper
-                    Case "2MA"
-                    Case "A02"
+                    Case "2MA", "A02"
                         ct2 = 2560
-                    Case "A20"
-                    Case "A25"
+                    Case "A20", "A25"
                         ct2 = 1280
                     Case "1A"
                         ct2 = 64
@@ -177,11 +167,9 @@ Partial Module General
             Case "IR"
                 ct1 = 16384
                 Select Case Trim(Gama(NodeActiu)).ToUpper
-                    Case "2MA"
-                    Case "A02"
+                    Case "2MA", "A02"
                         ct2 = 4096
-                    Case "A20"
-                    Case "A25"
+                    Case "A20", "A25"
                         ct2 = 4096
                     Case "1A"
                         ct2 = 4096
@@ -342,13 +330,9 @@ Partial Module General
                 ct1 = 16384
 
                 Select Case Trim(Gama(NodeActiu)).ToUpper
-                    Case "2MA"
-                    Case "A02"
-                    Case "A20"
-                    Case "A25"
+                    Case "2MA", "A02", "A20", "A25"
                         ct2 = 3200
-                    Case "1A"
-                    Case "5A"
+                    Case "1A", "5A"
                         ct2 = 4096
                     Case "10A"
                         ct2 = 1024
@@ -362,13 +346,9 @@ Partial Module General
                 ct1 = 16384
 
                 Select Case Trim(Gama(NodeActiu)).ToUpper
-                    Case "2MA"
-                    Case "A02"
-                    Case "A20"
-                    Case "A25"
+                    Case "2MA", "A02", "A20", "A25"
                         ct2 = 4096
-                    Case "1A"
-                    Case "5A"
+                    Case "1A", "5A"
                         ct2 = 4096
                     Case "10A"
                         ct2 = 4096
@@ -381,11 +361,9 @@ Partial Module General
             Case "IDC"
                 ct1 = 16384
                 Select Case Trim(Gama(NodeActiu)).ToUpper
-                    Case "2MA"
-                    Case "A02"
+                    Case "2MA", "A02"
                         ct2 = 2560
-                    Case "A20"
-                    Case "A25"
+                    Case "A20", "A25"
                         ct2 = 1280
                     Case "1A"
                         ' This evaluates to 64 after Integer conversion, the same divisor the 1A
@@ -402,11 +380,9 @@ Partial Module General
             Case "IR"
                 ct1 = 16384
                 Select Case Trim(Gama(NodeActiu)).ToUpper
-                    Case "2MA"
-                    Case "A02"
+                    Case "2MA", "A02"
                         ct2 = 4096
-                    Case "A20"
-                    Case "A25"
+                    Case "A20", "A25"
                         ct2 = 4096
                     Case "1A"
                         ct2 = 4096
